@@ -200,6 +200,12 @@ Namespace Global.System.Data.OleDb
                         sb.Append(whole)
                     End If
                     i = j + 1
+                ElseIf (ch = "-"c OrElse ch = "/"c) AndAlso i + 1 < sql.Length AndAlso sql(i + 1) = If(ch = "-"c, "-"c, "*"c) Then
+                    ' A comment (as in the schema file) is copied through untouched.
+                    Dim j As Integer = If(ch = "-"c, sql.IndexOf(vbLf, i), sql.IndexOf("*/", i + 2))
+                    j = If(j < 0, sql.Length, If(ch = "-"c, j, j + 2))
+                    sb.Append(sql, i, j - i)
+                    i = j
                 ElseIf ch = "?"c Then
                     sb.Append("@p").Append(marks)
                     marks += 1
