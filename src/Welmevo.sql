@@ -9,7 +9,7 @@ INSERT INTO tbCURRENCY (fcurid, fcurmajor, fcurmajors, fcurminor, fcurminors, fu
 CREATE TABLE tbCYBEROPTION (fCyberOption TEXT COLLATE NOCASE, f_osver INTEGER, fdate DATETIME, fuserid TEXT COLLATE NOCASE, f_ccpver INTEGER);
 INSERT INTO tbCYBEROPTION VALUES ('Off', 32, NULL, 'admin', 5);
 CREATE TABLE tbLOG (flogid INTEGER PRIMARY KEY AUTOINCREMENT, fuserid TEXT COLLATE NOCASE, factivity TEXT COLLATE NOCASE, famtinvolved REAL, fdate DATETIME, fdiscount REAL, ftax REAL, fnettotal REAL, ftime TEXT);
-CREATE TABLE tbCustomer (fID TEXT COLLATE NOCASE PRIMARY KEY, fName TEXT COLLATE NOCASE);
+CREATE TABLE tbCustomer (fID TEXT COLLATE NOCASE PRIMARY KEY, fName TEXT COLLATE NOCASE, famount REAL DEFAULT 0);
 CREATE TABLE tbCYBER (fid TEXT COLLATE NOCASE, ftimecode REAL, fdate DATETIME, fuserid TEXT COLLATE NOCASE, fdiscount REAL, ftax REAL, fnettotal REAL, fnote TEXT COLLATE NOCASE);
 CREATE TABLE tbPRINTBW (fid TEXT COLLATE NOCASE, fprintbw REAL, fnoofpages INTEGER, fprinttypeid INTEGER, fnote TEXT COLLATE NOCASE, fdate DATETIME, ftypename TEXT COLLATE NOCASE, fdiscount REAL, ftax REAL, fnettotal REAL, fuserid TEXT COLLATE NOCASE, fref1 TEXT, fref2 TEXT, ftime DATETIME);
 CREATE TABLE tbPRINTC (fid TEXT COLLATE NOCASE, fprintc REAL, fnoofpages INTEGER, fprinttypeid INTEGER, fnote TEXT COLLATE NOCASE, fdate DATETIME, ftypename TEXT COLLATE NOCASE, fdiscount REAL, ftax REAL, fnettotal REAL, fuserid TEXT COLLATE NOCASE, fref1 TEXT, fref2 TEXT, ftime DATETIME);
@@ -22,6 +22,11 @@ CREATE TABLE tbMISCELLANEOUS (fmiscid TEXT COLLATE NOCASE, fmisc REAL, fmiscitem
 CREATE TABLE tbEXPENSE (fexpenseid TEXT COLLATE NOCASE, fexpense REAL, fexpensetypeid INTEGER, fdate DATETIME, ftime TEXT, fexpenseitemno INTEGER, fuserid TEXT COLLATE NOCASE, ftypename TEXT COLLATE NOCASE, fmodate DATETIME);
 CREATE TABLE tbReceipt (freceiptno TEXT COLLATE NOCASE PRIMARY KEY, famt REAL, fdiscount REAL, ftax REAL, fnettotal REAL, fcustomer TEXT COLLATE NOCASE, fstatus TEXT COLLATE NOCASE, fdate DATETIME, ftime TEXT, fuserid TEXT COLLATE NOCASE, fnote TEXT COLLATE NOCASE);
 CREATE TABLE tbReceiptDetails (freceiptno TEXT COLLATE NOCASE, ftypeid INTEGER, ftypename TEXT COLLATE NOCASE, famt REAL, fdiscount REAL, ftax REAL, fnettotal REAL, fstatus TEXT COLLATE NOCASE, fdate DATETIME, ftime TEXT, fuserid TEXT COLLATE NOCASE, fID TEXT COLLATE NOCASE);
+CREATE TABLE tbReceiptStatus (fstatus TEXT COLLATE NOCASE PRIMARY KEY, fnote TEXT COLLATE NOCASE, fuserid TEXT COLLATE NOCASE, fdate DATETIME, ftime TEXT);
+INSERT INTO tbReceiptStatus (fstatus, fnote, fuserid) VALUES ('Receipt', 'A paid sale', 'admin');
+INSERT INTO tbReceiptStatus (fstatus, fnote, fuserid) VALUES ('Invoice', 'A sale not yet paid', 'admin');
+INSERT INTO tbReceiptStatus (fstatus, fnote, fuserid) VALUES ('Deleted', 'A deleted transaction', 'admin');
+INSERT INTO tbReceiptStatus (fstatus, fnote, fuserid) VALUES ('Updated', 'An updated transaction', 'admin');
 CREATE TABLE tbCapital (f_ID INTEGER PRIMARY KEY, f_DESC TEXT COLLATE NOCASE, f_DATE DATETIME, f_AMOUNT REAL, f_USERID TEXT COLLATE NOCASE, f_NAME TEXT COLLATE NOCASE);
 CREATE TABLE tbLoan (f_ID INTEGER PRIMARY KEY, f_DESC TEXT COLLATE NOCASE, f_DATE DATETIME, f_AMOUNT REAL, f_USERID TEXT COLLATE NOCASE, f_NAME TEXT COLLATE NOCASE);
 CREATE TABLE tbCash (f_ID INTEGER PRIMARY KEY, f_DESC TEXT COLLATE NOCASE, f_DATE DATETIME, f_AMOUNT REAL, f_USERID TEXT COLLATE NOCASE, f_NAME TEXT COLLATE NOCASE);
