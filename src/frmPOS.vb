@@ -179,10 +179,11 @@ Partial Public Class frmPOS
 
                     ClearMainDiscountTax()
 
-                    txtSubTotal.Text = FormatNumber(StoreSubTotal, 2)
-                    ' The net total is set equal to the new subtotal, so no sale-wide discount or
-                    ' tax survives a removal. ClearMainDiscountTax runs before this.
-                    txtNetTotal.Text = FormatNumber(StoreSubTotal, 2)
+                    txtSubTotal.Text = FormatNumber(StoreSubTotal, 2, , , TriState.False)
+                    ' The net total is the new subtotal with the remaining items' discounts and
+                    ' taxes, so no sale-wide discount or tax survives a removal. ClearMainDiscountTax
+                    ' runs before this. No digit grouping: Val reads these totals back.
+                    txtNetTotal.Text = FormatNumber(StoreSubTotal + item_disc_tax_total, 2, , , TriState.False)
                     ' Reset so that another removal needs a fresh row selection.
                     enable_item_remove = False
                     txtBarcode.Focus()
@@ -783,8 +784,13 @@ Partial Public Class frmPOS
         cmbType.Text = pdtName
     End Sub
 
-    Private Sub txtBarcode_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtBarcode.KeyDown
+    ''' <summary>
+    ''' Enter in the barcode box (a scanner ends with it) finds the product; marked as the box's own
+    ''' key, it does not also press the form's AcceptButton (Add to Cart).
+    ''' </summary>
+    Private Sub txtBarcode_PreviewKeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.PreviewKeyDownEventArgs) Handles txtBarcode.PreviewKeyDown
         If e.KeyCode = Keys.Enter Then
+            e.IsInputKey = True
             GetBarcodeProduct()
         End If
     End Sub
