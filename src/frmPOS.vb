@@ -326,7 +326,7 @@ Partial Public Class frmPOS
     Private Sub chkInvoice_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkInvoice.CheckedChanged
         If chkInvoice.Checked = True Then
             cmbReceiptStatus.Text = "Invoice"
-        Else
+        ElseIf cmbReceiptStatus.Text = "Invoice" Then ' unticked by hand; "Deleted" etc. stay
             cmbReceiptStatus.Text = "Receipt"
         End If
     End Sub
@@ -505,7 +505,7 @@ Partial Public Class frmPOS
             Next
             'Update stock table
             ' for stock, loop i times
-            If cmbReceiptStatus.Text = "Invoice" Then
+            If invoiceSpy = True Then ' an invoice took no stock (the status box already says Deleted)
 
             Else
                 For k As Integer = 0 To i - 1
@@ -812,6 +812,7 @@ Partial Public Class frmPOS
                 txtBarcode.Focus()
             Else
                 cmbType.Text = v11DataSet.Tables(0).Rows(0).Item("ftypename") & ""
+                txtNoOfItem.SelectAll()
                 txtNoOfItem.Focus()
             End If
         Catch ex As Exception
