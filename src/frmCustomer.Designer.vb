@@ -40,7 +40,7 @@ Partial Class frmCustomer
         Me.lblCustomers.Location = New System.Drawing.Point(12, 9)
         Me.lblCustomers.Name = "lblCustomers"
         Me.lblCustomers.Size = New System.Drawing.Size(340, 13)
-        Me.lblCustomers.TabIndex = 0
+        Me.lblCustomers.TabIndex = 7
         Me.lblCustomers.Text = "Registered Customers"
         '
         'dgviewer
@@ -60,7 +60,7 @@ Partial Class frmCustomer
         Me.dgviewer.ReadOnly = True
         Me.dgviewer.RowHeaderWidth = 15
         Me.dgviewer.Size = New System.Drawing.Size(360, 240)
-        Me.dgviewer.TabIndex = 1
+        Me.dgviewer.TabIndex = 8
         '
         'Label1
         '
@@ -68,7 +68,7 @@ Partial Class frmCustomer
         Me.Label1.Location = New System.Drawing.Point(12, 281)
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(66, 13)
-        Me.Label1.TabIndex = 2
+        Me.Label1.TabIndex = 0
         Me.Label1.Text = "Customer ID"
         '
         'txtCustomerID
@@ -78,7 +78,7 @@ Partial Class frmCustomer
         Me.txtCustomerID.Location = New System.Drawing.Point(110, 278)
         Me.txtCustomerID.Name = "txtCustomerID"
         Me.txtCustomerID.Size = New System.Drawing.Size(262, 21)
-        Me.txtCustomerID.TabIndex = 3
+        Me.txtCustomerID.TabIndex = 1
         '
         'Label2
         '
@@ -86,7 +86,7 @@ Partial Class frmCustomer
         Me.Label2.Location = New System.Drawing.Point(12, 308)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(82, 13)
-        Me.Label2.TabIndex = 4
+        Me.Label2.TabIndex = 2
         Me.Label2.Text = "Customer name"
         '
         'txtCustomerName
@@ -96,7 +96,7 @@ Partial Class frmCustomer
         Me.txtCustomerName.Location = New System.Drawing.Point(110, 305)
         Me.txtCustomerName.Name = "txtCustomerName"
         Me.txtCustomerName.Size = New System.Drawing.Size(262, 21)
-        Me.txtCustomerName.TabIndex = 5
+        Me.txtCustomerName.TabIndex = 3
         '
         'cmdAdd
         '
@@ -104,7 +104,7 @@ Partial Class frmCustomer
         Me.cmdAdd.Location = New System.Drawing.Point(152, 338)
         Me.cmdAdd.Name = "cmdAdd"
         Me.cmdAdd.Size = New System.Drawing.Size(70, 23)
-        Me.cmdAdd.TabIndex = 6
+        Me.cmdAdd.TabIndex = 4
         Me.cmdAdd.Text = "&Add"
         Me.cmdAdd.UseVisualStyleBackColor = True
         '
@@ -114,7 +114,7 @@ Partial Class frmCustomer
         Me.cmdUpdate.Location = New System.Drawing.Point(227, 338)
         Me.cmdUpdate.Name = "cmdUpdate"
         Me.cmdUpdate.Size = New System.Drawing.Size(70, 23)
-        Me.cmdUpdate.TabIndex = 7
+        Me.cmdUpdate.TabIndex = 5
         Me.cmdUpdate.Text = "&Update"
         Me.cmdUpdate.UseVisualStyleBackColor = True
         '
@@ -125,7 +125,7 @@ Partial Class frmCustomer
         Me.cmdClose.Location = New System.Drawing.Point(302, 338)
         Me.cmdClose.Name = "cmdClose"
         Me.cmdClose.Size = New System.Drawing.Size(70, 23)
-        Me.cmdClose.TabIndex = 8
+        Me.cmdClose.TabIndex = 6
         Me.cmdClose.Text = "&Close"
         Me.cmdClose.UseVisualStyleBackColor = True
         '

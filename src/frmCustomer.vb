@@ -14,8 +14,10 @@ Public Class frmCustomer
             v11DataSet.Reset()
             v11DataAdapter.SelectCommand.Parameters.Clear()
             v11DataAdapter.SelectCommand.CommandText = "SELECT fName as [Customer Name], fID as [ID], famount as [Amount] FROM tbCustomer order by fName"
-            v11DataAdapter.Fill(v11DataSet, "tbCustomer")
-            dgviewer.SetDataBinding(v11DataSet, "tbCustomer")
+            v11DataAdapter.Fill(v11DataSet)
+            ' With no new row allowed, Mono's grid does not try to edit a row of an empty list.
+            v11DataSet.Tables(0).DefaultView.AllowNew = False
+            dgviewer.DataSource = v11DataSet.Tables(0)
         Catch myex As Exception
             MsgBox(myex.Message, MsgBoxStyle.Exclamation, "Error")
         End Try
@@ -45,6 +47,8 @@ Public Class frmCustomer
             v11DataAdapter.SelectCommand.Parameters.Clear()
             If v11DataSet.Tables(0).Rows.Count > 0 Then
                 MsgBox("This customer ID already exists.", MsgBoxStyle.Exclamation, "Customer")
+                ' The Reset above emptied the listed table, so the list is read again.
+                GetCustomers()
                 Exit Sub
             End If
             v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbCustomer(fID, fName) VALUES(?, ?)"
@@ -94,6 +98,16 @@ Public Class frmCustomer
             v11Connection.Close()
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Error")
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Under Mono each message box stays owned by this dialog and is never disposed; when it is
+    ''' finalized after this dialog's fonts, it lays this dialog out again and the program crashes.
+    ''' </summary>
+    Private Sub frmCustomer_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        For Each f As Form In Me.OwnedForms
+            f.Dispose()
+        Next
     End Sub
 
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click

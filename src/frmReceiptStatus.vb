@@ -125,6 +125,16 @@ Public Class frmReceiptStatus
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Under Mono each message box stays owned by this dialog and is never disposed; when it is
+    ''' finalized after this dialog's fonts, it lays this dialog out again and the program crashes.
+    ''' </summary>
+    Private Sub frmReceiptStatus_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        For Each f As Form In Me.OwnedForms
+            f.Dispose()
+        Next
+    End Sub
+
     Private Sub cmdClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClose.Click
         Me.Close()
     End Sub
