@@ -23,10 +23,7 @@ CREATE TABLE tbEXPENSE (fexpenseid TEXT COLLATE NOCASE, fexpense REAL, fexpenset
 CREATE TABLE tbReceipt (freceiptno TEXT COLLATE NOCASE PRIMARY KEY, famt REAL, fdiscount REAL, ftax REAL, fnettotal REAL, fcustomer TEXT COLLATE NOCASE, fstatus TEXT COLLATE NOCASE, fdate DATETIME, ftime TEXT, fuserid TEXT COLLATE NOCASE, fnote TEXT COLLATE NOCASE);
 CREATE TABLE tbReceiptDetails (freceiptno TEXT COLLATE NOCASE, ftypeid INTEGER, ftypename TEXT COLLATE NOCASE, famt REAL, fdiscount REAL, ftax REAL, fnettotal REAL, fstatus TEXT COLLATE NOCASE, fdate DATETIME, ftime TEXT, fuserid TEXT COLLATE NOCASE, fID TEXT COLLATE NOCASE);
 CREATE TABLE tbReceiptStatus (fstatus TEXT COLLATE NOCASE PRIMARY KEY, fnote TEXT COLLATE NOCASE, fuserid TEXT COLLATE NOCASE, fdate DATETIME, ftime TEXT);
-INSERT INTO tbReceiptStatus (fstatus, fnote, fuserid) VALUES ('Receipt', 'A paid sale', 'admin');
-INSERT INTO tbReceiptStatus (fstatus, fnote, fuserid) VALUES ('Invoice', 'A sale not yet paid', 'admin');
-INSERT INTO tbReceiptStatus (fstatus, fnote, fuserid) VALUES ('Deleted', 'A deleted transaction', 'admin');
-INSERT INTO tbReceiptStatus (fstatus, fnote, fuserid) VALUES ('Updated', 'An updated transaction', 'admin');
+INSERT INTO tbReceiptStatus (fstatus, fnote, fuserid) VALUES ('Receipt', 'A paid sale', 'admin'), ('Invoice', 'A sale not yet paid', 'admin'), ('Deleted', 'A deleted transaction', 'admin'), ('Updated', 'An updated transaction', 'admin');
 CREATE TABLE tbCapital (f_ID INTEGER PRIMARY KEY, f_DESC TEXT COLLATE NOCASE, f_DATE DATETIME, f_AMOUNT REAL, f_USERID TEXT COLLATE NOCASE, f_NAME TEXT COLLATE NOCASE);
 CREATE TABLE tbLoan (f_ID INTEGER PRIMARY KEY, f_DESC TEXT COLLATE NOCASE, f_DATE DATETIME, f_AMOUNT REAL, f_USERID TEXT COLLATE NOCASE, f_NAME TEXT COLLATE NOCASE);
 CREATE TABLE tbCash (f_ID INTEGER PRIMARY KEY, f_DESC TEXT COLLATE NOCASE, f_DATE DATETIME, f_AMOUNT REAL, f_USERID TEXT COLLATE NOCASE, f_NAME TEXT COLLATE NOCASE);
