@@ -5,7 +5,7 @@ Imports System.Data.OleDb
 Partial Public Class frmReport
     Inherits System.Windows.Forms.Form
 
-    Private Sub cmbSelectReport_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbSelectReport_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbSelectReport.SelectedIndexChanged
         Me.txtReportTextSelected.Text = "General Report: " & cmbSelectReport.Text
         ' Keeps the radio button in step with the combo that was last changed.
         Me.radioSelectReport.Checked = True
@@ -14,21 +14,21 @@ Partial Public Class frmReport
             cmdPrint_Click(sender, e)
         End If
     End Sub
-    Private Sub cmbMiscellaneousType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbMiscellaneousType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbMiscellaneousType.SelectedIndexChanged
         Me.txtReportTextSelected.Text = "Miscellaneous: " & cmbMiscellaneousType.Text
         Me.radioMiscellaneous.Checked = True
         If frmLoad = False Then
             cmdPrint_Click(sender, e)
         End If
     End Sub
-    Private Sub cmbExpenseType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbExpenseType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbExpenseType.SelectedIndexChanged
         Me.txtReportTextSelected.Text = "Expense: " & cmbExpenseType.Text
         Me.radioExpense.Checked = True
         If frmLoad = False Then
             cmdPrint_Click(sender, e)
         End If
     End Sub
-    Private Sub cmbMyShopType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbMyShopType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbProducts.SelectedIndexChanged
         Me.txtReportTextSelected.Text = "Product: " & cmbProducts.Text
         Me.radioMyShop.Checked = True
         If frmLoad = False Then
@@ -37,7 +37,7 @@ Partial Public Class frmReport
     End Sub
 
 
-    Private Sub cmbStockType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbStockType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbStockType.SelectedIndexChanged
         Me.txtReportTextSelected.Text = "Stock Type: " & cmbStockType.Text
         Me.radioStockType.Checked = True
         If frmLoad = False Then
@@ -45,7 +45,7 @@ Partial Public Class frmReport
         End If
     End Sub
 
-    Private Sub cmbFinancials_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbFinancials_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbFinancials.SelectedIndexChanged
         Me.txtReportTextSelected.Text = "Financials: " & cmbFinancials.Text
         Me.rdFinancials.Checked = True
         If frmLoad = False Then
@@ -53,7 +53,7 @@ Partial Public Class frmReport
         End If
     End Sub
 
-    Private Sub cmdGo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdGo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdGo.Click
         ' The button text is the layout flag. "." means the narrow view is showing, so a click
         ' widens it and clears the text. Any other text switches back to narrow and sets ".".
         If cmdGo.Text = "." Then

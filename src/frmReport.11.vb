@@ -78,11 +78,11 @@ Partial Public Class frmReport
         Return floan
     End Function
 
-    Private Sub CryRptView_Load(sender As Object, e As System.EventArgs)
+    Private Sub CryRptView_Load(sender As Object, e As System.EventArgs) Handles CryRptView.Load
 
     End Sub
 
-    Private Sub cmdLovM_Click(sender As Object, e As System.EventArgs)
+    Private Sub cmdLovM_Click(sender As Object, e As System.EventArgs) Handles cmdLovM.Click
         ' myTable is assigned before the list dialog opens. The combo box takes pdtName only after
         ' ShowDialog returns.
         myTable = "tbMiscellaneousType"
@@ -91,28 +91,28 @@ Partial Public Class frmReport
         cmbMiscellaneousType.Text = pdtName
     End Sub
 
-    Private Sub cmdLovE_Click(sender As Object, e As System.EventArgs)
+    Private Sub cmdLovE_Click(sender As Object, e As System.EventArgs) Handles cmdLovE.Click
         myTable = "tbExpenseType"
         Dim f As New s_lov
         f.ShowDialog()
         cmbExpenseType.Text = pdtName
     End Sub
 
-    Private Sub cmdLovP_Click(sender As Object, e As System.EventArgs)
+    Private Sub cmdLovP_Click(sender As Object, e As System.EventArgs) Handles cmdLovP.Click
         myTable = "tbMyShopType"
         Dim f As New s_lov
         f.ShowDialog()
         cmbProducts.Text = pdtName
     End Sub
 
-    Private Sub cmdLovS_Click(sender As Object, e As System.EventArgs)
+    Private Sub cmdLovS_Click(sender As Object, e As System.EventArgs) Handles cmdLovS.Click
         myTable = "tbStockType"
         Dim f As New s_lov
         f.ShowDialog()
         cmbStockType.Text = pdtName
     End Sub
 
-    Private Sub cmdRefreshParameters_Click(sender As Object, e As System.EventArgs)
+    Private Sub cmdRefreshParameters_Click(sender As Object, e As System.EventArgs) Handles cmdRefreshParameters.Click
         ' This is set before the lookup loads below run.
         v11Connection.ConnectionString = appServer
         Me.Text = "[" & Pridatro_POS_Client & "]"
@@ -126,20 +126,20 @@ Partial Public Class frmReport
 
         ' The default range runs from midnight to 11:59:59 PM today, and both date bounds in the
         ' queries are inclusive.
-        dateFrom.Text = Now.Day & "-" & GetMonth(Now.Month) & "-" & Now.Year & " 12:00:00 AM"
-        dateTo.Text = Now.Day & "-" & GetMonth(Now.Month) & "-" & Now.Year & " 11:59:59 PM"
+        dateFrom.Value = CDate(Now.Day & "-" & GetMonth(Now.Month) & "-" & Now.Year & " 12:00:00 AM")
+        dateTo.Value = CDate(Now.Day & "-" & GetMonth(Now.Month) & "-" & Now.Year & " 11:59:59 PM")
         frmLoad = False
         SyncCyberSales()
     End Sub
 
-    Private Sub cmdLovCT_Click(sender As Object, e As System.EventArgs)
+    Private Sub cmdLovCT_Click(sender As Object, e As System.EventArgs) Handles cmdLovCT.Click
         myTable = "tbCustomer"
         Dim f As New s_lov
         f.ShowDialog()
         cmbCustomerID.Text = pdtName
     End Sub
 
-    Private Sub pixRpt_Click(sender As Object, e As System.EventArgs)
+    Private Sub pixRpt_Click(sender As Object, e As System.EventArgs) Handles pixRpt.Click
 
     End Sub
 End Class

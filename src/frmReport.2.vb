@@ -59,7 +59,7 @@ Partial Public Class frmReport
     ''' Unchecking reloads the user list and blanks the text. The empty user text then makes the
     ''' fetch queries match every user. Checking only enables the list.
     ''' </summary>
-    Private Sub chkLimiteByUser_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkLimiteByUser_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkLimiteByUser.CheckStateChanged
         If chkLimiteByUser.Checked = True Then
             cmbUserID.Enabled = True
         Else

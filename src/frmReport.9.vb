@@ -6,7 +6,7 @@ Imports CrystalDecisions.CrystalReports.Engine
 Partial Public Class frmReport
     Inherits System.Windows.Forms.Form
 
-    Private Sub cmdPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdPrint.Click
         ' The logging blocks below switch this connection to appServer and never switch it back
         ' within the click, so it is reset from the settings here on every click. Without this, a
         ' second run would read and fill the report tables through the appServer connection.

@@ -25,6 +25,21 @@ Namespace My
                 Me("_dbcon") = value
             End Set
         End Property
+
+        ''' <summary>
+        ''' The connection string of the cyber cafe program's data, whose sessions SyncCyberSales
+        ''' copies into tbCYBER; here a stand-in made from stubs/CyberCafe.sql.
+        ''' </summary>
+        <Global.System.Configuration.UserScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=CyberCafe.db")> _
+        Public Property _ccpcon() As String
+            Get
+                Return CType(Me("_ccpcon"), String)
+            End Get
+            Set(ByVal value As String)
+                Me("_ccpcon") = value
+            End Set
+        End Property
     End Class
 
     <Global.Microsoft.VisualBasic.HideModuleNameAttribute()> _

@@ -1,0 +1,178 @@
+Partial Public Class frmReport
+    Inherits System.Windows.Forms.Form
+
+    ' The type ids that the by-type reports filter on (frmReport.9.vb).
+    Private misctypeid, expensetypeid, myshoptypeid As Integer
+
+    Private Sub frmReport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        cmdRefreshParameters_Click(sender, e)
+    End Sub
+
+    Private Sub cmdClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdClose.Click
+        Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' The user ids, with no separator: the text is the user filter and empty means all users.
+    ''' </summary>
+    Private Sub GET_USER()
+        v11DataSet.Reset()
+        v11DataAdapter.SelectCommand.CommandText = "SELECT fuserid FROM tbUSER"
+        v11DataAdapter.Fill(v11DataSet)
+
+        cmbUserID.Items.Clear()
+        For Each row As DataRow In v11DataSet.Tables(0).Rows
+            cmbUserID.Items.Add(Convert.ToString(row.Item(0)))
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' The receipt statuses, after an empty entry that means every status.
+    ''' </summary>
+    Private Sub GetReceiptStatus()
+        v11DataSet.Reset()
+        v11DataAdapter.SelectCommand.CommandText = "SELECT DISTINCT fstatus FROM tbReceipt"
+        v11DataAdapter.Fill(v11DataSet)
+
+        cmbTransactionStatus.Items.Clear()
+        cmbTransactionStatus.Items.Add("")
+        For Each row As DataRow In v11DataSet.Tables(0).Rows
+            cmbTransactionStatus.Items.Add(Convert.ToString(row.Item(0)))
+        Next
+    End Sub
+
+    Private Sub GET_MISCELLANEOUS_TYPE()
+        v11DataSet.Reset()
+        v11DataAdapter.SelectCommand.CommandText = "SELECT fmisc FROM tbMISCELLANEOUSTYPE"
+        v11DataAdapter.Fill(v11DataSet)
+
+        ' "All" first, as in the expense list; the first type is at index 2.
+        cmbMiscellaneousType.Items.Clear()
+        cmbMiscellaneousType.Items.Add("All")
+        cmbMiscellaneousType.Items.Add("--------------------------------------------")
+        For Each row As DataRow In v11DataSet.Tables(0).Rows
+            cmbMiscellaneousType.Items.Add(Convert.ToString(row.Item(0)))
+        Next
+        cmbMiscellaneousType.Items.Add("--------------------------------------------")
+        cmbMiscellaneousType.Items.Add("< Select Miscellaneous Type >")
+    End Sub
+
+    Private Sub GET_MYSHOP_TYPE()
+        v11DataSet.Reset()
+        v11DataAdapter.SelectCommand.CommandText = "SELECT ftypename FROM tbMyShopType"
+        v11DataAdapter.Fill(v11DataSet)
+
+        cmbProducts.Items.Clear()
+        cmbProducts.Items.Add("All")
+        cmbProducts.Items.Add("--------------------------------------------")
+        For Each row As DataRow In v11DataSet.Tables(0).Rows
+            cmbProducts.Items.Add(Convert.ToString(row.Item(0)))
+        Next
+        cmbProducts.Items.Add("--------------------------------------------")
+        cmbProducts.Items.Add("< Select Product >")
+    End Sub
+
+    Private Sub FETCH_STOCK()
+        COPY_REPORT_ROWS("SELECT fstockid,ftotalstock,fstocksold,fstockremaining,fstockamt,freorderlevel,fdate,fuserid,fst FROM tbStock WHERE fuserid LIKE ? and fdate >= ? and fdate <= ? ORDER BY fst ASC, fdate", _
+                         "INSERT INTO rptStock(fstockid,ftotalstock,fstocksold,fstockremaining,fstockamt,freorderlevel,fdate,fuserid,fst)VALUES(?, ?, ?, ?, ?, ?, ?, ?, ?)")
+    End Sub
+
+    Private Sub FETCH_STOCKTYPE()
+        COPY_REPORT_ROWS("SELECT fst,fstnote,fnoofst,fstdate,fstuid FROM tbStockType WHERE fstuid LIKE ? and fstdate >= ? and fstdate <= ? ORDER BY fst ASC", _
+                         "INSERT INTO rptStock_Type(fst,fstnote,fnoofst,fstdate,fstuid)VALUES(?, ?, ?, ?, ?)")
+    End Sub
+
+    ''' <summary>
+    ''' Copies the user's rows in the date range, column for column, into a report table, then
+    ''' stores the row count and range in tbOFFICE, as the FETCH_ routines do.
+    ''' </summary>
+    Private Sub COPY_REPORT_ROWS(ByVal selectSql As String, ByVal insertSql As String)
+        v11DataSet.Reset()
+        With v11DataAdapter.SelectCommand
+            .CommandText = selectSql
+            .Parameters.Clear()
+            .Parameters.AddWithValue("?", "%" & cmbUserID.Text)
+            .Parameters.AddWithValue("?", dateFrom.Value)
+            .Parameters.AddWithValue("?", dateTo.Value)
+            v11DataAdapter.Fill(v11DataSet)
+            .Parameters.Clear()
+        End With
+        Dim fdt As DataTable = v11DataSet.Tables(0)
+
+        For Each row As DataRow In fdt.Rows
+            With v11DataAdapter.InsertCommand
+                .CommandText = insertSql
+                .Parameters.Clear()
+                For Each value As Object In row.ItemArray
+                    .Parameters.AddWithValue("?", value)
+                Next
+                v11Connection.Open()
+                .ExecuteNonQuery()
+                v11Connection.Close()
+                .Parameters.Clear()
+            End With
+        Next
+
+        With v11DataAdapter.UpdateCommand
+            .CommandText = "UPDATE tbOFFICE SET f_norecords=?, frpt_fromdate=?, frpt_todate=? WHERE f_id= 100"
+            .Parameters.Clear()
+            .Parameters.AddWithValue("?", fdt.Rows.Count)
+            .Parameters.AddWithValue("?", dateFrom.Value)
+            .Parameters.AddWithValue("?", dateTo.Value)
+            v11Connection.Open()
+            .ExecuteNonQuery()
+            v11Connection.Close()
+            .Parameters.Clear()
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' The month's short name ("Dec") for the date text that sets the pickers' range.
+    ''' </summary>
+    Private Function GetMonth(ByVal month As Integer) As String
+        Return MonthName(month, True)
+    End Function
+
+    ''' <summary>
+    ''' When the cyber option is On, copies into tbCYBER each session that the cyber cafe program
+    ''' recorded (read through the ccp objects from the _ccpcon setting) and tbCYBER does not hold
+    ''' yet. A failure is shown and the screen goes on.
+    ''' </summary>
+    Private Sub SyncCyberSales()
+        If cyberOption <> "On" Then Exit Sub
+        Try
+            ccpConnection.ConnectionString = My.Settings._ccpcon
+            ccpDataSet.Reset()
+            ccpDataAdapter.SelectCommand.CommandText = "SELECT SessionID, Minutes, StartTime, Operator, Discount, Tax, Amount, Station FROM Sessions ORDER BY StartTime"
+            ccpDataAdapter.Fill(ccpDataSet)
+
+            For Each session As DataRow In ccpDataSet.Tables(0).Rows
+                v11DataSet.Reset()
+                With v11DataAdapter.SelectCommand
+                    .CommandText = "SELECT fid FROM tbCYBER WHERE fid = ?"
+                    .Parameters.Clear()
+                    .Parameters.AddWithValue("?", session.Item(0))
+                    v11DataAdapter.Fill(v11DataSet)
+                    .Parameters.Clear()
+                End With
+                If v11DataSet.Tables(0).Rows.Count = 0 Then
+                    With v11DataAdapter.InsertCommand
+                        .CommandText = "INSERT INTO tbCYBER(fid,ftimecode,fdate,fuserid,fdiscount,ftax,fnettotal,fnote)VALUES(?, ?, ?, ?, ?, ?, ?, ?)"
+                        .Parameters.Clear()
+                        For Each value As Object In session.ItemArray
+                            .Parameters.AddWithValue("?", value)
+                        Next
+                        v11Connection.Open()
+                        .ExecuteNonQuery()
+                        v11Connection.Close()
+                        .Parameters.Clear()
+                    End With
+                End If
+            Next
+        Catch ex As Exception
+            If v11Connection.State = ConnectionState.Open Then v11Connection.Close()
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error - Cyber")
+        End Try
+    End Sub
+
+End Class
