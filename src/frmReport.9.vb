@@ -539,16 +539,16 @@ Partial Public Class frmReport
                 ' "All" drops the ftypeid filter; myshoptypeid is only used in the two queries
                 ' after this one.
                 If cmbProducts.Text = "All" Then
-                    ' An empty status box excludes rows whose status is 'Deleted' or 'Inovice',
-                    ' spelled as the query has it. A typed status is trimmed and matched as a
+                    ' An empty status box excludes rows whose status is 'Deleted' or 'Invoice'.
+                    ' A typed status is trimmed and matched as a
                     ' suffix behind a leading %, and no status is excluded then.
                     If cmbTransactionStatus.Text = "" Then
-                        v11DataAdapter.SelectCommand.CommandText = "SELECT ftypeid,ftypename,famt,fdiscount,ftax,fnettotal,fstatus,fdate,ftime,fuserid FROM tbReceiptDetails WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fstatus NOT IN ('Deleted','Inovice')" & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# ORDER BY fdate,ftime ASC"
+                        v11DataAdapter.SelectCommand.CommandText = "SELECT ftypeid,ftypename,famt,fdiscount,ftax,fnettotal,fstatus,fdate,ftime,fuserid FROM tbReceiptDetails WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fstatus NOT IN ('Deleted','Invoice')" & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# ORDER BY fdate,ftime ASC"
                     Else
                         v11DataAdapter.SelectCommand.CommandText = "SELECT ftypeid,ftypename,famt,fdiscount,ftax,fnettotal,fstatus,fdate,ftime,fuserid FROM tbReceiptDetails WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fstatus LIKE '%" & Replace(Trim(cmbTransactionStatus.Text), "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# ORDER BY fdate,ftime ASC"
                     End If
                 ElseIf cmbTransactionStatus.Text = "" Then
-                    v11DataAdapter.SelectCommand.CommandText = "SELECT ftypeid,ftypename,famt,fdiscount,ftax,fnettotal,fstatus,fdate,ftime,fuserid FROM tbReceiptDetails WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fstatus NOT IN ('Deleted','Inovice')" & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# and ftypeid = " & myshoptypeid & " ORDER BY fdate,ftime ASC"
+                    v11DataAdapter.SelectCommand.CommandText = "SELECT ftypeid,ftypename,famt,fdiscount,ftax,fnettotal,fstatus,fdate,ftime,fuserid FROM tbReceiptDetails WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fstatus NOT IN ('Deleted','Invoice')" & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# and ftypeid = " & myshoptypeid & " ORDER BY fdate,ftime ASC"
                 Else
                     v11DataAdapter.SelectCommand.CommandText = "SELECT ftypeid,ftypename,famt,fdiscount,ftax,fnettotal,fstatus,fdate,ftime,fuserid FROM tbReceiptDetails WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fstatus LIKE '%" & Replace(Trim(cmbTransactionStatus.Text), "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# and ftypeid = " & myshoptypeid & " ORDER BY fdate,ftime ASC"
                 End If
