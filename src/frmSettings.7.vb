@@ -342,7 +342,11 @@ Partial Class frmSettings
                                "Do you want to continue?", MsgBoxStyle.YesNo, "Final warning!") = MsgBoxResult.Yes Then
 
                         APPLY_PRICE_CHANGE()
+                    Else
+                        Exit Sub
                     End If
+                Else
+                    Exit Sub
                 End If
             End If
 
