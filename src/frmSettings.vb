@@ -97,6 +97,7 @@ Partial Public Class frmSettings
     Friend WithEvents Label30 As System.Windows.Forms.Label
     Friend WithEvents cmdBack As System.Windows.Forms.Button
     Friend WithEvents cmdNext As System.Windows.Forms.Button
+    Friend WithEvents cmdRefresh As System.Windows.Forms.Button
     Friend WithEvents txtCurrencyMajor As System.Windows.Forms.TextBox
     Friend WithEvents Label31 As System.Windows.Forms.Label
     Friend WithEvents txtCurrencyID As System.Windows.Forms.TextBox

@@ -34,6 +34,8 @@ Module modMain
         If Not StartSession(args(1)) Then Exit Sub
         Dim screen As Form
         Select Case LCase(args(0))
+            Case "settings"
+                screen = New frmSettings
             Case Else
                 MsgBox("The screen '" & args(0) & "' is not available.", MsgBoxStyle.Exclamation, "Welmevo")
                 Exit Sub
