@@ -26,7 +26,7 @@ Partial Public Class frmSettings
     ''' changes through Update. A value not handled by any branch does nothing beyond
     ''' NextAvailableID.
     ''' </summary>
-    Private Sub cmdAddNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdAddNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddNew.Click
 
         Try
             ' This runs for every page, including those that refuse to add and those where the

@@ -1,7 +1,7 @@
 Partial Public Class frmSettings
   Inherits System.Windows.Forms.Form
 
-  Private Sub cmdUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub cmdUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUpdate.Click
     Try
       If accountTypeSettings = 1 Then
         'update cyber option

@@ -72,7 +72,7 @@ Partial Public Class frmSettings
                 End If
             End If
             tmbValue = CStr(cmbst.SelectedItem)
-            cmbstockid.Text = tmbValue
+            cmbst.Text = tmbValue
             cmdQuery_Click(eventSender, eventArgs)
         ElseIf accountTypeSettings = 4 Then 'scan
             txtScanningID.Text = Val(txtScanningID.Text) - 1
@@ -554,7 +554,7 @@ Partial Public Class frmSettings
         End If
     End Sub
 
-    Private Sub cmbStockID_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub cmbStockID_KeyDown(sender As Object, e As KeyEventArgs) Handles cmbstockid.KeyDown
         Dim keyCode As Integer = e.KeyCode
 
         If keyCode = System.Windows.Forms.Keys.Enter Then

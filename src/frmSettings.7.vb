@@ -1,7 +1,7 @@
 Partial Class frmSettings
     Inherits System.Windows.Forms.Form
 
-    Private Sub txtAddRemoveNumberOfStock_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtAddRemoveNumberOfStock_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAddRemoveNumberOfStock.TextChanged
         ' Val reads the leading number and gives 0 for empty or non-numeric text. The limit
         ' applies only while the operator is "Remove number of Stock".
         If Val(txtremainingstock.Text) < Val(txtAddRemoveNumberOfStock.Text) AndAlso cmbOperator.Text = "Remove number of Stock" Then
@@ -16,7 +16,7 @@ Partial Class frmSettings
 
         End If
     End Sub
-    Private Sub txtAddRemoveStockAmount_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtAddRemoveStockAmount_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtAddRemoveStockAmount.TextChanged
         ' The amount check uses the same "Remove number of Stock" operator text as the count
         ' check.
         If Val(txtstockamount.Text) < Val(txtAddRemoveStockAmount.Text) AndAlso cmbOperator.Text = "Remove number of Stock" Then
@@ -30,15 +30,15 @@ Partial Class frmSettings
         End If
     End Sub
 
-    Private Sub chkE_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkE_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkE.CheckedChanged
         txtExpenseNoItem.Focus()
     End Sub
 
-    Private Sub chkM_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkM_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkM.CheckedChanged
         txtMiscNoItem.Focus()
     End Sub
 
-    Private Sub cmbdType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbdType_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbdType.SelectedIndexChanged
         If cmbdType.Text = "Percent" Then
             txtdPercent.Enabled = True
             txtdCash.Enabled = False
@@ -65,12 +65,12 @@ Partial Class frmSettings
         End If
     End Sub
 
-    Private Sub cmbDiscountName_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbDiscountName_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbDiscountName.SelectedIndexChanged
 
         cmdQuery_Click(sender, e)
 
     End Sub
-    Private Sub cmbTaxName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub cmbTaxName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmbTaxName.KeyDown
         ' Enter moves through the tax fields: name, percent, date, note, then Add New.
         If e.KeyCode = Keys.Enter Then
             txttaxpercent.SelectAll()
@@ -78,12 +78,12 @@ Partial Class frmSettings
         End If
     End Sub
 
-    Private Sub cmbTaxName_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbTaxName_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbTaxName.SelectedIndexChanged
 
         cmdQuery_Click(sender, e)
     End Sub
 
-    Private Sub txttaxpercent_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txttaxpercent_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txttaxpercent.KeyDown
         If e.KeyCode = Keys.Enter Then
 
             datetaxcreated.Focus()
@@ -91,7 +91,7 @@ Partial Class frmSettings
         End If
     End Sub
 
-    Private Sub datetaxcreated_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub datetaxcreated_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles datetaxcreated.KeyDown
         If e.KeyCode = Keys.Enter Then
             txttaxnote.SelectAll()
             txttaxnote.Focus()
@@ -99,7 +99,7 @@ Partial Class frmSettings
 
     End Sub
 
-    Private Sub txttaxnote_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txttaxnote_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txttaxnote.KeyDown
         If e.KeyCode = Keys.Enter Then
 
 
@@ -108,7 +108,7 @@ Partial Class frmSettings
         End If
     End Sub
 
-    Private Sub txtdnote_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtdnote_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtdnote.KeyDown
         If e.KeyCode = Keys.Enter Then
 
             cmdAddNew.Focus()
@@ -116,7 +116,7 @@ Partial Class frmSettings
         End If
     End Sub
 
-    Private Sub dateDiscount_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub dateDiscount_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dateDiscount.KeyDown
         If e.KeyCode = Keys.Enter Then
             txtdnote.SelectAll()
             txtdnote.Focus()
@@ -125,7 +125,7 @@ Partial Class frmSettings
 
     End Sub
 
-    Private Sub cmbDiscountName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub cmbDiscountName_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles cmbDiscountName.KeyDown
         ' Enter moves through the discount fields: name, type, percent or cash, date, note, then
         ' Add New.
         If e.KeyCode = Keys.Enter Then
@@ -136,7 +136,7 @@ Partial Class frmSettings
 
     End Sub
 
-    Private Sub txtdPercent_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtdPercent_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtdPercent.KeyDown
         If e.KeyCode = Keys.Enter Then
 
 
@@ -145,7 +145,7 @@ Partial Class frmSettings
         End If
     End Sub
 
-    Private Sub txtdCash_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtdCash_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtdCash.KeyDown
         If e.KeyCode = Keys.Enter Then
 
 
@@ -154,29 +154,29 @@ Partial Class frmSettings
         End If
     End Sub
 
-    Private Sub cmbst_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbst_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbst.SelectedIndexChanged
 
         cmdQuery_Click(sender, e)
 
     End Sub
 
-    Private Sub txtstnote_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtstnote_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtstnote.TextChanged
 
     End Sub
     ''' <summary>
     ''' The note follows the name. Any typing in the name overwrites a note that was edited by hand.
     ''' </summary>
-    Private Sub cmbst_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbst_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbst.TextChanged
 
         txtstnote.Text = cmbst.Text
     End Sub
 
-    Private Sub datest_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub datest_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles datest.TextChanged
 
 
     End Sub
 
-    Private Sub cmdTakeNewStock_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdTakeNewStock_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdTakeNewStock.Click
         txttotalstock.Text = ""
         txtstocksold.Text = ""
         txtremainingstock.Text = ""
@@ -192,7 +192,7 @@ Partial Class frmSettings
         cmbstockid.Focus()
     End Sub
 
-    Private Sub cmbAction_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbAction_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbBatchAction.SelectedIndexChanged
         If Go_Selected = False Then
             Exit Sub
         End If
@@ -207,21 +207,21 @@ Partial Class frmSettings
 
     End Sub
 
-    Private Sub cmbBatchtype_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbBatchtype_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbBatchtype.SelectedIndexChanged
         If Go_Selected = False Then
             Exit Sub
         End If
         GET_STOCK_FROM_SELECTED_TYPE()
     End Sub
 
-    Private Sub cmbBatchstockid_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbBatchstockid_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbBatchstockid.SelectedIndexChanged
 
         If Go_Selected = False Then
             Exit Sub
         End If
         GET_SPECIFIC_MYSHOP_PRODUCTS()
     End Sub
-    Private Sub chklpdt_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chklpdt_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chklpdt.SelectedIndexChanged
         Dim Tbl_Obj As DataTable
         Dim M_record As Integer
 
@@ -270,7 +270,7 @@ Partial Class frmSettings
             txtnewprice.Text = FormatNumber((Val(txtcurrentprice.Text) + Val(txtBatchPercent.Text)), 2, , , TriState.False)
         End If
     End Sub
-    Private Sub cmdApply_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmdApply_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdApply.Click
         ' Handlers that test Go_Selected return at once while it is False, so the batch number and
         ' action set by code below do not reload the batch or stock lists.
         Go_Selected = False
@@ -437,7 +437,7 @@ Partial Class frmSettings
         End Try
 
     End Sub
-    Private Sub cmbBatchNo_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbBatchNo_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbBatchNo.SelectedIndexChanged
 
         If Go_Selected = False Then
             Exit Sub
@@ -493,23 +493,23 @@ Partial Class frmSettings
 
     End Sub
 
-    Private Sub txtMiscellaneousType_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtMiscellaneousType_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMiscellaneousType.TextChanged
         txtMiscellaneousNote.Text = txtMiscellaneousType.Text
     End Sub
 
-    Private Sub txtExpenseType_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtExpenseType_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtExpenseType.TextChanged
         txtExpenseNote.Text = txtExpenseType.Text
     End Sub
 
-    Private Sub txtMStype_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub txtMStype_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtMStype.TextChanged
         txtMSdesc.Text = txtMStype.Text
     End Sub
 
-    Private Sub cmbDiscountName_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbDiscountName_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbDiscountName.TextChanged
         txtdnote.Text = cmbDiscountName.Text
     End Sub
 
-    Private Sub cmbTaxName_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub cmbTaxName_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbTaxName.TextChanged
         txttaxnote.Text = cmbTaxName.Text
     End Sub
 End Class

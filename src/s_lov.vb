@@ -68,6 +68,12 @@ Public Class s_lov
                 v11DataAdapter.SelectCommand.CommandText = "SELECT  fst as [Name], fstnote as [Note] FROM " & myTable & " WHERE fst like ? order by fst"
                 v11DataAdapter.Fill(v11DataSet, myTable)
                 dgviewer.SetDataBinding(v11DataSet, myTable)
+            ElseIf myTable = "tbStock" Then
+                ' The stock id is column 1, so cmdSelect_Click hands it back through its Else.
+                v11DataSet.Clear()
+                v11DataAdapter.SelectCommand.CommandText = "SELECT  fst as [Stock Type], fstockid as [Stock ID] FROM " & myTable & " WHERE fstockid like ? order by fstockid"
+                v11DataAdapter.Fill(v11DataSet, myTable)
+                dgviewer.SetDataBinding(v11DataSet, myTable)
             ElseIf myTable = "tbCustomer" Then
                 v11DataSet.Clear()
                 v11DataAdapter.SelectCommand.CommandText = "SELECT  fName as [Customer Name], fID as [ID] FROM " & myTable & " WHERE fName like ? order by fName"
@@ -113,6 +119,8 @@ Public Class s_lov
             lblAccountType.Text = "Stock Groups"
         ElseIf myTable = "tbCustomer" Then
             lblAccountType.Text = "Registered Customers"
+        ElseIf myTable = "tbStock" Then
+            lblAccountType.Text = "Stock"
         End If
     End Sub
 
