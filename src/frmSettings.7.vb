@@ -342,13 +342,6 @@ Partial Class frmSettings
                                "Do you want to continue?", MsgBoxStyle.YesNo, "Final warning!") = MsgBoxResult.Yes Then
 
                         APPLY_PRICE_CHANGE()
-                    Else
-                        Exit Sub
-                    End If
-                Else
-                    Exit Sub
-                End If
-            End If
 
             v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbStockPriceChangeBatch(fbatchno,fbatchstocktype,fbatchstockid,fbatchaction,fbatchpercent,fbatchdate,freverse,fbatchuid)VALUES('" & _
                 Replace(cmbBatchNo.Text, "'", "''") & "' , '" & _
@@ -371,6 +364,9 @@ Partial Class frmSettings
                 v11Connection.Open()
                 v11DataAdapter.InsertCommand.ExecuteNonQuery()
                 v11Connection.Close()
+            End If
+                    End If
+                End If
             End If
             Go_Selected = True
         Catch ex As Exception
