@@ -778,7 +778,7 @@ Partial Public Class frmSettings
                     pbDiscount.Value = 100 - Val(txtdPercent.Text)
                     lblDiscount.Text = "Discount :: " & Val(txtdPercent.Text) & " %"
                 Else
-                    pbDiscount.Value = 100 - Val(txtdCash.Text)
+                    pbDiscount.Value = Math.Max(0, 100 - Val(txtdCash.Text))
                     lblDiscount.Text = "Discount :: " & Val(txtdCash.Text) & " Fixed Cash Amount"
                 End If
                 If floggingstatus = "Yes" Then

@@ -61,7 +61,7 @@ Partial Public Class frmSettings
         v11Connection.Close()
         MsgBox("Lock status and Note of Tax has been updated successfully. It is not permitted to change the values or name of the Tax. Create new one instead.", MsgBoxStyle.Information, "Updated")
         If floggingstatus = "Yes" Then
-          Dim mainActivity = "Discount lock status set to: " & type_locked
+          Dim mainActivity = "Tax lock status set to: " & type_locked
           Dim value As Double = "0.0"
           v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)" & _
                           "VALUES('" & fappuserid & "' , '" & mainActivity & "' , '" & value & "' , '0' , '0' , '0' , '" & Now.ToShortTimeString & "' , '" & Now.Date & "')"
