@@ -115,7 +115,6 @@ Partial Class frmSettings
             "Stock Type", "Price Change", "Financials", "Transactions", "Server"}
         For i As Integer = 0 To pages.Length - 1
             pages(i).Text = titles(i)
-            pages(i).Name = pages(i).Text
             Me.tabCtlSettings.TabPages.Add(pages(i))
         Next
         For Each lov As Button In New Button() {cmdLOV, cmdLov_p, cmdLov_s, cmdLov_sg, cmdStockTypeLov, cmdStockidlov, cmdspcstockidLov, cmdspcstocktypeLov}
