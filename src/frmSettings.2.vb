@@ -704,6 +704,7 @@ Partial Public Class frmSettings
                 v11Connection.Open()
                 v11DataAdapter.InsertCommand.ExecuteNonQuery()
                 v11Connection.Close()
+                Save_Barcode()
                 MsgBox("New My Shop type has been created successfully.", MsgBoxStyle.Information, "My Shop type")
 
                 If floggingstatus = "Yes" Then

@@ -736,6 +736,7 @@ Partial Public Class frmSettings
         v11Connection.Open()
         v11DataAdapter.UpdateCommand.ExecuteNonQuery()
         v11Connection.Close()
+        Save_Barcode()
         MsgBox("My Shop type has been updated successfully.", MsgBoxStyle.Information, "Updated")
         If floggingstatus = "Yes" Then
           Dim mainActivity = "My Shop type updated to: " & Trim(txtMStype.Text).ToUpper

@@ -302,4 +302,19 @@ Partial Public Class frmSettings
         Next
     End Sub
 
+    ''' <summary>
+    ''' Stores the product's barcode, which the Add and Update statements leave out; an empty box
+    ''' stores none, so that products without a barcode do not match each other.
+    ''' </summary>
+    Private Sub Save_Barcode()
+        v11DataAdapter.UpdateCommand.CommandText = "UPDATE tbMyShopType SET fbarcodeno = ? WHERE ftypeid = ?"
+        v11DataAdapter.UpdateCommand.Parameters.Clear()
+        v11DataAdapter.UpdateCommand.Parameters.AddWithValue("?", IIf(Trim(txtBarcodeNo.Text) = "", DBNull.Value, Trim(txtBarcodeNo.Text)))
+        v11DataAdapter.UpdateCommand.Parameters.AddWithValue("?", Val(txtMSID.Text))
+        v11Connection.Open()
+        v11DataAdapter.UpdateCommand.ExecuteNonQuery()
+        v11Connection.Close()
+        v11DataAdapter.UpdateCommand.Parameters.Clear()
+    End Sub
+
 End Class

@@ -131,6 +131,10 @@ Public Class SettingsPagesTests
         f.cmdUpdate.PerformClick()
         Assert.Equal("This barcode is for a different product created already.", LastMessage())
         Assert.Equal(2.5, Row("SELECT fcostperitem FROM tbMyShopType WHERE ftypeid = 1")(0))
+
+        f.txtBarcodeNo.Text = "600999"
+        f.cmdUpdate.PerformClick()
+        Assert.Equal("600999", Row("SELECT fbarcodeno FROM tbMyShopType WHERE ftypeid = 1")(0))
     End Sub
 
     <Fact>
