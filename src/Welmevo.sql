@@ -9,7 +9,7 @@ INSERT INTO tbCURRENCY (fcurid, fcurmajor, fcurmajors, fcurminor, fcurminors, fu
 CREATE TABLE tbCYBEROPTION (fCyberOption TEXT COLLATE NOCASE, f_osver INTEGER, fdate DATETIME, fuserid TEXT COLLATE NOCASE, f_ccpver INTEGER);
 INSERT INTO tbCYBEROPTION VALUES ('Off', 32, NULL, 'admin', 5);
 CREATE TABLE tbLOG (flogid INTEGER PRIMARY KEY AUTOINCREMENT, fuserid TEXT COLLATE NOCASE, factivity TEXT COLLATE NOCASE, famtinvolved REAL, fdate DATETIME, fdiscount REAL, ftax REAL, fnettotal REAL, ftime TEXT);
-CREATE TABLE tbCustomer (fID TEXT COLLATE NOCASE PRIMARY KEY, fName TEXT COLLATE NOCASE);
+CREATE TABLE tbCustomer (fID TEXT COLLATE NOCASE PRIMARY KEY, fName TEXT COLLATE NOCASE, famount REAL DEFAULT 0);
 CREATE TABLE tbCYBER (fid TEXT COLLATE NOCASE, ftimecode DOUBLE, fdate DATETIME, fuserid TEXT COLLATE NOCASE, fdiscount DOUBLE, ftax DOUBLE, fnettotal DOUBLE, fnote TEXT COLLATE NOCASE);
 CREATE TABLE tbPRINTBW (fid TEXT COLLATE NOCASE, fprintbw DOUBLE, fnoofpages INTEGER, fprinttypeid INTEGER, fnote TEXT COLLATE NOCASE, fdate DATETIME, ftypename TEXT COLLATE NOCASE, fdiscount DOUBLE, ftax DOUBLE, fnettotal DOUBLE, fuserid TEXT COLLATE NOCASE, fref1 TEXT, fref2 TEXT, ftime DATETIME);
 CREATE TABLE tbPRINTC (fid TEXT COLLATE NOCASE, fprintc DOUBLE, fnoofpages INTEGER, fprinttypeid INTEGER, fnote TEXT COLLATE NOCASE, fdate DATETIME, ftypename TEXT COLLATE NOCASE, fdiscount DOUBLE, ftax DOUBLE, fnettotal DOUBLE, fuserid TEXT COLLATE NOCASE, fref1 TEXT, fref2 TEXT, ftime DATETIME);
@@ -22,6 +22,8 @@ CREATE TABLE tbMISCELLANEOUS (fmiscid TEXT COLLATE NOCASE, fmisc DOUBLE, fmiscit
 CREATE TABLE tbEXPENSE (fexpenseid TEXT COLLATE NOCASE, fexpense DOUBLE, fexpensetypeid INTEGER, fdate DATETIME, fuserid TEXT COLLATE NOCASE, fexpenseitemno INTEGER, fnote TEXT COLLATE NOCASE, ftypename TEXT COLLATE NOCASE, ftime DATETIME);
 CREATE TABLE tbReceipt (freceiptno TEXT COLLATE NOCASE PRIMARY KEY, famt REAL, fdiscount REAL, ftax REAL, fnettotal REAL, fcustomer TEXT COLLATE NOCASE, fstatus TEXT COLLATE NOCASE, fdate DATETIME, ftime TEXT, fuserid TEXT COLLATE NOCASE, fnote TEXT COLLATE NOCASE);
 CREATE TABLE tbReceiptDetails (freceiptno TEXT COLLATE NOCASE, ftypeid INTEGER, ftypename TEXT COLLATE NOCASE, famt REAL, fdiscount REAL, ftax REAL, fnettotal REAL, fstatus TEXT COLLATE NOCASE, fdate DATETIME, ftime TEXT, fuserid TEXT COLLATE NOCASE, fID TEXT COLLATE NOCASE);
+CREATE TABLE tbReceiptStatus (fstatus TEXT COLLATE NOCASE PRIMARY KEY, fnote TEXT COLLATE NOCASE, fuserid TEXT COLLATE NOCASE, fdate DATETIME, ftime TEXT);
+INSERT INTO tbReceiptStatus (fstatus, fnote, fuserid) VALUES ('Receipt', 'A paid sale', 'admin'), ('Invoice', 'A sale not yet paid', 'admin'), ('Deleted', 'A deleted transaction', 'admin'), ('Updated', 'An updated transaction', 'admin');
 CREATE TABLE tbCapital (f_ID INTEGER PRIMARY KEY, f_DESC TEXT COLLATE NOCASE, f_DATE DATETIME, f_AMOUNT REAL, f_USERID TEXT COLLATE NOCASE, f_NAME TEXT COLLATE NOCASE);
 CREATE TABLE tbLoan (f_ID INTEGER PRIMARY KEY, f_DESC TEXT COLLATE NOCASE, f_DATE DATETIME, f_AMOUNT REAL, f_USERID TEXT COLLATE NOCASE, f_NAME TEXT COLLATE NOCASE);
 CREATE TABLE tbCash (f_ID INTEGER PRIMARY KEY, f_DESC TEXT COLLATE NOCASE, f_DATE DATETIME, f_AMOUNT REAL, f_USERID TEXT COLLATE NOCASE, f_NAME TEXT COLLATE NOCASE);
@@ -45,7 +47,7 @@ CREATE TABLE tbTax (ftaxname TEXT COLLATE NOCASE PRIMARY KEY, ftaxrate REAL, fta
 CREATE TABLE tbStockType (fst TEXT COLLATE NOCASE PRIMARY KEY, fstnote TEXT COLLATE NOCASE, fnoofst INTEGER, fstdate DATETIME, fstuid TEXT COLLATE NOCASE);
 CREATE TABLE tbStock (fstockid TEXT COLLATE NOCASE PRIMARY KEY, ftotalstock INTEGER, fstocksold INTEGER, fstockremaining INTEGER, fstockamt REAL, freorderlevel INTEGER, fdate DATETIME, fuserid TEXT COLLATE NOCASE, fst TEXT COLLATE NOCASE);
 CREATE TABLE tbPurchases (fpID INTEGER PRIMARY KEY AUTOINCREMENT, fstockid TEXT COLLATE NOCASE, fpDate DATETIME, fpQty INTEGER, fpAmount REAL, fpCarriageInward REAL, fpTotalAmount REAL, fuserid TEXT COLLATE NOCASE);
-CREATE TABLE tbStockPriceChangeBatch (fbatchno TEXT COLLATE NOCASE PRIMARY KEY, fbatchstocktype TEXT COLLATE NOCASE, fbatchstockid TEXT COLLATE NOCASE, fbatchaction TEXT COLLATE NOCASE, fbatchpercent REAL, fbatchdate DATETIME, fbatchuserid TEXT COLLATE NOCASE, freverse TEXT COLLATE NOCASE);
+CREATE TABLE tbStockPriceChangeBatch (fbatchno TEXT COLLATE NOCASE PRIMARY KEY, fbatchstocktype TEXT COLLATE NOCASE, fbatchstockid TEXT COLLATE NOCASE, fbatchaction TEXT COLLATE NOCASE, fbatchpercent REAL, fbatchdate DATETIME, fbatchuid TEXT COLLATE NOCASE, freverse TEXT COLLATE NOCASE);
 CREATE TABLE rptCyberSale (fid TEXT, ftimecode DOUBLE, fdate DATETIME, fuserid TEXT, fdiscount DOUBLE, ftax DOUBLE, fnettotal DOUBLE, fnote TEXT, f_net DOUBLE);
 CREATE TABLE rptPrintBW (fid TEXT, fprintbw DOUBLE, fnoofpages INTEGER, fprinttypeid INTEGER, fnote TEXT, fdate DATETIME, ftime DATETIME, fuserid TEXT, fdiscount DOUBLE, ftax DOUBLE, fnettotal DOUBLE, ftypename TEXT, f_net DOUBLE);
 CREATE TABLE rptPrintC (fid TEXT, fprintc DOUBLE, fnoofpages INTEGER, fprinttypeid INTEGER, fnote TEXT, fdate DATETIME, ftime DATETIME, fuserid TEXT, fdiscount DOUBLE, ftax DOUBLE, fnettotal DOUBLE, ftypename TEXT, f_net DOUBLE);

@@ -26,7 +26,7 @@ Partial Public Class frmSettings
     ''' changes through Update. A value not handled by any branch does nothing beyond
     ''' NextAvailableID.
     ''' </summary>
-    Private Sub cmdAddNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdAddNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAddNew.Click
 
         Try
             ' This runs for every page, including those that refuse to add and those where the
@@ -704,6 +704,7 @@ Partial Public Class frmSettings
                 v11Connection.Open()
                 v11DataAdapter.InsertCommand.ExecuteNonQuery()
                 v11Connection.Close()
+                Save_Barcode()
                 MsgBox("New My Shop type has been created successfully.", MsgBoxStyle.Information, "My Shop type")
 
                 If floggingstatus = "Yes" Then
@@ -778,7 +779,7 @@ Partial Public Class frmSettings
                     pbDiscount.Value = 100 - Val(txtdPercent.Text)
                     lblDiscount.Text = "Discount :: " & Val(txtdPercent.Text) & " %"
                 Else
-                    pbDiscount.Value = 100 - Val(txtdCash.Text)
+                    pbDiscount.Value = Math.Max(0, 100 - Val(txtdCash.Text))
                     lblDiscount.Text = "Discount :: " & Val(txtdCash.Text) & " Fixed Cash Amount"
                 End If
                 If floggingstatus = "Yes" Then

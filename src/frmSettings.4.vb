@@ -1,7 +1,7 @@
 Partial Public Class frmSettings
   Inherits System.Windows.Forms.Form
 
-  Private Sub cmdUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub cmdUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdUpdate.Click
     Try
       If accountTypeSettings = 1 Then
         'update cyber option
@@ -61,7 +61,7 @@ Partial Public Class frmSettings
         v11Connection.Close()
         MsgBox("Lock status and Note of Tax has been updated successfully. It is not permitted to change the values or name of the Tax. Create new one instead.", MsgBoxStyle.Information, "Updated")
         If floggingstatus = "Yes" Then
-          Dim mainActivity = "Discount lock status set to: " & type_locked
+          Dim mainActivity = "Tax lock status set to: " & type_locked
           Dim value As Double = "0.0"
           v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)" & _
                           "VALUES('" & fappuserid & "' , '" & mainActivity & "' , '" & value & "' , '0' , '0' , '0' , '" & Now.ToShortTimeString & "' , '" & Now.Date & "')"
@@ -736,6 +736,7 @@ Partial Public Class frmSettings
         v11Connection.Open()
         v11DataAdapter.UpdateCommand.ExecuteNonQuery()
         v11Connection.Close()
+        Save_Barcode()
         MsgBox("My Shop type has been updated successfully.", MsgBoxStyle.Information, "Updated")
         If floggingstatus = "Yes" Then
           Dim mainActivity = "My Shop type updated to: " & Trim(txtMStype.Text).ToUpper

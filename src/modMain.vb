@@ -36,6 +36,8 @@ Module modMain
         Select Case LCase(args(0))
             Case "report"
                 screen = New frmReport
+            Case "settings"
+                screen = New frmSettings
             Case Else
                 MsgBox("The screen '" & args(0) & "' is not available.", MsgBoxStyle.Exclamation, "Welmevo")
                 Exit Sub
