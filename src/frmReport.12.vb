@@ -27,11 +27,11 @@ Partial Public Class frmReport
     End Sub
 
     ''' <summary>
-    ''' The receipt statuses, after an empty entry that means every status.
+    ''' The receipt statuses (tbReceiptStatus), after an empty entry that means every status.
     ''' </summary>
     Private Sub GetReceiptStatus()
         v11DataSet.Reset()
-        v11DataAdapter.SelectCommand.CommandText = "SELECT DISTINCT fstatus FROM tbReceipt"
+        v11DataAdapter.SelectCommand.CommandText = "SELECT fstatus FROM tbReceiptStatus ORDER BY fstatus"
         v11DataAdapter.Fill(v11DataSet)
 
         cmbTransactionStatus.Items.Clear()
