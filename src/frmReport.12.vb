@@ -16,60 +16,48 @@ Partial Public Class frmReport
     ''' The user ids, with no separator: the text is the user filter and empty means all users.
     ''' </summary>
     Private Sub GET_USER()
-        v11DataSet.Reset()
-        v11DataAdapter.SelectCommand.CommandText = "SELECT fuserid FROM tbUSER"
-        v11DataAdapter.Fill(v11DataSet)
-
         cmbUserID.Items.Clear()
-        For Each row As DataRow In v11DataSet.Tables(0).Rows
-            cmbUserID.Items.Add(Convert.ToString(row.Item(0)))
-        Next
+        ADD_LIST_ROWS(cmbUserID, "SELECT fuserid FROM tbUSER")
     End Sub
 
     ''' <summary>
     ''' The receipt statuses (tbReceiptStatus), after an empty entry that means every status.
     ''' </summary>
     Private Sub GetReceiptStatus()
-        v11DataSet.Reset()
-        v11DataAdapter.SelectCommand.CommandText = "SELECT fstatus FROM tbReceiptStatus ORDER BY fstatus"
-        v11DataAdapter.Fill(v11DataSet)
-
         cmbTransactionStatus.Items.Clear()
         cmbTransactionStatus.Items.Add("")
-        For Each row As DataRow In v11DataSet.Tables(0).Rows
-            cmbTransactionStatus.Items.Add(Convert.ToString(row.Item(0)))
-        Next
+        ADD_LIST_ROWS(cmbTransactionStatus, "SELECT fstatus FROM tbReceiptStatus ORDER BY fstatus")
     End Sub
 
     Private Sub GET_MISCELLANEOUS_TYPE()
-        v11DataSet.Reset()
-        v11DataAdapter.SelectCommand.CommandText = "SELECT fmisc FROM tbMISCELLANEOUSTYPE"
-        v11DataAdapter.Fill(v11DataSet)
-
         ' "All" first, as in the expense list; the first type is at index 2.
         cmbMiscellaneousType.Items.Clear()
         cmbMiscellaneousType.Items.Add("All")
         cmbMiscellaneousType.Items.Add("--------------------------------------------")
-        For Each row As DataRow In v11DataSet.Tables(0).Rows
-            cmbMiscellaneousType.Items.Add(Convert.ToString(row.Item(0)))
-        Next
+        ADD_LIST_ROWS(cmbMiscellaneousType, "SELECT fmisc FROM tbMISCELLANEOUSTYPE")
         cmbMiscellaneousType.Items.Add("--------------------------------------------")
         cmbMiscellaneousType.Items.Add("< Select Miscellaneous Type >")
     End Sub
 
     Private Sub GET_MYSHOP_TYPE()
-        v11DataSet.Reset()
-        v11DataAdapter.SelectCommand.CommandText = "SELECT ftypename FROM tbMyShopType"
-        v11DataAdapter.Fill(v11DataSet)
-
         cmbProducts.Items.Clear()
         cmbProducts.Items.Add("All")
         cmbProducts.Items.Add("--------------------------------------------")
-        For Each row As DataRow In v11DataSet.Tables(0).Rows
-            cmbProducts.Items.Add(Convert.ToString(row.Item(0)))
-        Next
+        ADD_LIST_ROWS(cmbProducts, "SELECT ftypename FROM tbMyShopType")
         cmbProducts.Items.Add("--------------------------------------------")
         cmbProducts.Items.Add("< Select Product >")
+    End Sub
+
+    ''' <summary>
+    ''' Adds the first column of the query's rows to the list.
+    ''' </summary>
+    Private Sub ADD_LIST_ROWS(ByVal list As ComboBox, ByVal sql As String)
+        v11DataSet.Reset()
+        v11DataAdapter.SelectCommand.CommandText = sql
+        v11DataAdapter.Fill(v11DataSet)
+        For Each row As DataRow In v11DataSet.Tables(0).Rows
+            list.Items.Add(Convert.ToString(row.Item(0)))
+        Next
     End Sub
 
     Private Sub FETCH_STOCK()
@@ -100,17 +88,7 @@ Partial Public Class frmReport
         Dim fdt As DataTable = v11DataSet.Tables(0)
 
         For Each row As DataRow In fdt.Rows
-            With v11DataAdapter.InsertCommand
-                .CommandText = insertSql
-                .Parameters.Clear()
-                For Each value As Object In row.ItemArray
-                    .Parameters.AddWithValue("?", value)
-                Next
-                v11Connection.Open()
-                .ExecuteNonQuery()
-                v11Connection.Close()
-                .Parameters.Clear()
-            End With
+            INSERT_ROW(insertSql, row)
         Next
 
         With v11DataAdapter.UpdateCommand
@@ -119,6 +97,23 @@ Partial Public Class frmReport
             .Parameters.AddWithValue("?", fdt.Rows.Count)
             .Parameters.AddWithValue("?", dateFrom.Value)
             .Parameters.AddWithValue("?", dateTo.Value)
+            v11Connection.Open()
+            .ExecuteNonQuery()
+            v11Connection.Close()
+            .Parameters.Clear()
+        End With
+    End Sub
+
+    ''' <summary>
+    ''' Runs the insert with the row's values as its ? parameters, in column order.
+    ''' </summary>
+    Private Sub INSERT_ROW(ByVal insertSql As String, ByVal row As DataRow)
+        With v11DataAdapter.InsertCommand
+            .CommandText = insertSql
+            .Parameters.Clear()
+            For Each value As Object In row.ItemArray
+                .Parameters.AddWithValue("?", value)
+            Next
             v11Connection.Open()
             .ExecuteNonQuery()
             v11Connection.Close()
@@ -156,17 +151,7 @@ Partial Public Class frmReport
                     .Parameters.Clear()
                 End With
                 If v11DataSet.Tables(0).Rows.Count = 0 Then
-                    With v11DataAdapter.InsertCommand
-                        .CommandText = "INSERT INTO tbCYBER(fid,ftimecode,fdate,fuserid,fdiscount,ftax,fnettotal,fnote)VALUES(?, ?, ?, ?, ?, ?, ?, ?)"
-                        .Parameters.Clear()
-                        For Each value As Object In session.ItemArray
-                            .Parameters.AddWithValue("?", value)
-                        Next
-                        v11Connection.Open()
-                        .ExecuteNonQuery()
-                        v11Connection.Close()
-                        .Parameters.Clear()
-                    End With
+                    INSERT_ROW("INSERT INTO tbCYBER(fid,ftimecode,fdate,fuserid,fdiscount,ftax,fnettotal,fnote)VALUES(?, ?, ?, ?, ?, ?, ?, ?)", session)
                 End If
             Next
         Catch ex As Exception
