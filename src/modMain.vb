@@ -34,6 +34,10 @@ Module modMain
         If Not StartSession(args(1)) Then Exit Sub
         Dim screen As Form
         Select Case LCase(args(0))
+            Case "report"
+                screen = New frmReport
+            Case "settings"
+                screen = New frmSettings
             Case "pos"
                 screen = New frmPOS
             Case Else
