@@ -255,6 +255,7 @@ Partial Class frmSettings
         AddField(tabPriceChange, 1, 0, "Stock ID", cmbBatchstockid, cmdspcstockidLov)
         AddField(tabPriceChange, 2, 0, "Products", chklpdt, cmdLOV)
         Me.chklpdt.Height = 140
+        Me.chklpdt.CheckOnClick = True
         AddField(tabPriceChange, 7, 0, "Action", cmbBatchAction)
         AddField(tabPriceChange, 8, 0, "Percent or cash", txtBatchPercent, lblBy)
         AddField(tabPriceChange, 9, 0, "Reverse a batch", chkReverse)
