@@ -571,6 +571,7 @@ Partial Public Class frmPOS
                         ' its own errors, so the success message, customer update and log below
                         ' still run if it fails.
                         UpdateStock_AfterTransactionDelete()
+                        invoiceSpy = False ' a deleted invoice is no longer one that Create may turn into a receipt
                         MsgBox("Transaction has been deleted successfully.", MsgBoxStyle.Information, "Transaction deleted")
                         ColorRed()
                         customerStatus = False

@@ -323,6 +323,8 @@ Public Class PosTests
         Assert.Equal("0/100 0/20", Stock("PEN") & " " & Stock("PAPER"))
         f.cmdUpdate.PerformClick()
         Assert.Equal("This transaction is deleted. Update is not allowed.", LastMessage())
+        f.cmdAdd.PerformClick()
+        Assert.Equal("This transaction number already exists.", LastMessage())
         Assert.Equal("Deleted", TestSupport.Rows("SELECT fstatus FROM tbReceipt WHERE freceiptno = ?", invoiceNo)(0)(0))
         f.Close()
     End Sub
