@@ -1329,6 +1329,7 @@ Partial Public Class frmPOS
                 Dim discount As Double = Val(row.Item("fdiscount") & "")
                 Dim tax As Double = Val(row.Item("ftax") & "")
                 Dim amount As Double = Val(row.Item("fnettotal") & "")
+                If row.Item("fstatus") & "" = "Invoice" Then invoiceSpy = True ' lines keep Invoice when an update gave the invoice another status
                 boxItemID.Items.Add(row.Item("ftypeid") & "")
                 boxItem.Items.Add(row.Item("ftypename") & "")
                 boxPrice.Items.Add(FormatNumber(Val(row.Item("fprice") & ""), 2, , , TriState.False))

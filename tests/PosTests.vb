@@ -317,6 +317,8 @@ Public Class PosTests
         f.cmdNew.PerformClick()
         Assert.Equal(Drawing.Color.Olive, f.boxAmount.ForeColor)
         Dim invoiceNo As String = SaveSale(f, True)
+        f.cmbReceiptStatus.Text = "Updated" ' still an invoice that took no stock
+        f.cmdUpdate.PerformClick()
         Answer("Yes")
         f.cmdDelete.PerformClick()
         Assert.Equal("Deleted|Deleted", TestSupport.Rows("SELECT fstatus FROM tbReceipt WHERE freceiptno = ?", invoiceNo)(0)(0) & "|" & f.cmbReceiptStatus.Text)
