@@ -317,12 +317,16 @@ Public Class PosTests
         f.cmdNew.PerformClick()
         Assert.Equal(Drawing.Color.Olive, f.boxAmount.ForeColor)
         Dim invoiceNo As String = SaveSale(f, True)
+        f.cmbReceiptStatus.Text = "Updated" ' still an invoice that took no stock
+        f.cmdUpdate.PerformClick()
         Answer("Yes")
         f.cmdDelete.PerformClick()
         Assert.Equal("Deleted|Deleted", TestSupport.Rows("SELECT fstatus FROM tbReceipt WHERE freceiptno = ?", invoiceNo)(0)(0) & "|" & f.cmbReceiptStatus.Text)
         Assert.Equal("0/100 0/20", Stock("PEN") & " " & Stock("PAPER"))
         f.cmdUpdate.PerformClick()
         Assert.Equal("This transaction is deleted. Update is not allowed.", LastMessage())
+        f.cmdAdd.PerformClick()
+        Assert.Equal("This transaction number already exists.", LastMessage())
         Assert.Equal("Deleted", TestSupport.Rows("SELECT fstatus FROM tbReceipt WHERE freceiptno = ?", invoiceNo)(0)(0))
         f.Close()
     End Sub
