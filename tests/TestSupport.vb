@@ -18,6 +18,7 @@ Public Module TestSupport
     ''' user: the file is made from the schema and the user's flags are loaded.
     ''' </summary>
     Public Function NewSession(Optional ByVal user As String = "admin") As Boolean
+        If DataFile IsNot Nothing Then IO.File.Delete(DataFile)
         DataFile = IO.Path.Combine(IO.Path.GetTempPath(), "welmevo-test-" & Guid.NewGuid().ToString("N") & ".db")
         Welmevo.My.MySettings.Default._dbcon = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DataFile
         Messages.Clear()

@@ -1,8 +1,8 @@
 Namespace My
 
     ''' <summary>
-    ''' The program's settings. _dbcon is the connection string of the data file; it is a user
-    ''' setting, so Welmevo.exe.config or a test may point it at another file.
+    ''' The program's settings. _dbcon is the connection string of the data file, read from
+    ''' Welmevo.exe.config; a test may point it at another file.
     ''' </summary>
     Partial Friend NotInheritable Class MySettings
         Inherits Global.System.Configuration.ApplicationSettingsBase
@@ -15,7 +15,7 @@ Namespace My
             End Get
         End Property
 
-        <Global.System.Configuration.UserScopedSettingAttribute(), _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
          Global.System.Configuration.DefaultSettingValueAttribute("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=Welmevo.db")> _
         Public Property _dbcon() As String
             Get
@@ -30,7 +30,7 @@ Namespace My
         ''' The connection string of the cyber cafe program's data, whose sessions SyncCyberSales
         ''' copies into tbCYBER; here a stand-in made from stubs/CyberCafe.sql.
         ''' </summary>
-        <Global.System.Configuration.UserScopedSettingAttribute(), _
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
          Global.System.Configuration.DefaultSettingValueAttribute("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=CyberCafe.db")> _
         Public Property _ccpcon() As String
             Get
