@@ -657,35 +657,20 @@ Partial Public Class frmPOS
         Try
             v11Connection.ConnectionString = appServer
             txtUI.Text = fappuserid
-            v11DataSet.Reset()
-            v11DataAdapter.SelectCommand.CommandText = "SELECT ftypeid, ftypename FROM tbMyShopType ORDER BY ftypename"
-            v11DataAdapter.SelectCommand.Parameters.Clear()
-            v11DataAdapter.Fill(v11DataSet)
             ' cmbType and cmbTypeID are parallel: entry i of one is entry i of the other.
-            For Each row As DataRow In v11DataSet.Tables(0).Rows
+            For Each row As DataRow In Get_Record("SELECT ftypeid, ftypename FROM tbMyShopType ORDER BY ftypename").Rows
                 cmbType.Items.Add(row.Item("ftypename") & "")
                 cmbTypeID.Items.Add(row.Item("ftypeid") & "")
             Next
-            v11DataSet.Reset()
-            v11DataAdapter.SelectCommand.CommandText = "SELECT fdname FROM tbDiscount WHERE flocked <> ? ORDER BY fdname"
-            v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", "Yes")
-            v11DataAdapter.Fill(v11DataSet)
-            v11DataAdapter.SelectCommand.Parameters.Clear()
-            For Each row As DataRow In v11DataSet.Tables(0).Rows
+            For Each row As DataRow In Get_Record("SELECT fdname FROM tbDiscount WHERE flocked <> ? ORDER BY fdname", "Yes").Rows
                 cmenuDiscount.Items.Add(row.Item("fdname") & "", Nothing, AddressOf mnuDiscount_Click)
             Next
-            v11DataSet.Reset()
-            v11DataAdapter.SelectCommand.CommandText = "SELECT ftaxname FROM tbTax WHERE flocked <> ? ORDER BY ftaxname"
-            v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", "Yes")
-            v11DataAdapter.Fill(v11DataSet)
-            v11DataAdapter.SelectCommand.Parameters.Clear()
-            For Each row As DataRow In v11DataSet.Tables(0).Rows
+            For Each row As DataRow In Get_Record("SELECT ftaxname FROM tbTax WHERE flocked <> ? ORDER BY ftaxname", "Yes").Rows
                 cmenuTax.Items.Add(row.Item("ftaxname") & "", Nothing, AddressOf mnuTax_Click)
             Next
-            v11DataSet.Reset()
-            v11DataAdapter.SelectCommand.CommandText = "SELECT fcurmajor FROM tbCURRENCY WHERE fcurid = 1"
-            v11DataAdapter.Fill(v11DataSet)
-            If v11DataSet.Tables(0).Rows.Count > 0 Then txtCurrency1.Text = v11DataSet.Tables(0).Rows(0).Item("fcurmajor") & ""
+            With Get_Record("SELECT fcurmajor FROM tbCURRENCY WHERE fcurid = 1")
+                If .Rows.Count > 0 Then txtCurrency1.Text = .Rows(0).Item("fcurmajor") & ""
+            End With
             GetReceiptStatus()
             cmdNew_Click(sender, e)
         Catch ex As Exception
@@ -737,12 +722,8 @@ Partial Public Class frmPOS
             txtUI.Text = fappuserid
             ColorRed(True)
             CryRptView.Visible = False
-            v11DataSet.Reset()
-            v11DataAdapter.SelectCommand.CommandText = "SELECT freceiptno FROM tbReceipt"
-            v11DataAdapter.SelectCommand.Parameters.Clear()
-            v11DataAdapter.Fill(v11DataSet)
             Dim lastNo As Double = 0
-            For Each row As DataRow In v11DataSet.Tables(0).Rows
+            For Each row As DataRow In Get_Record("SELECT freceiptno FROM tbReceipt").Rows
                 If Val(row.Item("freceiptno") & "") > lastNo Then lastNo = Val(row.Item("freceiptno") & "")
             Next
             txtReceipt.Text = CStr(lastNo + 1)
@@ -763,15 +744,11 @@ Partial Public Class frmPOS
         Try
             cmbTypeID.SelectedIndex = cmbType.SelectedIndex
             txtCostPerItem.Clear()
-            v11DataSet.Reset()
-            v11DataAdapter.SelectCommand.CommandText = "SELECT fcostperitem FROM tbMyShopType WHERE ftypename = ?"
-            v11DataAdapter.SelectCommand.Parameters.Clear()
-            v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", cmbType.Text)
-            v11DataAdapter.Fill(v11DataSet)
-            v11DataAdapter.SelectCommand.Parameters.Clear()
-            If v11DataSet.Tables(0).Rows.Count > 0 Then
-                txtCostPerItem.Text = FormatNumber(Val(v11DataSet.Tables(0).Rows(0).Item("fcostperitem") & ""), 2, , , TriState.False)
-            End If
+            With Get_Record("SELECT fcostperitem FROM tbMyShopType WHERE ftypename = ?", cmbType.Text)
+                If .Rows.Count > 0 Then
+                    txtCostPerItem.Text = FormatNumber(Val(.Rows(0).Item("fcostperitem") & ""), 2, , , TriState.False)
+                End If
+            End With
             Get_Stock_Details(cmbType.Text)
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Error")
@@ -801,18 +778,13 @@ Partial Public Class frmPOS
     ''' </summary>
     Private Sub GetBarcodeProduct()
         Try
-            v11DataSet.Reset()
-            v11DataAdapter.SelectCommand.CommandText = "SELECT ftypename FROM tbMyShopType WHERE fbarcodeno = ?"
-            v11DataAdapter.SelectCommand.Parameters.Clear()
-            v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", Trim(txtBarcode.Text))
-            v11DataAdapter.Fill(v11DataSet)
-            v11DataAdapter.SelectCommand.Parameters.Clear()
-            If v11DataSet.Tables(0).Rows.Count = 0 Then
+            Dim found As DataTable = Get_Record("SELECT ftypename FROM tbMyShopType WHERE fbarcodeno = ?", Trim(txtBarcode.Text))
+            If found.Rows.Count = 0 Then
                 MsgBox("This barcode does not exist.", MsgBoxStyle.Exclamation, "Barcode")
                 txtBarcode.SelectAll()
                 txtBarcode.Focus()
             Else
-                cmbType.Text = v11DataSet.Tables(0).Rows(0).Item("ftypename") & ""
+                cmbType.Text = found.Rows(0).Item("ftypename") & ""
                 txtNoOfItem.SelectAll()
                 txtNoOfItem.Focus()
             End If
@@ -825,14 +797,10 @@ Partial Public Class frmPOS
     ''' True when the product's flocked is "Yes".
     ''' </summary>
     Private Function isLocked(ByVal product As String) As Boolean
-        v11DataSet.Reset()
-        v11DataAdapter.SelectCommand.CommandText = "SELECT flocked FROM tbMyShopType WHERE ftypename = ?"
-        v11DataAdapter.SelectCommand.Parameters.Clear()
-        v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", product)
-        v11DataAdapter.Fill(v11DataSet)
-        v11DataAdapter.SelectCommand.Parameters.Clear()
-        If v11DataSet.Tables(0).Rows.Count = 0 Then Return False
-        Return v11DataSet.Tables(0).Rows(0).Item("flocked") & "" = "Yes"
+        With Get_Record("SELECT flocked FROM tbMyShopType WHERE ftypename = ?", product)
+            If .Rows.Count = 0 Then Return False
+            Return .Rows(0).Item("flocked") & "" = "Yes"
+        End With
     End Function
 
     ''' <summary>
@@ -912,17 +880,12 @@ Partial Public Class frmPOS
     Private Sub mnuDiscount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Dim dname As String = CType(sender, ToolStripItem).Text
-            v11DataSet.Reset()
-            v11DataAdapter.SelectCommand.CommandText = "SELECT fdtype, fdpercent, fdcash FROM tbDiscount WHERE fdname = ?"
-            v11DataAdapter.SelectCommand.Parameters.Clear()
-            v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", dname)
-            v11DataAdapter.Fill(v11DataSet)
-            v11DataAdapter.SelectCommand.Parameters.Clear()
-            If v11DataSet.Tables(0).Rows.Count = 0 Then Exit Sub
+            Dim discount As DataTable = Get_Record("SELECT fdtype, fdpercent, fdcash FROM tbDiscount WHERE fdname = ?", dname)
+            If discount.Rows.Count = 0 Then Exit Sub
             Dim base As Double = discount_tax_able_SubTotal
             If item_discount = True Then base = Val(txtCostPerItem.Text) * Val(txtNoOfItem.Text)
             Dim amt As Double
-            With v11DataSet.Tables(0).Rows(0)
+            With discount.Rows(0)
                 If .Item("fdtype") & "" = "Percent" Then
                     amt = base * Val(.Item("fdpercent") & "") / 100
                 Else
@@ -948,16 +911,11 @@ Partial Public Class frmPOS
     Private Sub mnuTax_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Try
             Dim tname As String = CType(sender, ToolStripItem).Text
-            v11DataSet.Reset()
-            v11DataAdapter.SelectCommand.CommandText = "SELECT ftaxrate FROM tbTax WHERE ftaxname = ?"
-            v11DataAdapter.SelectCommand.Parameters.Clear()
-            v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", tname)
-            v11DataAdapter.Fill(v11DataSet)
-            v11DataAdapter.SelectCommand.Parameters.Clear()
-            If v11DataSet.Tables(0).Rows.Count = 0 Then Exit Sub
+            Dim tax As DataTable = Get_Record("SELECT ftaxrate FROM tbTax WHERE ftaxname = ?", tname)
+            If tax.Rows.Count = 0 Then Exit Sub
             Dim base As Double = discount_tax_able_SubTotal
             If item_tax = True Then base = Val(txtCostPerItem.Text) * Val(txtNoOfItem.Text)
-            Dim amt As Double = base * Val(v11DataSet.Tables(0).Rows(0).Item("ftaxrate") & "") / 100
+            Dim amt As Double = base * Val(tax.Rows(0).Item("ftaxrate") & "") / 100
             If item_tax = True Then
                 txttname.Text = tname
                 txtTax.Text = FormatNumber(amt, 2, , , TriState.False)
@@ -977,6 +935,21 @@ Partial Public Class frmPOS
         txttname_.Clear()
         txtTax_.Clear()
     End Sub
+
+    ''' <summary>
+    ''' The rows that the query gives, its ? markers bound to the values in order.
+    ''' </summary>
+    Private Function Get_Record(ByVal sql As String, ByVal ParamArray values() As Object) As DataTable
+        v11DataSet.Reset()
+        v11DataAdapter.SelectCommand.CommandText = sql
+        v11DataAdapter.SelectCommand.Parameters.Clear()
+        For Each value As Object In values
+            v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", value)
+        Next
+        v11DataAdapter.Fill(v11DataSet)
+        v11DataAdapter.SelectCommand.Parameters.Clear()
+        Return v11DataSet.Tables(0)
+    End Function
 
     ''' <summary>
     ''' Clicking an item's name selects its row in every column, records that row's indexes,
@@ -1048,14 +1021,9 @@ Partial Public Class frmPOS
         stockRemaining = 0
         Dim stockTotal As Integer = 0
         Dim stockType As String = ""
-        v11DataSet.Reset()
-        v11DataAdapter.SelectCommand.CommandText = "SELECT tbStock.fstockid, ftotalstock, fstocksold, fstockremaining, fst FROM tbMyShopType INNER JOIN tbStock ON tbMyShopType.fstockid = tbStock.fstockid WHERE ftypename = ?"
-        v11DataAdapter.SelectCommand.Parameters.Clear()
-        v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", product)
-        v11DataAdapter.Fill(v11DataSet)
-        v11DataAdapter.SelectCommand.Parameters.Clear()
-        If v11DataSet.Tables(0).Rows.Count > 0 Then
-            With v11DataSet.Tables(0).Rows(0)
+        Dim stock As DataTable = Get_Record("SELECT tbStock.fstockid, ftotalstock, fstocksold, fstockremaining, fst FROM tbMyShopType INNER JOIN tbStock ON tbMyShopType.fstockid = tbStock.fstockid WHERE ftypename = ?", product)
+        If stock.Rows.Count > 0 Then
+            With stock.Rows(0)
                 stockID = .Item("fstockid") & ""
                 stockTotal = Val(.Item("ftotalstock") & "")
                 stockSold = Val(.Item("fstocksold") & "")
@@ -1092,13 +1060,10 @@ Partial Public Class frmPOS
     ''' </summary>
     Private Sub GetReceiptStatus()
         Dim current As String = cmbReceiptStatus.Text
-        v11DataSet.Reset()
-        v11DataAdapter.SelectCommand.CommandText = "SELECT fstatus FROM tbReceiptStatus ORDER BY fstatus"
-        v11DataAdapter.SelectCommand.Parameters.Clear()
-        v11DataAdapter.Fill(v11DataSet)
+        Dim statuses As DataTable = Get_Record("SELECT fstatus FROM tbReceiptStatus ORDER BY fstatus")
         cmbReceiptStatus.Items.Clear()
         cmbReceiptStatus.Items.Add("<status>")
-        For Each row As DataRow In v11DataSet.Tables(0).Rows
+        For Each row As DataRow In statuses.Rows
             cmbReceiptStatus.Items.Add(row.Item("fstatus") & "")
         Next
         cmbReceiptStatus.Text = current
@@ -1190,13 +1155,7 @@ Partial Public Class frmPOS
                 v11Connection.Close()
                 v11DataAdapter.UpdateCommand.Parameters.Clear()
             Else
-                v11DataSet.Reset()
-                v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbReceipt WHERE freceiptno = ?"
-                v11DataAdapter.SelectCommand.Parameters.Clear()
-                v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", Trim(txtReceipt.Text))
-                v11DataAdapter.Fill(v11DataSet)
-                v11DataAdapter.SelectCommand.Parameters.Clear()
-                If v11DataSet.Tables(0).Rows.Count > 0 Then
+                If Get_Record("SELECT * FROM tbReceipt WHERE freceiptno = ?", Trim(txtReceipt.Text)).Rows.Count > 0 Then
                     MsgBox("This transaction number already exists.", MsgBoxStyle.Exclamation, "Transaction")
                     Exit Sub
                 End If
@@ -1291,24 +1250,15 @@ Partial Public Class frmPOS
     Private Sub cmdQuery_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdQuery.Click
         Try
             Dim receiptNo As String = Trim(txtReceipt.Text)
-            v11DataSet.Reset()
-            v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbReceipt WHERE freceiptno = ?"
-            v11DataAdapter.SelectCommand.Parameters.Clear()
-            v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", receiptNo)
-            v11DataAdapter.Fill(v11DataSet)
-            If v11DataSet.Tables(0).Rows.Count = 0 Then
-                v11DataAdapter.SelectCommand.Parameters.Clear()
+            ' A copy, since starting the new sale below runs queries of its own.
+            Dim receipt As DataTable = Get_Record("SELECT * FROM tbReceipt WHERE freceiptno = ?", receiptNo).Copy()
+            If receipt.Rows.Count = 0 Then
                 MsgBox("This transaction number does not exist.", MsgBoxStyle.Exclamation, "Transaction")
                 Exit Sub
             End If
             cmdNew_Click(sender, e)
             txtReceipt.Text = receiptNo
-            v11DataSet.Reset()
-            v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbReceipt WHERE freceiptno = ?"
-            v11DataAdapter.SelectCommand.Parameters.Clear()
-            v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", receiptNo)
-            v11DataAdapter.Fill(v11DataSet)
-            With v11DataSet.Tables(0).Rows(0)
+            With receipt.Rows(0)
                 txtCustomerName.Text = .Item("fcustomer") & ""
                 txtNote.Text = .Item("fnote") & ""
                 cmbReceiptStatus.Text = .Item("fstatus") & ""
@@ -1321,11 +1271,7 @@ Partial Public Class frmPOS
                 txtTax_.Text = FormatNumber(Val(.Item("ftax") & ""), 2, , , TriState.False)
                 txtNetTotal.Text = FormatNumber(Val(.Item("fnettotal") & ""), 2, , , TriState.False)
             End With
-            v11DataSet.Reset()
-            v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbReceiptDetails WHERE freceiptno = ?"
-            v11DataAdapter.Fill(v11DataSet)
-            v11DataAdapter.SelectCommand.Parameters.Clear()
-            For Each row As DataRow In v11DataSet.Tables(0).Rows
+            For Each row As DataRow In Get_Record("SELECT * FROM tbReceiptDetails WHERE freceiptno = ?", receiptNo).Rows
                 Dim discount As Double = Val(row.Item("fdiscount") & "")
                 Dim tax As Double = Val(row.Item("ftax") & "")
                 Dim amount As Double = Val(row.Item("fnettotal") & "")
