@@ -213,7 +213,7 @@ Partial Public Class frmReport
     End Function
 
     ''' <summary>
-    ''' Opening stock is every opening-stock entry and every purchase dated on or before dateFrom.
+    ''' Opening stock is every opening-stock entry dated on or before dateFrom and every purchase before it.
     ''' Nothing after dateFrom counts. The result accumulates into fopenStock.
     ''' </summary>
     Private Function getOpeningstock() As Double
@@ -240,7 +240,7 @@ Partial Public Class frmReport
             .Parameters.Clear()
             .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
             .CommandText = "SELECT fpAmount FROM tbPurchases WHERE fuserid LIKE ?" & _
-            " and fpDate <= #" & Me.dateFrom.Value & "#"  'query the database
+            " and fpDate < #" & Me.dateFrom.Value & "#"  'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             arr = v11DataSet.Tables(0) 'the first table
@@ -334,7 +334,7 @@ Partial Public Class frmReport
     End Function
 
     ''' <summary>
-    ''' Closing stock = purchases up to dateFrom + opening-stock entries after dateFrom + purchases
+    ''' Closing stock = purchases before dateFrom + opening-stock entries after dateFrom + purchases
     ''' in the range − net sales in the range. For example, 500 + 100 + 300 − 450 gives 450. The
     ''' result accumulates into fcloseStock.
     ''' </summary>
@@ -349,7 +349,7 @@ Partial Public Class frmReport
             .Parameters.Clear()
             .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
             .CommandText = "SELECT fpAmount FROM tbPurchases WHERE fuserid LIKE ?" & _
-            " and fpDate <= #" & Me.dateFrom.Value & "#"  'query the database
+            " and fpDate < #" & Me.dateFrom.Value & "#"  'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             arr = v11DataSet.Tables(0) 'the first table

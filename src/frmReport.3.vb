@@ -161,8 +161,8 @@ Partial Public Class frmReport
         For i As Integer = 0 To fcount - 1
             freceiptno(i) = Convert.ToString(fdt.Rows(i).Item(0))
             famt(i) = Convert.ToDouble(fdt.Rows(i).Item(1))
-            fdisc(i) = Convert.ToInt16(fdt.Rows(i).Item(2))
-            ftax(i) = Convert.ToInt16(fdt.Rows(i).Item(3))
+            fdisc(i) = Convert.ToDouble(fdt.Rows(i).Item(2))
+            ftax(i) = Convert.ToDouble(fdt.Rows(i).Item(3))
             ' A null fnettotal becomes an empty string, which CDbl rejects with an exception. The
             ' conversion also reads the number using the current culture's format.
             fnettotal(i) = CDbl(Convert.ToString(fdt.Rows(i).Item(4)))

@@ -87,7 +87,7 @@ Public Class ReportTests
             Exec("INSERT INTO tbCYBER VALUES (?, 30, ?, 'admin', 0, 0, ?, 'PC1')", "C" & k, Stamps(k), net)
             Exec("INSERT INTO tbMISCELLANEOUS (fmiscid, fmisc, fmiscitemid, fdate, fuserid, fmiscitemno, fdiscount, ftax, fnettotal, ftypename, ftime) VALUES (?, 7, 1, ?, 'admin', 2, 0, 0, ?, 'Typing', ?)", "M" & k, Stamps(k), net, Stamps(k))
             Exec("INSERT INTO tbEXPENSE (fexpenseid, fexpense, fexpensetypeid, fdate, fuserid, fexpenseitemno, ftypename, ftime) VALUES (?, ?, 1, ?, 'admin', 1, 'Fuel', ?)", "E" & k, net, Stamps(k), Stamps(k))
-            Exec("INSERT INTO tbReceipt (freceiptno, famt, fdiscount, ftax, fnettotal, fcustomer, fstatus, fdate, ftime, fuserid, fnote) VALUES (?, 12, 0, 0, ?, 'C7', 'Receipt', ?, ?, 'admin', '')", "R" & k, net, Stamps(k), Stamps(k))
+            Exec("INSERT INTO tbReceipt (freceiptno, famt, fdiscount, ftax, fnettotal, fcustomer, fstatus, fdate, ftime, fuserid, fnote) VALUES (?, 12, 1.5, 0.75, ?, 'C7', 'Receipt', ?, ?, 'admin', '')", "R" & k, net, Stamps(k), Stamps(k))
         Next
         Dim f As frmReport = Screen()
 
@@ -104,6 +104,8 @@ Public Class ReportTests
             Dim got = Run(f, f.cmbSelectReport, r(0), r(1))
             Assert.Equal(2, got.Count)
             Assert.Equal({"admin", 5.0, 15.0}, {got(1)("fuserid"), got(1)(r(2)), got(1)(r(3))})
+            ' A receipt's discount and tax arrive as stored, fractions kept.
+            If r(1) = "rptReceipt" Then Assert.Equal({1.5, 0.75}, {got(1)("fdiscount"), got(1)("ftax")})
         Next
         Assert.Equal({2L, FromDate, ToDate}, Office().ItemArray)
         Assert.Equal(0, Rows("SELECT * FROM rptReceipt").Count)
@@ -160,11 +162,11 @@ Public Class ReportTests
     <Fact>
     Public Sub FinancialReports()
         NewSession()
-        ' Sales 900, opening stock 200 before the range, purchases 500 (carriage 20) in it,
-        ' services 50, miscellaneous 10, expenses 100, other expenses 40.
+        ' Sales 900, opening stock 200 before the range, purchases 500 (carriage 20) in it, 40 of them
+        ' on its first day, services 50, miscellaneous 10, expenses 100, other expenses 40.
         Exec("INSERT INTO tbReceipt (freceiptno, fnettotal, fdiscount, ftax, fstatus, fdate, fuserid) VALUES ('R1', 900, 0, 0, 'Receipt', '2026-03-05 00:00:00', 'admin'), ('R2', 70, 0, 0, 'Invoice', '2026-03-05 00:00:00', 'admin')")
         Exec("INSERT INTO tbOpeningStock (f_ID, f_DESC, f_DATE, f_AMOUNT, f_USERID, f_NAME) VALUES (1, 'start', '2026-02-01 00:00:00', 200, 'admin', 'Opening')")
-        Exec("INSERT INTO tbPurchases (fstockid, fpDate, fpQty, fpAmount, fpCarriageInward, fpTotalAmount, fuserid) VALUES ('PEN', '2026-03-03 00:00:00', 10, 500, 20, 520, 'admin')")
+        Exec("INSERT INTO tbPurchases (fstockid, fpDate, fpQty, fpAmount, fpCarriageInward, fpTotalAmount, fuserid) VALUES ('PEN', '2026-03-03 00:00:00', 10, 460, 20, 480, 'admin'), ('INK', '2026-03-01 00:00:00', 2, 40, 0, 40, 'admin')")
         Exec("INSERT INTO tbCYBER VALUES ('C1', 30, '2026-03-05 00:00:00', 'admin', 0, 0, 50, 'PC1')")
         Exec("INSERT INTO tbMISCELLANEOUSTYPE (fmiscitemid, fmisc) VALUES (1, 'Typing')")
         Exec("INSERT INTO tbMISCELLANEOUS (fmiscid, fmisc, fmiscitemid, fdate, fuserid, fdiscount, ftax, fnettotal, ftime) VALUES ('M1', 10, 1, '2026-03-05 00:00:00', 'admin', 0, 0, 10, '2026-03-05 00:00:00')")
@@ -277,7 +279,7 @@ Public Class ReportTests
         Assert.Equal({"", 0L, 0}, {Shown(f), Office()(0), Rows("SELECT * FROM tbLOG").Count})
     End Sub
 
-    ''' <summary>Makes the cyber cafe program's data from its stand-in and points _ccpcon at it.</summary>
+    ''' <summary>Makes the cyber cafe program's data from its stand-in, with one more session of 7.30, and points _ccpcon at it.</summary>
     Private Sub CyberCafeData(ByVal withTable As Boolean)
         Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
         While Not IO.File.Exists(IO.Path.Combine(dir, "stubs", "CyberCafe.sql"))
@@ -286,7 +288,7 @@ Public Class ReportTests
         Dim file As String = DataFile & If(withTable, ".ccp", ".none")
         Using conn As New SqliteConnection("Data Source=" & file)
             conn.Open()
-            Using cmd As New SqliteCommand(If(withTable, IO.File.ReadAllText(IO.Path.Combine(dir, "stubs", "CyberCafe.sql")), "SELECT 1"), conn)
+            Using cmd As New SqliteCommand(If(withTable, IO.File.ReadAllText(IO.Path.Combine(dir, "stubs", "CyberCafe.sql")) & "INSERT INTO Sessions VALUES ('S1004', 45, '2026-12-16 08:00:00', 'admin', 0, 0, 7.30, 'PC-04');", "SELECT 1"), conn)
                 cmd.ExecuteNonQuery()
             End Using
         End Using
@@ -304,8 +306,9 @@ Public Class ReportTests
         cyberOption = "On"
         Open(New frmReport).Close()
         Open(New frmReport).Close()
-        Assert.Equal({"S1001", "S1002", "S1003"}, Rows("SELECT fid FROM tbCYBER ORDER BY fid").Cast(Of DataRow).Select(Function(r) r(0)))
+        Assert.Equal({"S1001", "S1002", "S1003", "S1004"}, Rows("SELECT fid FROM tbCYBER ORDER BY fid").Cast(Of DataRow).Select(Function(r) r(0)))
         Assert.Equal({60.0, "admin", 9.5, "PC-03"}, Rows("SELECT ftimecode, fuserid, fnettotal, fnote FROM tbCYBER WHERE fid = 'S1002'")(0).ItemArray)
+        Assert.Equal(7.3, Rows("SELECT fnettotal FROM tbCYBER WHERE fid = 'S1004'")(0)(0))
         Dim f As frmReport = Open(New frmReport)
         f.dateFrom.Value = New Date(2026, 12, 14)
         f.dateTo.Value = New Date(2026, 12, 15, 23, 59, 59)
