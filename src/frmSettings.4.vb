@@ -41,6 +41,34 @@ Partial Public Class frmSettings
           Return
         End If
         MsgBox("This update is only allowed to change the description or lock status of the discount. Otherwise please create a new one instead.", MsgBoxStyle.Exclamation, "Discount update")
+        If chkDiscount_lock.Checked = True Then
+          type_locked = "Yes"
+        Else
+          type_locked = "No"
+        End If
+        v11DataAdapter.UpdateCommand.CommandText = "UPDATE tbDiscount SET fdnote = ?, flocked = ? WHERE fdname = ?"
+        v11DataAdapter.UpdateCommand.Parameters.Clear()
+        v11DataAdapter.UpdateCommand.Parameters.AddWithValue("?", Trim(txtdnote.Text))
+        v11DataAdapter.UpdateCommand.Parameters.AddWithValue("?", type_locked)
+        v11DataAdapter.UpdateCommand.Parameters.AddWithValue("?", Trim(cmbDiscountName.Text))
+        v11Connection.Open()
+        v11DataAdapter.UpdateCommand.ExecuteNonQuery()
+        v11Connection.Close()
+        v11DataAdapter.UpdateCommand.Parameters.Clear()
+        MsgBox("Lock status and Note of Discount has been updated successfully.", MsgBoxStyle.Information, "Updated")
+        If floggingstatus = "Yes" Then
+          v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)VALUES(? , ? , '0' , '0' , '0' , '0' , ? , ?)"
+          v11DataAdapter.InsertCommand.Parameters.Clear()
+          v11DataAdapter.InsertCommand.Parameters.AddWithValue("?", fappuserid & "")
+          v11DataAdapter.InsertCommand.Parameters.AddWithValue("?", "Discount lock status set to: " & type_locked)
+          v11DataAdapter.InsertCommand.Parameters.AddWithValue("?", Now.ToShortTimeString)
+          v11DataAdapter.InsertCommand.Parameters.AddWithValue("?", CStr(Now.Date))
+          v11Connection.Open()
+          v11DataAdapter.InsertCommand.ExecuteNonQuery()
+          v11Connection.Close()
+          v11DataAdapter.InsertCommand.Parameters.Clear()
+        End If
+        cmdQuery_Click(sender, e)
       ElseIf accountTypeSettings = 16 Then
         'update tax
         If f_tax = "Yes" Then

@@ -271,9 +271,6 @@ Partial Class frmSettings
         End If
     End Sub
     Private Sub cmdApply_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdApply.Click
-        ' Handlers that test Go_Selected return at once while it is False, so the batch number and
-        ' action set by code below do not reload the batch or stock lists.
-        Go_Selected = False
         Dim batchno As String
         Dim reverse_val As String
         Dim no_selected As Integer
@@ -305,6 +302,9 @@ Partial Class frmSettings
         End If
 
         batchno = ""
+        ' Handlers that test Go_Selected return at once while it is False, so the batch number and
+        ' action set by code below do not reload the batch or stock lists. Finally sets it back.
+        Go_Selected = False
         Try
 
             If chkReverse.Checked = False Then
@@ -325,11 +325,6 @@ Partial Class frmSettings
                 cmbBatchAction.Text = "Reverse"
             End If
 
-            ' The batch number is added before the product check. The Catch removes it again if a
-            ' later step throws.
-            cmbBatchNo.Items.Add(batchno)
-            cmbBatchNo.Text = batchno
-
             no_selected = chklpdt.CheckedItems.Count
             If no_selected = 0 Then
                 MsgBox("You have not selected any product to apply change price settings.", MsgBoxStyle.Critical, "No products selected!")
@@ -340,40 +335,45 @@ Partial Class frmSettings
                           "Do you want to continue?", MsgBoxStyle.YesNo, "Price Change") = MsgBoxResult.Yes Then
                     If MsgBox("The change is critical and cannot be undone unless you apply a reverse action to the items." & vbNewLine & _
                                "Do you want to continue?", MsgBoxStyle.YesNo, "Final warning!") = MsgBoxResult.Yes Then
+                        ' The batch number joins the list only once both warnings are answered
+                        ' Yes. The Catch removes it again if a later step throws.
+                        cmbBatchNo.Items.Add(batchno)
+                        cmbBatchNo.Text = batchno
 
                         APPLY_PRICE_CHANGE()
 
-            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbStockPriceChangeBatch(fbatchno,fbatchstocktype,fbatchstockid,fbatchaction,fbatchpercent,fbatchdate,freverse,fbatchuid)VALUES('" & _
-                Replace(cmbBatchNo.Text, "'", "''") & "' , '" & _
-                Replace(cmbBatchtype.Text, "'", "''") & "' , '" & Replace(cmbBatchstockid.Text, "'", "''") & "' , '" & Replace(cmbBatchAction.Text, "'", "''") & "' , '" & Val(txtBatchPercent.Text) & "' , '" & Now.Date & "' , '" & reverse_val & "' , '" & Replace(fappuserid, "'", "''") & "')"
+                        v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbStockPriceChangeBatch(fbatchno,fbatchstocktype,fbatchstockid,fbatchaction,fbatchpercent,fbatchdate,freverse,fbatchuid)VALUES('" & _
+                            Replace(cmbBatchNo.Text, "'", "''") & "' , '" & _
+                            Replace(cmbBatchtype.Text, "'", "''") & "' , '" & Replace(cmbBatchstockid.Text, "'", "''") & "' , '" & Replace(cmbBatchAction.Text, "'", "''") & "' , '" & Val(txtBatchPercent.Text) & "' , '" & Now.Date & "' , '" & reverse_val & "' , '" & Replace(fappuserid, "'", "''") & "')"
 
-            ' The adapter commands share v11Connection, which is opened only around each
-            ' statement.
-            v11Connection.Open()
-            v11DataAdapter.InsertCommand.ExecuteNonQuery()
-            v11Connection.Close()
+                        ' The adapter commands share v11Connection, which is opened only around each
+                        ' statement.
+                        v11Connection.Open()
+                        v11DataAdapter.InsertCommand.ExecuteNonQuery()
+                        v11Connection.Close()
 
-            If floggingstatus = "Yes" Then
-                s = "Price change application: " & cmbBatchNo.Text
-                ' The logged amount is the percent or the cash amount as entered. Discount, tax
-                ' and net total are logged as 0.
-                amt = Val(txtBatchPercent.Text)
-                v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)VALUES('" & Replace(fappuserid, "'", "''") & "' , '" & Replace(s, "'", "''") & "' , '" & amt & "' , '" & "0" & "' , '" & "0" & "' , '" & "0" & "' , '" & Now.ToShortTimeString & "' , '" & Now.Date & "')"
+                        If floggingstatus = "Yes" Then
+                            s = "Price change application: " & cmbBatchNo.Text
+                            ' The logged amount is the percent or the cash amount as entered. Discount, tax
+                            ' and net total are logged as 0.
+                            amt = Val(txtBatchPercent.Text)
+                            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)VALUES('" & Replace(fappuserid, "'", "''") & "' , '" & Replace(s, "'", "''") & "' , '" & amt & "' , '" & "0" & "' , '" & "0" & "' , '" & "0" & "' , '" & Now.ToShortTimeString & "' , '" & Now.Date & "')"
 
 
-                v11Connection.Open()
-                v11DataAdapter.InsertCommand.ExecuteNonQuery()
-                v11Connection.Close()
-            End If
+                            v11Connection.Open()
+                            v11DataAdapter.InsertCommand.ExecuteNonQuery()
+                            v11Connection.Close()
+                        End If
                     End If
                 End If
             End If
-            Go_Selected = True
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Error")
 
             cmbBatchNo.Items.Remove(cmbBatchNo.Text)
 
+        Finally
+            Go_Selected = True
         End Try
     End Sub
     Private Sub APPLY_PRICE_CHANGE()

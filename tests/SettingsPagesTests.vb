@@ -167,6 +167,15 @@ Public Class SettingsPagesTests
         Assert.Equal("Student (0 Percent)", f.txtdnote.Text)
         Assert.Equal("Discount :: 10 %", f.lblDiscount.Text)
 
+        ' Update stores the chosen discount's note and lock and nothing else, logs it and shows it again.
+        f.txtdnote.Text = "for students"
+        f.chkDiscount_lock.Checked = True
+        f.txtdPercent.Text = "50"
+        f.cmdUpdate.PerformClick()
+        Assert.Equal({"for students", "Yes", "10"}, Row("SELECT fdnote, flocked, fdpercent FROM tbDiscount WHERE fdname = 'STUDENT (0 PERCENT)'").ItemArray.Select(Function(o) CStr(o)))
+        Assert.Equal(1, Rows("SELECT * FROM tbLOG WHERE factivity = 'Discount lock status set to: Yes'").Count)
+        Assert.Equal({"10", "for students"}, {f.txtdPercent.Text, f.txtdnote.Text})
+
         ShowPage(f, f.tabTax)
         f.cmbTaxName.Text = "vat"
         f.txttaxpercent.Text = "15"
@@ -359,6 +368,31 @@ Public Class SettingsPagesTests
         f.cmdQuery.PerformClick()
         Assert.Equal("", f.txtstocksold.Text)
         Assert.Equal("Not found...", f.txtui.Text)
+    End Sub
+
+    <Fact>
+    Public Sub PriceChangePageWorksAfterARefusedApply()
+        Dim f = OpenSettings("INSERT INTO tbStockType (fst) VALUES ('DRINKS'), ('STATIONERY')",
+                             "INSERT INTO tbStock (fstockid, fst) VALUES ('PEN01', 'STATIONERY'), ('TEA01', 'DRINKS')",
+                             "INSERT INTO tbMyShopType (ftypeid, ftypename, fstockid, fpreviousprice, fcostperitem) VALUES (1, 'BLUE PEN', 'PEN01', 2, 2.5)",
+                             "INSERT INTO tbStockPriceChangeBatch (fbatchno, fbatchstocktype, fbatchstockid, fbatchaction, fbatchpercent, fbatchdate, fbatchuid, freverse) VALUES ('UP1', 'STATIONERY', 'PEN01', 'Increment', 5, '2026-03-01 00:00:00', 'admin', 'No')")
+        ShowPage(f, f.tabPriceChange)
+        f.cmbBatchtype.SelectedIndex = 1
+        f.cmbBatchstockid.SelectedIndex = 0
+        f.cmbBatchAction.SelectedIndex = 0
+        f.txtBatchPercent.Text = "10"
+        f.chklpdt.SetItemChecked(0, True)
+        Answer("No")
+        f.cmdApply.PerformClick()
+        f.chklpdt.SetItemChecked(0, False)
+        f.cmdApply.PerformClick()
+        Assert.Equal("You have not selected any product to apply change price settings.", LastMessage())
+        Assert.Equal({"UP1"}, f.cmbBatchNo.Items.Cast(Of String))
+
+        f.cmbBatchtype.SelectedIndex = 0
+        Assert.Equal({"TEA01"}, f.cmbBatchstockid.Items.Cast(Of String))
+        f.cmbBatchNo.SelectedIndex = 0
+        Assert.Equal({"Increment", "5", "PEN01"}, {f.cmbBatchAction.Text, f.txtBatchPercent.Text, f.cmbBatchstockid.Text})
     End Sub
 
     <Fact>
