@@ -82,7 +82,6 @@ Partial Public Class frmPOS
     Private stockID As String = ""
     Private stockSold As Integer
     Private stockRemaining As Integer
-    Private stockType As String = ""
 
     Public Sub New()
         InitializeComponent()

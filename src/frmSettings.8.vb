@@ -1,5 +1,3 @@
-Imports System.Data.OleDb
-
 Partial Public Class frmSettings
     Inherits System.Windows.Forms.Form
 

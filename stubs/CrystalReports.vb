@@ -1,7 +1,6 @@
-' Stand-in for Crystal Reports (SAP Crystal Reports for .NET: CrystalDecisions.CrystalReports.Engine,
-' CrystalDecisions.ReportSource, CrystalDecisions.Shared, CrystalDecisions.Windows.Forms), a report
-' renderer that cannot be had here. It holds only the types and members the project's files use; the
-' viewer renders nothing but the name of the report it was given.
+' Stand-in for Crystal Reports, a report renderer that cannot be had here. It holds only the types
+' and members the project's files use; the viewer renders nothing but the name of the report it was
+' given.
 Option Strict On
 Option Explicit On
 
@@ -134,7 +133,6 @@ Namespace Global.CrystalDecisions.Windows.Forms
 
         Private ReadOnly _label As New Label()
         Private _reportSource As Object
-        Private _zoom As Integer = 100
 
         Public Sub New()
             _label.Dock = DockStyle.Fill
@@ -149,7 +147,7 @@ Namespace Global.CrystalDecisions.Windows.Forms
         Public Property SelectionFormula As String = ""
         Public Property ViewTimeSelectionFormula As String = ""
 
-        ''' <summary>A report file path (String), a ReportDocument, or Nothing.</summary>
+        ''' <summary>A report file path (String), a typed report (ReportClass), or Nothing.</summary>
         <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
         Public Property ReportSource() As Object
             Get
@@ -161,8 +159,8 @@ Namespace Global.CrystalDecisions.Windows.Forms
             End Set
         End Property
 
+        ''' <summary>The viewer shows no page, so there is nothing to zoom.</summary>
         Public Sub Zoom(ByVal zoomLevel As Integer)
-            _zoom = zoomLevel
         End Sub
 
         Public Overrides Sub Refresh()
@@ -178,10 +176,7 @@ Namespace Global.CrystalDecisions.Windows.Forms
                 Dim cut As Integer = path.LastIndexOfAny(New Char() {"\"c, "/"c})
                 Return path.Substring(cut + 1)
             End If
-            Dim typed As CrystalDecisions.CrystalReports.Engine.ReportClass =
-                TryCast(source, CrystalDecisions.CrystalReports.Engine.ReportClass)
-            If typed IsNot Nothing Then Return typed.ResourceName
-            Return source.GetType().Name
+            Return DirectCast(source, CrystalDecisions.CrystalReports.Engine.ReportClass).ResourceName
         End Function
     End Class
 

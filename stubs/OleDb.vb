@@ -153,16 +153,6 @@ Namespace Global.System.Data.OleDb
             End Using
         End Function
 
-        Public Function ExecuteScalar() As Object
-            Using c As SqliteCommand = ToSqlite("ExecuteScalar")
-                Return c.ExecuteScalar()
-            End Using
-        End Function
-
-        Public Function ExecuteReader() As Global.System.Data.Common.DbDataReader
-            Return ToSqlite("ExecuteReader").ExecuteReader()
-        End Function
-
         ' Builds the SQLite command: the Access dialect rewritten, ? markers named @p0, @p1, ...
         Friend Function ToSqlite(caller As String) As SqliteCommand
             If Connection Is Nothing OrElse Connection.State <> ConnectionState.Open Then
@@ -291,22 +281,14 @@ Namespace Global.System.Data.OleDb
             Return Fill(dataSet, "Table")
         End Function
 
-        Public Function Fill(dataSet As DataSet, srcTable As String) As Integer
-            Return Run(Function(da) da.Fill(dataSet, srcTable))
-        End Function
-
-        Public Function Fill(dataTable As DataTable) As Integer
-            Return Run(Function(da) da.Fill(dataTable))
-        End Function
-
         ' Opens a closed connection for the fill and closes it again; an open one stays open.
-        Private Function Run(work As Func(Of SqliteDataAdapter, Integer)) As Integer
+        Public Function Fill(dataSet As DataSet, srcTable As String) As Integer
             Dim conn As OleDbConnection = SelectCommand.Connection
             Dim wasClosed As Boolean = conn.State <> ConnectionState.Open
             If wasClosed Then conn.Open()
             Try
                 Using c As SqliteCommand = SelectCommand.ToSqlite("Fill"), da As New SqliteDataAdapter(c)
-                    Return work(da)
+                    Return da.Fill(dataSet, srcTable)
                 End Using
             Finally
                 If wasClosed Then conn.Close()

@@ -1,4 +1,5 @@
 Public Class DialogTests
+    Inherits SessionTest
 
     <Fact>
     Public Sub CustomersAreListedAddedAndRenamed()

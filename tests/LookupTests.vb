@@ -1,4 +1,5 @@
 Public Class LookupTests
+    Inherits SessionTest
 
     Private Function Pick(ByVal table As String, ByVal search As String, ByVal choose As Boolean) As DataGrid
         myTable = table

@@ -3,6 +3,7 @@
 ''' updated, deleted and previewed, each through the screen's own buttons, lists and menus.
 ''' </summary>
 Public Class PosTests
+    Inherits SessionTest
 
     ''' <summary>A fresh data file with four products (one locked), their stock, discounts, taxes and a customer; the screen open on it.</summary>
     Private Function OpenPos(Optional ByVal user As String = "admin") As frmPOS
@@ -46,7 +47,6 @@ Public Class PosTests
         Return r.Item(0) & "/" & r.Item(1)
     End Function
 
-    ' Issue 10, job 1
     <Fact>
     Public Sub OpensOnANewSaleAndCloses()
         Dim f As frmPOS = OpenPos()
@@ -67,7 +67,6 @@ Public Class PosTests
         Assert.True(f.IsDisposed)
     End Sub
 
-    ' Issue 10, job 2
     <Fact>
     Public Sub ChoosesAProductFromTheListTheLookupOrItsBarcode()
         Dim f As frmPOS = OpenPos()
@@ -95,7 +94,6 @@ Public Class PosTests
         f.Close()
     End Sub
 
-    ' Issue 10, job 3
     <Fact>
     Public Sub AddsLinesAndRefusesALockedProductOrNoQuantity()
         Dim f As frmPOS = OpenPos()
@@ -113,7 +111,6 @@ Public Class PosTests
         f.Close()
     End Sub
 
-    ' Issue 10, job 4
     <Fact>
     Public Sub AppliesItemAndSaleDiscountsAndTaxes()
         Dim f As frmPOS = OpenPos()
@@ -144,7 +141,6 @@ Public Class PosTests
         f.Close()
     End Sub
 
-    ' Issue 10, job 5
     <Fact>
     Public Sub RemovesALineAndChangesAQuantity()
         Dim f As frmPOS = OpenPos()
@@ -185,7 +181,6 @@ Public Class PosTests
         f.Close()
     End Sub
 
-    ' Issue 10, job 6
     <Fact>
     Public Sub TenderedAmountGivesTheChange()
         Dim f As frmPOS = OpenPos()
@@ -214,7 +209,6 @@ Public Class PosTests
         Return number
     End Function
 
-    ' Issue 11, job 1
     <Fact>
     Public Sub SavesAReceiptAndAnInvoice()
         Dim f As frmPOS = OpenPos()
@@ -241,7 +235,6 @@ Public Class PosTests
         f.Close()
     End Sub
 
-    ' Issue 11, job 2
     <Fact>
     Public Sub FindsASavedReceipt()
         Dim f As frmPOS = OpenPos()
@@ -263,7 +256,6 @@ Public Class PosTests
         f.Close()
     End Sub
 
-    ' Issue 11, job 3
     <Fact>
     Public Sub UpdatesAReceiptAndTurnsAnInvoiceIntoOne()
         Dim f As frmPOS = OpenPos()
@@ -297,7 +289,6 @@ Public Class PosTests
         f.Close()
     End Sub
 
-    ' Issue 11, job 4
     <Fact>
     Public Sub DeletesAReceiptOnceAndAnInvoiceWithoutStock()
         Dim f As frmPOS = OpenPos()
@@ -331,7 +322,6 @@ Public Class PosTests
         f.Close()
     End Sub
 
-    ' Issue 11, job 5
     <Fact>
     Public Sub PreviewsAndOpensTheCustomerAndStatusDialogs()
         Dim f As frmPOS = OpenPos()

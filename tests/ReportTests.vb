@@ -1,6 +1,7 @@
 Imports Mono.Data.Sqlite
 
 Public Class ReportTests
+    Inherits SessionTest
 
     ' Every report here runs over March 2026; rows sit on both bounds and just outside them.
     Private Shared ReadOnly FromDate As New Date(2026, 3, 1, 0, 0, 0)

@@ -1,4 +1,5 @@
 Public Class SettingsPagesTests
+    Inherits SessionTest
 
     Private Shared ReadOnly Hidden As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
 

@@ -1,4 +1,5 @@
 Public Class SettingsViewTests
+    Inherits SessionTest
 
     Private Function OpenSettings() As frmSettings
         NewSession()

@@ -1,4 +1,5 @@
 Public Class StartTests
+    Inherits SessionTest
 
     <Fact>
     Public Sub UnknownUserIsRefused()

@@ -18,7 +18,7 @@ Public Module TestSupport
     ''' user: the file is made from the schema and the user's flags are loaded.
     ''' </summary>
     Public Function NewSession(Optional ByVal user As String = "admin") As Boolean
-        If DataFile IsNot Nothing Then IO.File.Delete(DataFile)
+        RemoveDataFiles()
         DataFile = IO.Path.Combine(IO.Path.GetTempPath(), "welmevo-test-" & Guid.NewGuid().ToString("N") & ".db")
         Welmevo.My.MySettings.Default._dbcon = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & DataFile
         Messages.Clear()
@@ -31,6 +31,15 @@ Public Module TestSupport
         End If
         Return StartSession(user)
     End Function
+
+    ''' <summary>Removes the session's data file and the files named after it (the cyber cafe data).</summary>
+    Public Sub RemoveDataFiles()
+        If DataFile Is Nothing Then Return
+        For Each file As String In IO.Directory.GetFiles(IO.Path.GetDirectoryName(DataFile), IO.Path.GetFileName(DataFile) & "*")
+            IO.File.Delete(file)
+        Next
+        DataFile = Nothing
+    End Sub
 
     ''' <summary>Presses this button ("Yes", "No", "OK") on the next message box; unanswered boxes get their first button.</summary>
     Public Sub Answer(ByVal buttonText As String)
@@ -106,3 +115,13 @@ Public Module TestSupport
     End Function
 
 End Module
+
+''' <summary>Base of the test classes that open a session: after each test, its data files are removed.</summary>
+Public MustInherit Class SessionTest
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        RemoveDataFiles()
+    End Sub
+
+End Class
