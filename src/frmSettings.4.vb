@@ -46,27 +46,11 @@ Partial Public Class frmSettings
         Else
           type_locked = "No"
         End If
-        v11DataAdapter.UpdateCommand.CommandText = "UPDATE tbDiscount SET fdnote = ?, flocked = ? WHERE fdname = ?"
-        v11DataAdapter.UpdateCommand.Parameters.Clear()
-        v11DataAdapter.UpdateCommand.Parameters.AddWithValue("?", Trim(txtdnote.Text))
-        v11DataAdapter.UpdateCommand.Parameters.AddWithValue("?", type_locked)
-        v11DataAdapter.UpdateCommand.Parameters.AddWithValue("?", Trim(cmbDiscountName.Text))
-        v11Connection.Open()
-        v11DataAdapter.UpdateCommand.ExecuteNonQuery()
-        v11Connection.Close()
-        v11DataAdapter.UpdateCommand.Parameters.Clear()
+        Run_Command(v11DataAdapter.UpdateCommand, "UPDATE tbDiscount SET fdnote = ?, flocked = ? WHERE fdname = ?", Trim(txtdnote.Text), type_locked, Trim(cmbDiscountName.Text))
         MsgBox("Lock status and Note of Discount has been updated successfully.", MsgBoxStyle.Information, "Updated")
         If floggingstatus = "Yes" Then
-          v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)VALUES(? , ? , '0' , '0' , '0' , '0' , ? , ?)"
-          v11DataAdapter.InsertCommand.Parameters.Clear()
-          v11DataAdapter.InsertCommand.Parameters.AddWithValue("?", fappuserid & "")
-          v11DataAdapter.InsertCommand.Parameters.AddWithValue("?", "Discount lock status set to: " & type_locked)
-          v11DataAdapter.InsertCommand.Parameters.AddWithValue("?", Now.ToShortTimeString)
-          v11DataAdapter.InsertCommand.Parameters.AddWithValue("?", CStr(Now.Date))
-          v11Connection.Open()
-          v11DataAdapter.InsertCommand.ExecuteNonQuery()
-          v11Connection.Close()
-          v11DataAdapter.InsertCommand.Parameters.Clear()
+          Run_Command(v11DataAdapter.InsertCommand, "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)VALUES(? , ? , '0' , '0' , '0' , '0' , ? , ?)",
+                      fappuserid & "", "Discount lock status set to: " & type_locked, Now.ToShortTimeString, CStr(Now.Date))
         End If
         cmdQuery_Click(sender, e)
       ElseIf accountTypeSettings = 16 Then

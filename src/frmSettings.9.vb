@@ -307,14 +307,20 @@ Partial Public Class frmSettings
     ''' stores none, so that products without a barcode do not match each other.
     ''' </summary>
     Private Sub Save_Barcode()
-        v11DataAdapter.UpdateCommand.CommandText = "UPDATE tbMyShopType SET fbarcodeno = ? WHERE ftypeid = ?"
-        v11DataAdapter.UpdateCommand.Parameters.Clear()
-        v11DataAdapter.UpdateCommand.Parameters.AddWithValue("?", IIf(Trim(txtBarcodeNo.Text) = "", DBNull.Value, Trim(txtBarcodeNo.Text)))
-        v11DataAdapter.UpdateCommand.Parameters.AddWithValue("?", Val(txtMSID.Text))
+        Run_Command(v11DataAdapter.UpdateCommand, "UPDATE tbMyShopType SET fbarcodeno = ? WHERE ftypeid = ?", IIf(Trim(txtBarcodeNo.Text) = "", DBNull.Value, Trim(txtBarcodeNo.Text)), Val(txtMSID.Text))
+    End Sub
+
+    ''' <summary>Runs the SQL through the adapter's command with the ? values in order.</summary>
+    Private Sub Run_Command(ByVal command As System.Data.OleDb.OleDbCommand, ByVal sql As String, ByVal ParamArray values() As Object)
+        command.CommandText = sql
+        command.Parameters.Clear()
+        For Each value As Object In values
+            command.Parameters.AddWithValue("?", value)
+        Next
         v11Connection.Open()
-        v11DataAdapter.UpdateCommand.ExecuteNonQuery()
+        command.ExecuteNonQuery()
         v11Connection.Close()
-        v11DataAdapter.UpdateCommand.Parameters.Clear()
+        command.Parameters.Clear()
     End Sub
 
 End Class
