@@ -516,6 +516,7 @@ Partial Public Class frmPOS
                 Next
             End If
         Catch ex As Exception
+            If v11Connection.State = ConnectionState.Open Then v11Connection.Close()
             MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
         End Try
 
