@@ -97,15 +97,15 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            ' OleDb binds ? by position, so this one value fills the LIKE pattern. The leading %
-            ' lets any user id that ends with the combo text match.
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            ' OleDb binds ? by position, so this one value fills the LIKE pattern: the chosen user
+            ' id, or every user when none is chosen.
+            .Parameters.AddWithValue("?", UserPattern())
             ' dateTo.Value carries the picker's time of day, so the upper bound stops at that
             ' time, not at the end of the day. Receipts with status Deleted or Invoice are left
             ' out of every receipt total.
             .CommandText = "SELECT ftax FROM tbReceipt WHERE fuserid LIKE ?" & _
-            " and fstatus NOT IN ('Deleted','Invoice') and fdate >= #" & Me.dateFrom.Value & _
-            "# and fdate <= #" & Me.dateTo.Value & "#"  'query the database
+            " and fstatus NOT IN ('Deleted','Invoice') and fdate >= #" & AccessDate(Me.dateFrom.Value) & _
+            "# and fdate <= #" & AccessDate(Me.dateTo.Value) & "#"  'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             ' Every query in this region reuses the adapter's one command, so its parameter is
             ' cleared after the fill as well as before it.
@@ -121,10 +121,10 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT ftax FROM tbReceiptDetails WHERE fuserid LIKE ?" & _
-            " and fstatus NOT IN ('Deleted','Invoice') and fdate >= #" & Me.dateFrom.Value & _
-            "# and fdate <= #" & Me.dateTo.Value & "#"  'query the database
+            " and fstatus NOT IN ('Deleted','Invoice') and fdate >= #" & AccessDate(Me.dateFrom.Value) & _
+            "# and fdate <= #" & AccessDate(Me.dateTo.Value) & "#"  'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             dt = v11DataSet.Tables(0) 'the first table
@@ -151,10 +151,10 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fdiscount FROM tbReceipt WHERE fuserid LIKE ?" & _
-            " and fstatus NOT IN ('Deleted','Invoice') and fdate >= #" & Me.dateFrom.Value & _
-            "# and fdate <= #" & Me.dateTo.Value & "#"   'query the database
+            " and fstatus NOT IN ('Deleted','Invoice') and fdate >= #" & AccessDate(Me.dateFrom.Value) & _
+            "# and fdate <= #" & AccessDate(Me.dateTo.Value) & "#"   'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             arr = v11DataSet.Tables(0) 'the first table
@@ -168,10 +168,10 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fdiscount FROM tbReceiptDetails WHERE fuserid LIKE ?" & _
-            " and fstatus NOT IN ('Deleted','Invoice') and fdate >= #" & Me.dateFrom.Value & _
-            "# and fdate <= #" & Me.dateTo.Value & "#"   'query the database
+            " and fstatus NOT IN ('Deleted','Invoice') and fdate >= #" & AccessDate(Me.dateFrom.Value) & _
+            "# and fdate <= #" & AccessDate(Me.dateTo.Value) & "#"   'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             dt = v11DataSet.Tables(0) 'the first table
@@ -196,10 +196,10 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fnettotal FROM tbReceipt WHERE fuserid LIKE ?" & _
-            " and fstatus NOT IN ('Deleted','Invoice') and fdate >= #" & Me.dateFrom.Value & _
-            "# and fdate <= #" & Me.dateTo.Value & "#"  'query the database
+            " and fstatus NOT IN ('Deleted','Invoice') and fdate >= #" & AccessDate(Me.dateFrom.Value) & _
+            "# and fdate <= #" & AccessDate(Me.dateTo.Value) & "#"  'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             dt = v11DataSet.Tables(0) 'the first table
@@ -223,9 +223,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT f_AMOUNT FROM tbOpeningStock WHERE f_USERID LIKE ?" & _
-            " and f_DATE <= #" & Me.dateFrom.Value & "#"  'query the database
+            " and f_DATE <= #" & AccessDate(Me.dateFrom.Value) & "#"  'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             dt = v11DataSet.Tables(0) 'the first table
@@ -238,9 +238,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fpAmount FROM tbPurchases WHERE fuserid LIKE ?" & _
-            " and fpDate < #" & Me.dateFrom.Value & "#"  'query the database
+            " and fpDate < #" & AccessDate(Me.dateFrom.Value) & "#"  'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             arr = v11DataSet.Tables(0) 'the first table
@@ -263,9 +263,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT f_AMOUNT FROM tbOpeningStock WHERE f_USERID LIKE ?" & _
-            " and f_DATE > #" & Me.dateFrom.Value & "#"  'query the database
+            " and f_DATE > #" & AccessDate(Me.dateFrom.Value) & "#"  'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             dt = v11DataSet.Tables(0) 'the first table
@@ -278,9 +278,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fpAmount FROM tbPurchases WHERE fuserid LIKE ?" & _
-            " and fpDate >= #" & Me.dateFrom.Value & "# and fpDate <= #" & Me.dateTo.Value & _
+            " and fpDate >= #" & AccessDate(Me.dateFrom.Value) & "# and fpDate <= #" & AccessDate(Me.dateTo.Value) & _
             "#"  'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
@@ -304,9 +304,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT f_AMOUNT FROM tbCarriageInward WHERE f_USERID LIKE ?" & _
-            " and f_DATE >= #" & Me.dateFrom.Value & "# and f_DATE <= #" & Me.dateTo.Value & "#"   'query the database
+            " and f_DATE >= #" & AccessDate(Me.dateFrom.Value) & "# and f_DATE <= #" & AccessDate(Me.dateTo.Value) & "#"   'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             dt = v11DataSet.Tables(0) 'the first table
@@ -318,9 +318,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fpCarriageInward FROM tbPurchases WHERE fuserid LIKE ?" & _
-            " and fpDate >= #" & Me.dateFrom.Value & "# and fpDate <= #" & Me.dateTo.Value & _
+            " and fpDate >= #" & AccessDate(Me.dateFrom.Value) & "# and fpDate <= #" & AccessDate(Me.dateTo.Value) & _
             "#"  'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
@@ -347,9 +347,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fpAmount FROM tbPurchases WHERE fuserid LIKE ?" & _
-            " and fpDate < #" & Me.dateFrom.Value & "#"  'query the database
+            " and fpDate < #" & AccessDate(Me.dateFrom.Value) & "#"  'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             arr = v11DataSet.Tables(0) 'the first table
@@ -361,9 +361,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT f_AMOUNT FROM tbOpeningStock WHERE f_USERID LIKE ?" & _
-            " and f_DATE > #" & Me.dateFrom.Value & "#"  'query the database
+            " and f_DATE > #" & AccessDate(Me.dateFrom.Value) & "#"  'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             dt = v11DataSet.Tables(0) 'the first table
@@ -375,9 +375,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fpAmount FROM tbPurchases WHERE fuserid LIKE ?" & _
-            " and fpDate >= #" & Me.dateFrom.Value & "# and fpDate <= #" & Me.dateTo.Value & _
+            " and fpDate >= #" & AccessDate(Me.dateFrom.Value) & "# and fpDate <= #" & AccessDate(Me.dateTo.Value) & _
             "#"  'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
@@ -392,10 +392,10 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fnettotal FROM tbReceipt WHERE fuserid LIKE ?" & _
-            " and fstatus not in ('Deleted','Invoice') and fdate >= #" & Me.dateFrom.Value & _
-            "# and fdate <= #" & Me.dateTo.Value & "#"  'query the database
+            " and fstatus not in ('Deleted','Invoice') and fdate >= #" & AccessDate(Me.dateFrom.Value) & _
+            "# and fdate <= #" & AccessDate(Me.dateTo.Value) & "#"  'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             NaT = v11DataSet.Tables(0) 'the first table
@@ -426,9 +426,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fdiscount FROM tbCYBER WHERE fuserid LIKE ?" & _
-            " and fdate >= #" & Me.dateFrom.Value & "# and fdate <= #" & Me.dateTo.Value & "#"   'query the database
+            " and fdate >= #" & AccessDate(Me.dateFrom.Value) & "# and fdate <= #" & AccessDate(Me.dateTo.Value) & "#"   'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             cyb = v11DataSet.Tables(0) 'the first table
@@ -440,9 +440,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fdiscount FROM tbPRINTBW WHERE fuserid LIKE ?" & _
-            " and fdate >= #" & Me.dateFrom.Value & "# and fdate <= #" & Me.dateTo.Value & "#"   'query the database
+            " and fdate >= #" & AccessDate(Me.dateFrom.Value) & "# and fdate <= #" & AccessDate(Me.dateTo.Value) & "#"   'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             bw = v11DataSet.Tables(0) 'the first table
@@ -454,9 +454,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fdiscount FROM tbPRINTC WHERE fuserid LIKE ?" & _
-            " and fdate >= #" & Me.dateFrom.Value & "# and fdate <= #" & Me.dateTo.Value & "#"   'query the database
+            " and fdate >= #" & AccessDate(Me.dateFrom.Value) & "# and fdate <= #" & AccessDate(Me.dateTo.Value) & "#"   'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             cc = v11DataSet.Tables(0) 'the first table
@@ -468,9 +468,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fdiscount FROM tbSCAN WHERE fuserid LIKE ?" & _
-            " and fdate >= #" & Me.dateFrom.Value & "# and fdate <= #" & Me.dateTo.Value & "#"   'query the database
+            " and fdate >= #" & AccessDate(Me.dateFrom.Value) & "# and fdate <= #" & AccessDate(Me.dateTo.Value) & "#"   'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             sc = v11DataSet.Tables(0) 'the first table
@@ -482,9 +482,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fdiscount FROM tbTYPESETTING WHERE fuserid LIKE ?" & _
-            " and fdate >= #" & Me.dateFrom.Value & "# and fdate <= #" & Me.dateTo.Value & "#"   'query the database
+            " and fdate >= #" & AccessDate(Me.dateFrom.Value) & "# and fdate <= #" & AccessDate(Me.dateTo.Value) & "#"   'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             tsdiff = v11DataSet.Tables(0) 'the first table
@@ -496,9 +496,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fdiscount FROM tbBINDING WHERE fuserid LIKE ?" & _
-            " and fdate >= #" & Me.dateFrom.Value & "# and fdate <= #" & Me.dateTo.Value & "#"   'query the database
+            " and fdate >= #" & AccessDate(Me.dateFrom.Value) & "# and fdate <= #" & AccessDate(Me.dateTo.Value) & "#"   'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             bd = v11DataSet.Tables(0) 'the first table
@@ -510,9 +510,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fdiscount FROM tbLAMINATE WHERE fuserid LIKE ?" & _
-            " and fdate >= #" & Me.dateFrom.Value & "# and fdate <= #" & Me.dateTo.Value & "#"   'query the database
+            " and fdate >= #" & AccessDate(Me.dateFrom.Value) & "# and fdate <= #" & AccessDate(Me.dateTo.Value) & "#"   'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             ld = v11DataSet.Tables(0) 'the first table
@@ -524,9 +524,9 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & Me.cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .CommandText = "SELECT fdiscount FROM tbPHOTOCOPY WHERE fuserid LIKE ?" & _
-            " and fdate >= #" & Me.dateFrom.Value & "# and fdate <= #" & Me.dateTo.Value & "#"   'query the database
+            " and fdate >= #" & AccessDate(Me.dateFrom.Value) & "# and fdate <= #" & AccessDate(Me.dateTo.Value) & "#"   'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
             pd = v11DataSet.Tables(0) 'the first table

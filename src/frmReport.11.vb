@@ -11,9 +11,9 @@ Partial Public Class frmReport
         v11DataAdapter.SelectCommand.CommandText = sql
         v11DataAdapter.SelectCommand.Parameters.Clear()
         ' OLE DB binds ? markers by position, not by name, so the three parameters must be added
-        ' in the order the markers appear. The leading % makes the match "ends with": "7" matches
-        ' "7" and "17", and an empty box matches every user.
-        v11DataAdapter.SelectCommand.Parameters.AddWithValue("@userid", "%" & cmbUserID.Text)
+        ' in the order the markers appear. "7" matches only user "7", not "17"; an empty box
+        ' matches every user.
+        v11DataAdapter.SelectCommand.Parameters.AddWithValue("@userid", UserPattern())
         v11DataAdapter.SelectCommand.Parameters.Add("@from", OleDbType.Date).Value = dateFrom.Value
         v11DataAdapter.SelectCommand.Parameters.Add("@to", OleDbType.Date).Value = dateTo.Value
         v11DataAdapter.Fill(v11DataSet)
@@ -42,7 +42,7 @@ Partial Public Class frmReport
         sql = "SELECT f_AMOUNT FROM tbCash WHERE f_USERID LIKE ? and f_DATE >= ? and f_DATE <= ?"
         v11DataAdapter.SelectCommand.CommandText = sql
         v11DataAdapter.SelectCommand.Parameters.Clear()
-        v11DataAdapter.SelectCommand.Parameters.AddWithValue("@userid", "%" & cmbUserID.Text)
+        v11DataAdapter.SelectCommand.Parameters.AddWithValue("@userid", UserPattern())
         v11DataAdapter.SelectCommand.Parameters.Add("@from", OleDbType.Date).Value = dateFrom.Value
         v11DataAdapter.SelectCommand.Parameters.Add("@to", OleDbType.Date).Value = dateTo.Value
         v11DataAdapter.Fill(v11DataSet)
@@ -63,7 +63,7 @@ Partial Public Class frmReport
         sql = "SELECT f_AMOUNT FROM tbLoan WHERE f_USERID LIKE ? and f_DATE >= ? and f_DATE <= ?"
         v11DataAdapter.SelectCommand.CommandText = sql
         v11DataAdapter.SelectCommand.Parameters.Clear()
-        v11DataAdapter.SelectCommand.Parameters.AddWithValue("@userid", "%" & cmbUserID.Text)
+        v11DataAdapter.SelectCommand.Parameters.AddWithValue("@userid", UserPattern())
         v11DataAdapter.SelectCommand.Parameters.Add("@from", OleDbType.Date).Value = dateFrom.Value
         v11DataAdapter.SelectCommand.Parameters.Add("@to", OleDbType.Date).Value = dateTo.Value
         v11DataAdapter.Fill(v11DataSet)

@@ -21,6 +21,22 @@ Partial Public Class frmReport
     End Sub
 
     ''' <summary>
+    ''' The LIKE pattern of the report queries' user filter: the chosen user id alone, or "%"
+    ''' (every user) when the box is empty.
+    ''' </summary>
+    Private Function UserPattern() As String
+        Return If(cmbUserID.Text = "", "%", cmbUserID.Text)
+    End Function
+
+    ''' <summary>
+    ''' A picker's date and time as text for an Access #date# literal, in a form that Access reads
+    ''' the same way whatever the regional settings.
+    ''' </summary>
+    Private Function AccessDate(ByVal d As Date) As String
+        Return d.ToString("yyyy-MM-dd HH:mm:ss", Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>
     ''' The receipt statuses (tbReceiptStatus), after an empty entry that means every status.
     ''' </summary>
     Private Sub GetReceiptStatus()
@@ -79,7 +95,7 @@ Partial Public Class frmReport
         With v11DataAdapter.SelectCommand
             .CommandText = selectSql
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .Parameters.AddWithValue("?", dateFrom.Value)
             .Parameters.AddWithValue("?", dateTo.Value)
             v11DataAdapter.Fill(v11DataSet)

@@ -83,10 +83,9 @@ Partial Public Class frmReport
         Dim recordCountIndex As Integer, totalRecords As Integer
         Dim tempDataTable As DataTable
         v11DataSet.Reset()
-        ' There is a wildcard only before the user text, so ids that end with it also match. Empty
-        ' text becomes LIKE '%' and matches every user. Both date bounds are inclusive and include
-        ' the pickers' time of day.
-        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbCYBER WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# ORDER BY fdate ASC"
+        ' Only the chosen user id matches; empty text becomes LIKE '%' and matches every user.
+        ' Both date bounds are inclusive and include the pickers' time of day.
+        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbCYBER WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# ORDER BY fdate ASC"
         v11DataAdapter.Fill(v11DataSet)
 
         tempDataTable = v11DataSet.Tables(0)
@@ -160,7 +159,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         ' Rows are sorted by date and then by time, so the running total follows the order of
         ' sales within a day.
-        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbPRINTBW WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# ORDER BY fdate, ftime ASC"
+        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbPRINTBW WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# ORDER BY fdate, ftime ASC"
         v11DataAdapter.Fill(v11DataSet)
 
         tempDataTable = v11DataSet.Tables(0)
@@ -239,7 +238,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         ' This is the same filter as the other fetches, but on tbPRINTC. The running total
         ' restarts at zero for each fetch.
-        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbPRINTC WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# ORDER BY fdate, ftime ASC"
+        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbPRINTC WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# ORDER BY fdate, ftime ASC"
         v11DataAdapter.Fill(v11DataSet)
 
         tempDataTable = v11DataSet.Tables(0)
@@ -310,7 +309,7 @@ Partial Public Class frmReport
         Dim recordCountIndex As Integer, totalRecords As Integer
         Dim tempDataTable As DataTable
         v11DataSet.Reset()
-        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbSCAN WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# ORDER BY fdate, ftime ASC"
+        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbSCAN WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# ORDER BY fdate, ftime ASC"
         v11DataAdapter.Fill(v11DataSet)
 
         tempDataTable = v11DataSet.Tables(0)

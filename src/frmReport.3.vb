@@ -19,10 +19,9 @@ Partial Public Class frmReport
             ' follow the order of the ? marks in the SQL text.
             .CommandText = "SELECT * FROM tbTYPESETTING WHERE fuserid LIKE ? and fdate >= ? and fdate <= ? ORDER BY fdate,ftime ASC"
             .Parameters.Clear()
-            ' The pattern has a wildcard only at the front, so "ANA" matches "ANA" and "XANA" but
-            ' not "ANAX". An empty combo gives "%", which matches every user except rows whose
-            ' fuserid is null.
-            .Parameters.AddWithValue("?", "%" & cmbUserID.Text)
+            ' "ANA" matches "ANA" only, not "XANA" or "ANAX". An empty combo gives "%", which
+            ' matches every user except rows whose fuserid is null.
+            .Parameters.AddWithValue("?", UserPattern())
             ' DateTimePicker.Value holds the time of day as well as the date, so both bounds are
             ' compared with that time included.
             .Parameters.Add("?", OleDbType.Date).Value = dateFrom.Value
@@ -132,7 +131,7 @@ Partial Public Class frmReport
             ' the table's layout.
             .CommandText = "SELECT freceiptno,famt,fdiscount,ftax,fnettotal,fcustomer,fstatus,fdate,ftime,fuserid FROM tbReceipt WHERE fuserid LIKE ? and fstatus LIKE ? and fcustomer LIKE ? and fdate >= ? and fdate <= ? ORDER BY fdate, ftime ASC"
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             ' Status and customer text are trimmed before matching, but the user id is not, so a
             ' trailing space typed in the user box becomes part of the pattern.
             .Parameters.AddWithValue("?", "%" & Trim(cmbTransactionStatus.Text))
@@ -230,7 +229,7 @@ Partial Public Class frmReport
             ' SELECT * ties the Item indexes below to tbBINDING's column order.
             .CommandText = "SELECT * FROM tbBINDING WHERE fuserid LIKE ? and fdate >= ? and fdate <= ? ORDER BY fdate,ftime ASC"
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .Parameters.Add("?", OleDbType.Date).Value = dateFrom.Value
             .Parameters.Add("?", OleDbType.Date).Value = dateTo.Value
 
@@ -327,7 +326,7 @@ Partial Public Class frmReport
             ' SELECT * ties the Item indexes below to tbLAMINATE's column order.
             .CommandText = "SELECT * FROM tbLAMINATE WHERE fuserid LIKE ? and fdate >= ? and fdate <= ? ORDER BY fdate, ftime ASC"
             .Parameters.Clear()
-            .Parameters.AddWithValue("?", "%" & cmbUserID.Text)
+            .Parameters.AddWithValue("?", UserPattern())
             .Parameters.Add("?", OleDbType.Date).Value = dateFrom.Value
             .Parameters.Add("?", OleDbType.Date).Value = dateTo.Value
 

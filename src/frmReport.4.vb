@@ -10,7 +10,7 @@ Partial Public Class frmReport
         Dim cmd As OleDbCommand = v11DataAdapter.SelectCommand
 
         '----- obtain sales -------
-        cmd.CommandText = "SELECT * FROM tbPHOTOCOPY WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# ORDER BY fdate, ftime ASC"
+        cmd.CommandText = "SELECT * FROM tbPHOTOCOPY WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# ORDER BY fdate, ftime ASC"
         v11DataAdapter.Fill(v11DataSet)
         Dim SalesTbl As DataTable = v11DataSet.Tables(0)
         ' With no rows, notfrows - 1 is -1, so the arrays below are empty and neither loop runs.
@@ -80,7 +80,7 @@ Partial Public Class frmReport
         Dim cmd As OleDbCommand = v11DataAdapter.SelectCommand
 
         '----- obtain sales -------
-        cmd.CommandText = "SELECT * FROM tbMISCELLANEOUS WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# ORDER BY fdate, ftime ASC"
+        cmd.CommandText = "SELECT * FROM tbMISCELLANEOUS WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# ORDER BY fdate, ftime ASC"
         v11DataAdapter.Fill(v11DataSet)
         Dim SalesTbl As DataTable = v11DataSet.Tables(0)
         Dim notfrows As Integer = SalesTbl.Rows.Count
@@ -140,7 +140,7 @@ Partial Public Class frmReport
         Dim cmd As OleDbCommand = v11DataAdapter.SelectCommand
 
         '----- obtain sales -------
-        cmd.CommandText = "SELECT * FROM tbEXPENSE WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# ORDER BY fdate, ftime ASC"
+        cmd.CommandText = "SELECT * FROM tbEXPENSE WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# ORDER BY fdate, ftime ASC"
         v11DataAdapter.Fill(v11DataSet)
         Dim SalesTbl As DataTable = v11DataSet.Tables(0)
         Dim notfrows As Integer = SalesTbl.Rows.Count
@@ -216,7 +216,7 @@ Partial Public Class frmReport
             Dim cmd As OleDbCommand = v11DataAdapter.SelectCommand
 
             '----- obtain sales -------
-            cmd.CommandText = "SELECT fnettotal FROM tbReceiptDetails WHERE fID = '" & Replace(fcustid(j), "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# and fstatus NOT IN ('Deleted','Invoice')"
+            cmd.CommandText = "SELECT fnettotal FROM tbReceiptDetails WHERE fID = '" & Replace(fcustid(j), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# and fstatus NOT IN ('Deleted','Invoice')"
             v11DataAdapter.Fill(v11DataSet)
             SalesTbl2 = v11DataSet.Tables(0)
             no_of_rows = SalesTbl2.Rows.Count
@@ -240,7 +240,7 @@ Partial Public Class frmReport
         Dim cmd As OleDbCommand = v11DataAdapter.SelectCommand
 
         '----- obtain sales -------
-        cmd.CommandText = "SELECT freceiptno,ftypename,fnettotal,fdate, fstatus FROM tbReceiptDetails WHERE fID = '" & Replace(Trim(cmbCustomerID.Text), "'", "''") & "' and fstatus LIKE '%" & Replace(Trim(cmbTransactionStatus.Text), "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# order by fstatus, fdate"
+        cmd.CommandText = "SELECT freceiptno,ftypename,fnettotal,fdate, fstatus FROM tbReceiptDetails WHERE fID = '" & Replace(Trim(cmbCustomerID.Text), "'", "''") & "' and fstatus LIKE '%" & Replace(Trim(cmbTransactionStatus.Text), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# order by fstatus, fdate"
         v11DataAdapter.Fill(v11DataSet)
         Dim SalesTbl As DataTable = v11DataSet.Tables(0)
         Dim notfrows As Integer = SalesTbl.Rows.Count

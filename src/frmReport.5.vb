@@ -6,8 +6,9 @@ Partial Public Class frmReport
 
     ''' <summary>
     ''' Builds the summary for the operator, status and date range on the form, writes one row to
-    ''' rptsummary and stores the range in tbOFFICE. User and status are matched with LIKE '%text',
-    ''' so an empty combo matches every non-null value. Both date bounds are inclusive.
+    ''' rptsummary and stores the range in tbOFFICE. The user is matched as chosen and the status
+    ''' with LIKE '%text'; an empty combo matches every non-null value. Both date bounds are
+    ''' inclusive.
     ''' </summary>
     Private Sub FETCH_SUMMARY()
         'FETCH SQL INTO TABLE FOR REPORT
@@ -81,8 +82,8 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         'FETCH DATA
-        v11DataAdapter.SelectCommand.CommandText = "SELECT fnettotal FROM tbReceipt WHERE fuserid LIKE '%" & _
-        Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# and fstatus like '%" & _
+        v11DataAdapter.SelectCommand.CommandText = "SELECT fnettotal FROM tbReceipt WHERE fuserid LIKE '" & _
+        Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# and fstatus like '%" & _
         Replace(cmbTransactionStatus.Text, "'", "''") & "'"
         Call v11DataAdapter.Fill(v11DataSet)
 
@@ -129,9 +130,9 @@ Partial Public Class frmReport
 
         For ctrmyshop = 0 To ctrmyshopitemget - 1
             v11DataSet.Reset()
-            v11DataAdapter.SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbReceiptDetails WHERE fuserid LIKE '%" & _
-            Replace(cmbUserID.Text, "'", "''") & "' and ftypeid= " & myshoptype(ctrmyshop) & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & _
-             dateTo.Value & "#  and fstatus like '%" & Replace(cmbTransactionStatus.Text, "'", "''") & "'"
+            v11DataAdapter.SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbReceiptDetails WHERE fuserid LIKE '" & _
+            Replace(UserPattern(), "'", "''") & "' and ftypeid= " & myshoptype(ctrmyshop) & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & _
+             AccessDate(dateTo.Value) & "#  and fstatus like '%" & Replace(cmbTransactionStatus.Text, "'", "''") & "'"
 
             Call v11DataAdapter.Fill(v11DataSet)
             ItemTable = v11DataSet.Tables(0)
@@ -165,8 +166,8 @@ Partial Public Class frmReport
         ' The service tables from here on are filtered by user and date only; status applies just
         ' to tbReceipt and tbReceiptDetails.
         v11DataAdapter.SelectCommand.CommandText = _
-"SELECT fnettotal,fdiscount,ftax FROM tbCYBER WHERE fuserid LIKE '%" & _
-        Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+"SELECT fnettotal,fdiscount,ftax FROM tbCYBER WHERE fuserid LIKE '" & _
+        Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
 
         Call v11DataAdapter.Fill(v11DataSet)
         v11DataTable = v11DataSet.Tables(0)
@@ -183,8 +184,8 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         v11DataAdapter.SelectCommand.CommandText = _
-        "SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPRINTBW WHERE fuserid LIKE '%" & _
-        Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+        "SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPRINTBW WHERE fuserid LIKE '" & _
+        Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
 
         Call v11DataAdapter.Fill(v11DataSet)
         v11DataTable = v11DataSet.Tables(0)
@@ -201,8 +202,8 @@ Partial Public Class frmReport
 
         v11DataSet.Reset()
 
-        v11DataAdapter.SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPRINTC WHERE fuserid LIKE '%" & _
-        Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+        v11DataAdapter.SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPRINTC WHERE fuserid LIKE '" & _
+        Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
 
         Call v11DataAdapter.Fill(v11DataSet)
         v11DataTable = v11DataSet.Tables(0)
@@ -217,8 +218,8 @@ Partial Public Class frmReport
 
         v11DataSet.Reset()
 
-        v11DataAdapter.SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbSCAN WHERE fuserid LIKE '%" & _
-        Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+        v11DataAdapter.SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbSCAN WHERE fuserid LIKE '" & _
+        Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
 
         Call v11DataAdapter.Fill(v11DataSet)
         v11DataTable = v11DataSet.Tables(0)
@@ -233,8 +234,8 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         v11DataAdapter.SelectCommand.CommandText = _
-"SELECT fnettotal,fdiscount,ftax FROM tbTYPESETTING WHERE fuserid LIKE '%" & _
-        Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+"SELECT fnettotal,fdiscount,ftax FROM tbTYPESETTING WHERE fuserid LIKE '" & _
+        Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
 
         Call v11DataAdapter.Fill(v11DataSet)
         v11DataTable = v11DataSet.Tables(0)
@@ -249,8 +250,8 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         v11DataAdapter.SelectCommand.CommandText = _
-"SELECT fnettotal,fdiscount,ftax FROM tbBINDING WHERE fuserid LIKE '%" & _
-        Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+"SELECT fnettotal,fdiscount,ftax FROM tbBINDING WHERE fuserid LIKE '" & _
+        Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
 
         Call v11DataAdapter.Fill(v11DataSet)
         v11DataTable = v11DataSet.Tables(0)
@@ -265,8 +266,8 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         v11DataAdapter.SelectCommand.CommandText = _
-"SELECT fnettotal,fdiscount,ftax FROM tbLAMINATE WHERE fuserid LIKE '%" & _
-        Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+"SELECT fnettotal,fdiscount,ftax FROM tbLAMINATE WHERE fuserid LIKE '" & _
+        Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
 
         Call v11DataAdapter.Fill(v11DataSet)
         v11DataTable = v11DataSet.Tables(0)
@@ -281,8 +282,8 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         v11DataAdapter.SelectCommand.CommandText = _
-"SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPHOTOCOPY WHERE fuserid LIKE '%" & _
-        Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+"SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPHOTOCOPY WHERE fuserid LIKE '" & _
+        Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
 
         Call v11DataAdapter.Fill(v11DataSet)
         v11DataTable = v11DataSet.Tables(0)
@@ -297,8 +298,8 @@ Partial Public Class frmReport
 
         v11DataSet.Reset()
 
-        v11DataAdapter.SelectCommand.CommandText = "SELECT fnettotal FROM tbMISCELLANEOUS WHERE fuserid LIKE '%" & _
-        Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+        v11DataAdapter.SelectCommand.CommandText = "SELECT fnettotal FROM tbMISCELLANEOUS WHERE fuserid LIKE '" & _
+        Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
 
 
         Call v11DataAdapter.Fill(v11DataSet)
@@ -313,8 +314,8 @@ Partial Public Class frmReport
 
         v11DataSet.Reset()
 
-        v11DataAdapter.SelectCommand.CommandText = "SELECT fexpense FROM tbEXPENSE WHERE fuserid LIKE '%" & _
-        Replace(cmbUserID.Text, "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+        v11DataAdapter.SelectCommand.CommandText = "SELECT fexpense FROM tbEXPENSE WHERE fuserid LIKE '" & _
+        Replace(UserPattern(), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
 
         Call v11DataAdapter.Fill(v11DataSet)
         ExpenseTable = v11DataSet.Tables(0)
@@ -358,9 +359,9 @@ Partial Public Class frmReport
         For ctrmyshopitemget = 0 To ctrgroundmyshopitem - 1
             v11DataSet.Reset()
             v11DataAdapter.SelectCommand.CommandText = _
-"SELECT fnettotal,fdiscount,ftax FROM tbMISCELLANEOUS WHERE fuserid LIKE '%" & _
-            Replace(cmbUserID.Text, "'", "''") & "' and fmiscitemid= " & myshopitemid(ctrmyshopitemget) & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & _
-             dateTo.Value & "#"
+"SELECT fnettotal,fdiscount,ftax FROM tbMISCELLANEOUS WHERE fuserid LIKE '" & _
+            Replace(UserPattern(), "'", "''") & "' and fmiscitemid= " & myshopitemid(ctrmyshopitemget) & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & _
+             AccessDate(dateTo.Value) & "#"
 
             Call v11DataAdapter.Fill(v11DataSet)
             ItemTable = v11DataSet.Tables(0)
@@ -417,9 +418,9 @@ Partial Public Class frmReport
 
         For ctrexptypeget = 0 To ctrexpensetypeid - 1
             v11DataSet.Reset()
-            v11DataAdapter.SelectCommand.CommandText = "SELECT fexpense FROM tbEXPENSE WHERE fuserid LIKE '%" & _
-            Replace(cmbUserID.Text, "'", "''") & "' and fexpensetypeid= " & expenseitemid(ctrexptypeget) & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & _
-             dateTo.Value & "#"
+            v11DataAdapter.SelectCommand.CommandText = "SELECT fexpense FROM tbEXPENSE WHERE fuserid LIKE '" & _
+            Replace(UserPattern(), "'", "''") & "' and fexpensetypeid= " & expenseitemid(ctrexptypeget) & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & _
+             AccessDate(dateTo.Value) & "#"
 
             Call v11DataAdapter.Fill(v11DataSet)
             ItemTable = v11DataSet.Tables(0)

@@ -13,10 +13,10 @@ Partial Public Class frmReport
             ' be cleared before new ones are added.
             v11DataAdapter.SelectCommand.Parameters.Clear()
             ' Both date bounds are inclusive.
-            v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbLOG WHERE fuserid LIKE ? and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# ORDER BY flogid ASC"
-            ' The leading % makes this match any user ID that ends with the chosen text, so "ann"
-            ' also matches "joann". An empty combo text matches every user.
-            v11DataAdapter.SelectCommand.Parameters.AddWithValue("@fuserid", "%" & cmbUserID.Text)
+            v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbLOG WHERE fuserid LIKE ? and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# ORDER BY flogid ASC"
+            ' Only the chosen user ID matches, so "ann" does not match "joann". An empty combo text
+            ' matches every user.
+            v11DataAdapter.SelectCommand.Parameters.AddWithValue("@fuserid", UserPattern())
 
 
             v11DataAdapter.Fill(v11DataSet)
@@ -91,8 +91,8 @@ Partial Public Class frmReport
     Private Sub FETCH_STOCK_RE_ORDER()
         v11DataSet.Reset()
         v11DataAdapter.SelectCommand.Parameters.Clear()
-        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbStock WHERE fuserid LIKE ? and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# ORDER BY freorderlevel ASC"
-        v11DataAdapter.SelectCommand.Parameters.AddWithValue("@fuserid", "%" & cmbUserID.Text)
+        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbStock WHERE fuserid LIKE ? and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# ORDER BY freorderlevel ASC"
+        v11DataAdapter.SelectCommand.Parameters.AddWithValue("@fuserid", UserPattern())
 
 
         v11DataAdapter.Fill(v11DataSet)
@@ -169,8 +169,8 @@ Partial Public Class frmReport
             v11Connection.Close()
         Next
 
-        ' f_norecords gets i_norecords, the count of all fetched rows, not i_counterback.
-        v11DataAdapter.UpdateCommand.CommandText = "UPDATE tbOFFICE SET f_norecords='" & CStr(i_norecords) & "', frpt_fromdate='" & dateFrom.Value & "', frpt_todate='" & dateTo.Value & "' WHERE f_id= 100"
+        ' f_norecords gets i_counterback, the count of rows written to the re-order table.
+        v11DataAdapter.UpdateCommand.CommandText = "UPDATE tbOFFICE SET f_norecords='" & CStr(i_counterback) & "', frpt_fromdate='" & dateFrom.Value & "', frpt_todate='" & dateTo.Value & "' WHERE f_id= 100"
 
         v11Connection.Open()
         v11DataAdapter.UpdateCommand.ExecuteNonQuery()
@@ -182,8 +182,8 @@ Partial Public Class frmReport
     Private Sub FETCH_STOCK_PURCHASES()
         v11DataSet.Reset()
         v11DataAdapter.SelectCommand.Parameters.Clear()
-        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbPurchases WHERE fuserid LIKE ? and fpDate >= #" & dateFrom.Value & "# and fpDate <= #" & dateTo.Value & "# ORDER BY fpDate ASC"
-        v11DataAdapter.SelectCommand.Parameters.AddWithValue("@fuserid", "%" & cmbUserID.Text)
+        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbPurchases WHERE fuserid LIKE ? and fpDate >= #" & AccessDate(dateFrom.Value) & "# and fpDate <= #" & AccessDate(dateTo.Value) & "# ORDER BY fpDate ASC"
+        v11DataAdapter.SelectCommand.Parameters.AddWithValue("@fuserid", UserPattern())
 
 
         v11DataAdapter.Fill(v11DataSet)
@@ -236,8 +236,8 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         v11DataAdapter.SelectCommand.Parameters.Clear()
-        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM " & my_table & " WHERE f_USERID LIKE ? and F_DATE >= #" & dateFrom.Value & "# and F_DATE <= #" & dateTo.Value & "# ORDER BY F_DATE ASC"
-        v11DataAdapter.SelectCommand.Parameters.AddWithValue("@f_USERID", "%" & cmbUserID.Text)
+        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM " & my_table & " WHERE f_USERID LIKE ? and F_DATE >= #" & AccessDate(dateFrom.Value) & "# and F_DATE <= #" & AccessDate(dateTo.Value) & "# ORDER BY F_DATE ASC"
+        v11DataAdapter.SelectCommand.Parameters.AddWithValue("@f_USERID", UserPattern())
 
 
         v11DataAdapter.Fill(v11DataSet)
@@ -303,9 +303,9 @@ Partial Public Class frmReport
             ' value stays in force for later calls on this form.
             v11Connection.ConnectionString = appServer
             v11DataAdapter.InsertCommand.Parameters.Clear()
-            ' The log row stores zero for discount, tax, amount and net total, and the current
-            ' time in both ftime and fdate.
-            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity,fdiscount,ftax, famtinvolved,fnettotal,ftime, fdate)VALUES(? , ? , '0' , '0' , '0' , '" & CStr(l_amtinvolved) & "' , '" & CStr(Now) & "' , '" & CStr(Now) & "')"
+            ' The log row stores zero for discount, tax, amount and net total, the current time in
+            ' ftime and the date in fdate.
+            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity,fdiscount,ftax, famtinvolved,fnettotal,ftime, fdate)VALUES(? , ? , '0' , '0' , '0' , '" & CStr(l_amtinvolved) & "' , '" & Now.ToShortTimeString & "' , '" & Now.Date & "')"
             ' A user ID of Nothing is stored as an empty string.
             v11DataAdapter.InsertCommand.Parameters.AddWithValue("@fuserid", If(fappuserid, ""))
             v11DataAdapter.InsertCommand.Parameters.AddWithValue("@factivity", l_activity)

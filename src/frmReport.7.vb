@@ -170,9 +170,8 @@ Partial Public Class frmReport
         strPhotoCopy = ""
 
         ' Single quotes are doubled so the ID can sit inside the quoted SQL literals below. Every
-        ' user filter uses LIKE with a leading %, so it matches any stored ID that ends with this
-        ' text.
-        sUserID = cmbUserID.Text.Replace("'", "''")
+        ' user filter uses LIKE with this pattern: the chosen ID, or "%" for every user.
+        sUserID = UserPattern().Replace("'", "''")
 
         '//Stock sales
         v11DataSet.Reset()
@@ -180,8 +179,8 @@ Partial Public Class frmReport
         ' inclusive. Receipts with status Deleted or Invoice are left out here and in the detail
         ' queries. The service tables below have no status filter.
         With v11DataAdapter
-            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbReceipt WHERE fuserid LIKE '%" & sUserID & "' and fstatus not in ('Deleted','Invoice') " & _
-                                         "and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbReceipt WHERE fuserid LIKE '" & sUserID & "' and fstatus not in ('Deleted','Invoice') " & _
+                                         "and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
             .Fill(v11DataSet)
         End With
         ' Reset empties the DataSet before each Fill, so Tables(0) holds only this query's rows.
@@ -204,8 +203,8 @@ Partial Public Class frmReport
         ' from the previous query. Detail net totals are not added, so Stock_NetTotal comes only
         ' from tbReceipt.
         With v11DataAdapter
-            .SelectCommand.CommandText = "SELECT fdiscount,ftax FROM tbReceiptDetails WHERE fuserid LIKE '%" & sUserID & "' and fstatus not in ('Deleted','Invoice') " & _
-                                         "and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .SelectCommand.CommandText = "SELECT fdiscount,ftax FROM tbReceiptDetails WHERE fuserid LIKE '" & sUserID & "' and fstatus not in ('Deleted','Invoice') " & _
+                                         "and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
             .Fill(v11DataSet)
         End With
         dtSTOCK = v11DataSet.Tables(0)
@@ -248,8 +247,8 @@ Partial Public Class frmReport
             ' sQty, sDiscount and sTax stay aligned by index with Str and sItems.
             v11DataSet.Reset()
             With v11DataAdapter
-                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbReceiptDetails WHERE fuserid LIKE '%" & sUserID & "' and ftypeid= " & Str(i) & " " & _
-                                              "and fstatus not in ('Deleted','Invoice') and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbReceiptDetails WHERE fuserid LIKE '" & sUserID & "' and ftypeid= " & Str(i) & " " & _
+                                              "and fstatus not in ('Deleted','Invoice') and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
                 .Fill(v11DataSet)
             End With
             dtSTOCK = v11DataSet.Tables(0)
@@ -290,7 +289,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter
             ' Cyber sales are totalled only, with no per-type list.
-            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbCYBER WHERE fuserid LIKE '%" & sUserID & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbCYBER WHERE fuserid LIKE '" & sUserID & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
             .Fill(v11DataSet)
         End With
 
@@ -298,7 +297,7 @@ Partial Public Class frmReport
         ' cntScan is reused here for the cyber row count.
         cntScan = dtCYBER.Rows.Count
         strCYBERSaleAmount = "SERVICES" & vbCrLf & "--------------------------------------------------------------------------------------------------------------------------------------------" & vbCrLf & "--------------------------------------------------------------------------------------------------------------------------------------------" & vbCrLf
-        strCYBERSaleAmount = "CYBER" & vbCrLf & "--------------------------------------------------------------------------------------------------------------------------------------------" & vbCrLf
+        strCYBERSaleAmount = strCYBERSaleAmount & "CYBER" & vbCrLf & "--------------------------------------------------------------------------------------------------------------------------------------------" & vbCrLf
 
         If cntScan > 0 Then
 
@@ -313,7 +312,7 @@ Partial Public Class frmReport
 
             Next
 
-            strCYBERSaleAmount = "Total Cyber Sales     " & FormatNumber(XCyberS, 2) & "          (Total Discount = " & FormatNumber(XCyberS_Disc, 2) & "          Total Tax = " & FormatNumber(XCyberS_Tax, 2) & ")"
+            strCYBERSaleAmount = strCYBERSaleAmount & "Total Cyber Sales     " & FormatNumber(XCyberS, 2) & "          (Total Discount = " & FormatNumber(XCyberS_Disc, 2) & "          Total Tax = " & FormatNumber(XCyberS_Tax, 2) & ")"
         End If
 
         '//OTHER EXPENSES
@@ -321,7 +320,7 @@ Partial Public Class frmReport
         With v11DataAdapter
             ' Other expenses use f_ column names. Each row is listed and totalled, but this total
             ' does not enter the summary.
-            .SelectCommand.CommandText = "SELECT f_NAME,f_AMOUNT,f_DESC FROM tbOtherExpense WHERE f_USERID LIKE '%" & sUserID & "' and f_DATE >= #" & dateFrom.Value & "# and f_DATE <= #" & dateTo.Value & "#"
+            .SelectCommand.CommandText = "SELECT f_NAME,f_AMOUNT,f_DESC FROM tbOtherExpense WHERE f_USERID LIKE '" & sUserID & "' and f_DATE >= #" & AccessDate(dateFrom.Value) & "# and f_DATE <= #" & AccessDate(dateTo.Value) & "#"
             .Fill(v11DataSet)
         End With
         dtOTHEREXP = v11DataSet.Tables(0)
@@ -345,7 +344,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter
             ' Column 3, fnoofpages, counts the sheets for each row.
-            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPRINTBW WHERE fuserid LIKE '%" & sUserID & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPRINTBW WHERE fuserid LIKE '" & sUserID & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
             .Fill(v11DataSet)
         End With
         dtBLACKWHITEPRINT = v11DataSet.Tables(0)
@@ -410,7 +409,7 @@ Partial Public Class frmReport
             With v11DataAdapter
                 ' Because the type IDs come from the same table, the per-type totals add up to
                 ' BWAmount for the same filters.
-                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPRINTBW WHERE fuserid LIKE '%" & sUserID & "' and fprinttypeid= " & Str4(i) & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPRINTBW WHERE fuserid LIKE '" & sUserID & "' and fprinttypeid= " & Str4(i) & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
                 .Fill(v11DataSet)
             End With
 
@@ -451,7 +450,7 @@ Partial Public Class frmReport
         '///COLOR
         v11DataSet.Reset()
         With v11DataAdapter
-            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPRINTC WHERE fuserid LIKE '%" & sUserID & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPRINTC WHERE fuserid LIKE '" & sUserID & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
             .Fill(v11DataSet)
         End With
         dtCOLORPRINT = v11DataSet.Tables(0)
@@ -509,7 +508,7 @@ Partial Public Class frmReport
 
                 ' Per-type colour totals add up to CAmount, because the IDs come from tbPRINTC
                 ' itself.
-                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPRINTC WHERE fuserid LIKE '%" & sUserID & "' and fprinttypeid= " & Str6(i) & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPRINTC WHERE fuserid LIKE '" & sUserID & "' and fprinttypeid= " & Str6(i) & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
                 .Fill(v11DataSet)
             End With
 
@@ -559,7 +558,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter
-            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbSCAN WHERE fuserid LIKE '%" & sUserID & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbSCAN WHERE fuserid LIKE '" & sUserID & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
             .Fill(v11DataSet)
         End With
         dtSCANNING = v11DataSet.Tables(0)
@@ -613,7 +612,7 @@ Partial Public Class frmReport
 
             v11DataSet.Reset()
             With v11DataAdapter
-                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbSCAN WHERE fuserid LIKE '%" & sUserID & "' and fscantypeid= " & Str7(i) & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbSCAN WHERE fuserid LIKE '" & sUserID & "' and fscantypeid= " & Str7(i) & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
                 .Fill(v11DataSet)
             End With
 
@@ -649,7 +648,7 @@ Partial Public Class frmReport
         '//Typesetting
         v11DataSet.Reset()
         With v11DataAdapter
-            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbTYPESETTING WHERE fuserid LIKE '%" & sUserID & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbTYPESETTING WHERE fuserid LIKE '" & sUserID & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
             .Fill(v11DataSet)
         End With
         dtTYPESET = v11DataSet.Tables(0)
@@ -698,7 +697,7 @@ Partial Public Class frmReport
 
             v11DataSet.Reset()
             With v11DataAdapter
-                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbTYPESETTING WHERE fuserid LIKE '%" & sUserID & "' and ftypesettingtypeid= " & Str8(i) & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbTYPESETTING WHERE fuserid LIKE '" & sUserID & "' and ftypesettingtypeid= " & Str8(i) & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
                 .Fill(v11DataSet)
             End With
 
@@ -738,7 +737,7 @@ Partial Public Class frmReport
         '//BINDING
         v11DataSet.Reset()
         With v11DataAdapter
-            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbBINDING WHERE fuserid LIKE '%" & sUserID & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbBINDING WHERE fuserid LIKE '" & sUserID & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
             .Fill(v11DataSet)
         End With
         dtBINDING = v11DataSet.Tables(0)
@@ -790,7 +789,7 @@ Partial Public Class frmReport
         For i = 0 To cntBindingtypes - 1
             v11DataSet.Reset()
             With v11DataAdapter
-                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbBINDING WHERE fuserid LIKE '%" & sUserID & "' and fbindingtypeid= " & Str9(i) & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbBINDING WHERE fuserid LIKE '" & sUserID & "' and fbindingtypeid= " & Str9(i) & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
                 .Fill(v11DataSet)
             End With
             dtBINDING = v11DataSet.Tables(0)
@@ -828,7 +827,7 @@ Partial Public Class frmReport
 
         v11DataSet.Reset()
         With v11DataAdapter
-            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbLAMINATE WHERE fuserid LIKE '%" & sUserID & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbLAMINATE WHERE fuserid LIKE '" & sUserID & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
             .Fill(v11DataSet)
         End With
         dtLAMINATING = v11DataSet.Tables(0)
@@ -881,7 +880,7 @@ Partial Public Class frmReport
             v11DataSet.Reset()
 
             With v11DataAdapter
-                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbLAMINATE WHERE fuserid LIKE '%" & sUserID & "' and flaminatetypeid= " & Str10(i) & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbLAMINATE WHERE fuserid LIKE '" & sUserID & "' and flaminatetypeid= " & Str10(i) & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
                 .Fill(v11DataSet)
             End With
             dtLAMINATING = v11DataSet.Tables(0)
@@ -918,7 +917,7 @@ Partial Public Class frmReport
         '//Photocopy
         v11DataSet.Reset()
         With v11DataAdapter
-            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPHOTOCOPY WHERE fuserid LIKE '%" & sUserID & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPHOTOCOPY WHERE fuserid LIKE '" & sUserID & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
             .Fill(v11DataSet)
         End With
         dtPHOTOCOPY = v11DataSet.Tables(0)
@@ -974,7 +973,7 @@ Partial Public Class frmReport
         For i = 0 To cntPhotoCopyTypes - 1
             v11DataSet.Reset()
             With v11DataAdapter
-                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPHOTOCOPY WHERE fuserid LIKE '%" & sUserID & "' and fphotocopytypeid= " & Str11(i) & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax, fnoofpages FROM tbPHOTOCOPY WHERE fuserid LIKE '" & sUserID & "' and fphotocopytypeid= " & Str11(i) & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
                 .Fill(v11DataSet)
             End With
 
@@ -1029,7 +1028,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter
             ' Miscellaneous totals are summed here, after the services summary has been built.
-            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbMISCELLANEOUS WHERE fuserid LIKE '%" & sUserID & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbMISCELLANEOUS WHERE fuserid LIKE '" & sUserID & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
             .Fill(v11DataSet)
         End With
         dtMISC = v11DataSet.Tables(0)
@@ -1048,7 +1047,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         With v11DataAdapter
             ' The expense total sums every matching tbEXPENSE row, whatever its type.
-            .SelectCommand.CommandText = "SELECT fexpense FROM tbEXPENSE WHERE fuserid LIKE '%" & sUserID & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .SelectCommand.CommandText = "SELECT fexpense FROM tbEXPENSE WHERE fuserid LIKE '" & sUserID & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
             .Fill(v11DataSet)
         End With
         dtEXPENSE = v11DataSet.Tables(0)
@@ -1091,7 +1090,7 @@ Partial Public Class frmReport
         For i = 0 To cntMiscTypes - 1
             v11DataSet.Reset()
             With v11DataAdapter
-                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbMISCELLANEOUS WHERE fuserid LIKE '%" & sUserID & "' and fmiscitemid= " & Str2A(i) & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+                .SelectCommand.CommandText = "SELECT fnettotal,fdiscount,ftax FROM tbMISCELLANEOUS WHERE fuserid LIKE '" & sUserID & "' and fmiscitemid= " & Str2A(i) & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
                 .Fill(v11DataSet)
             End With
 
@@ -1158,7 +1157,7 @@ Partial Public Class frmReport
             v11DataSet.Reset()
             With v11DataAdapter
                 ' Per-type expense totals add up to Expense_Amount for the same user and dates.
-                .SelectCommand.CommandText = "SELECT fexpense FROM tbEXPENSE WHERE fuserid LIKE '%" & sUserID & "' and fexpensetypeid= " & Str3A(i) & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+                .SelectCommand.CommandText = "SELECT fexpense FROM tbEXPENSE WHERE fuserid LIKE '" & sUserID & "' and fexpensetypeid= " & Str3A(i) & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
                 .Fill(v11DataSet)
             End With
             dtEXPENSE = v11DataSet.Tables(0)

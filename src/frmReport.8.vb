@@ -65,11 +65,10 @@ Partial Public Class frmReport
         v11DataSet.Reset()
         ' Both date bounds are inclusive. They are written as #-delimited date literals.
         v11DataAdapter.SelectCommand.CommandText = "SELECT f_NAME,f_AMOUNT,f_DESC FROM tbFixedAsset WHERE f_USERID LIKE ?" & _
-                " and f_DATE >= #" & dateFrom.Value & "# and f_DATE <= #" & dateTo.Value & "#"
+                " and f_DATE >= #" & AccessDate(dateFrom.Value) & "# and f_DATE <= #" & AccessDate(dateTo.Value) & "#"
         v11DataAdapter.SelectCommand.Parameters.Clear()
-        ' The leading % makes LIKE match every user id that ends with the chosen text. An empty
-        ' selection matches all users.
-        v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", "%" & cmbUserID.Text)
+        ' LIKE matches the chosen user id only. An empty selection matches all users.
+        v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", UserPattern())
         v11DataAdapter.Fill(v11DataSet)
         ' Clears the parameters so the next query on the shared SelectCommand starts with none.
         v11DataAdapter.SelectCommand.Parameters.Clear()
@@ -116,9 +115,9 @@ Partial Public Class frmReport
 
         v11DataSet.Reset()
         v11DataAdapter.SelectCommand.CommandText = "SELECT f_NAME,f_AMOUNT,f_DESC FROM tbCurrentAsset WHERE f_USERID LIKE ?" & _
-                " and f_DATE >= #" & dateFrom.Value & "# and f_DATE <= #" & dateTo.Value & "#"
+                " and f_DATE >= #" & AccessDate(dateFrom.Value) & "# and f_DATE <= #" & AccessDate(dateTo.Value) & "#"
         v11DataAdapter.SelectCommand.Parameters.Clear()
-        v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", "%" & cmbUserID.Text)
+        v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", UserPattern())
         v11DataAdapter.Fill(v11DataSet)
         v11DataAdapter.SelectCommand.Parameters.Clear()
         Tbl = v11DataSet.Tables(0)
@@ -161,9 +160,9 @@ Partial Public Class frmReport
 
         v11DataSet.Reset()
         v11DataAdapter.SelectCommand.CommandText = "SELECT f_NAME,f_AMOUNT,f_DESC FROM tbCash WHERE f_USERID LIKE ?" & _
-                " and f_DATE >= #" & dateFrom.Value & "# and f_DATE <= #" & dateTo.Value & "#"
+                " and f_DATE >= #" & AccessDate(dateFrom.Value) & "# and f_DATE <= #" & AccessDate(dateTo.Value) & "#"
         v11DataAdapter.SelectCommand.Parameters.Clear()
-        v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", "%" & cmbUserID.Text)
+        v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", UserPattern())
         v11DataAdapter.Fill(v11DataSet)
         v11DataAdapter.SelectCommand.Parameters.Clear()
         Tbl = v11DataSet.Tables(0)
@@ -206,9 +205,9 @@ Partial Public Class frmReport
 
         v11DataSet.Reset()
         v11DataAdapter.SelectCommand.CommandText = "SELECT f_NAME,f_AMOUNT,f_DESC FROM tbLoan WHERE f_USERID LIKE ?" & _
-                " and f_DATE >= #" & dateFrom.Value & "# and f_DATE <= #" & dateTo.Value & "#"
+                " and f_DATE >= #" & AccessDate(dateFrom.Value) & "# and f_DATE <= #" & AccessDate(dateTo.Value) & "#"
         v11DataAdapter.SelectCommand.Parameters.Clear()
-        v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", "%" & cmbUserID.Text)
+        v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", UserPattern())
         v11DataAdapter.Fill(v11DataSet)
         v11DataAdapter.SelectCommand.Parameters.Clear()
         Tbl = v11DataSet.Tables(0)
@@ -251,9 +250,9 @@ Partial Public Class frmReport
 
         v11DataSet.Reset()
         v11DataAdapter.SelectCommand.CommandText = "SELECT f_NAME,f_AMOUNT,f_DESC FROM tbOtherExpense WHERE f_USERID LIKE ?" & _
-                " and f_DATE >= #" & dateFrom.Value & "# and f_DATE <= #" & dateTo.Value & "#"
+                " and f_DATE >= #" & AccessDate(dateFrom.Value) & "# and f_DATE <= #" & AccessDate(dateTo.Value) & "#"
         v11DataAdapter.SelectCommand.Parameters.Clear()
-        v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", "%" & cmbUserID.Text)
+        v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", UserPattern())
         v11DataAdapter.Fill(v11DataSet)
         v11DataAdapter.SelectCommand.Parameters.Clear()
         Tbl = v11DataSet.Tables(0)
@@ -296,9 +295,9 @@ Partial Public Class frmReport
 
         v11DataSet.Reset()
         v11DataAdapter.SelectCommand.CommandText = "SELECT f_NAME,f_AMOUNT,f_DESC FROM tbCapital WHERE f_USERID LIKE ?" & _
-                " and f_DATE >= #" & dateFrom.Value & "# and f_DATE <= #" & dateTo.Value & "#"
+                " and f_DATE >= #" & AccessDate(dateFrom.Value) & "# and f_DATE <= #" & AccessDate(dateTo.Value) & "#"
         v11DataAdapter.SelectCommand.Parameters.Clear()
-        v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", "%" & cmbUserID.Text)
+        v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", UserPattern())
         v11DataAdapter.Fill(v11DataSet)
         v11DataAdapter.SelectCommand.Parameters.Clear()
         Tbl = v11DataSet.Tables(0)

@@ -244,13 +244,12 @@ Partial Public Class frmReport
                     '------------------------------------------
                     v11Connection.ConnectionString = appServer
                     ' The connection was just switched to appServer and stays that way for the
-                    ' rest of this click. Now is concatenated whole, so ftime and fdate both
-                    ' receive date and time text in the current culture's format. The other
-                    ' branches store Now.ToShortTimeString and Now.Date instead.
+                    ' rest of this click. As in the other branches, ftime gets the time and fdate
+                    ' the date.
                     v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,ftime,fdiscount,ftax,fnettotal, " & _
                                   " fdate)" & _
-                                  "VALUES('" & Replace(fappuserid, "'", "''") & "' , '" & Replace(activity, "'", "''") & "' , '" & dtotal & "' , '" & Now & _
-                                  "' , '0' , '0' , '0' , '" & Now & "')"
+                                  "VALUES('" & Replace(fappuserid, "'", "''") & "' , '" & Replace(activity, "'", "''") & "' , '" & dtotal & "' , '" & Now.ToShortTimeString & _
+                                  "' , '0' , '0' , '0' , '" & Now.Date & "')"
                     v11Connection.Open()
                     v11DataAdapter.InsertCommand.ExecuteNonQuery()
                     v11Connection.Close()
@@ -305,17 +304,17 @@ Partial Public Class frmReport
                 v11DataSet.Reset()
 
                 If cmbMiscellaneousType.Text = "All" Then
-                    ' The user filter is LIKE with a leading % only. An empty user box matches
-                    ' every user, and "5" matches both "5" and "15". Doubling apostrophes keeps
+                    ' The user filter matches the chosen user only. An empty user box matches
+                    ' every user, and "5" matches "5" but not "15". Doubling apostrophes keeps
                     ' the text inside the Access string literal. The dates go between # delimiters
-                    ' and are formatted by the current culture.
-                    v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbMISCELLANEOUS" & " WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' " & _
-                     "and fdate >= #" & dateFrom.Value & "# " & _
-                     "and fdate <= #" & dateTo.Value & "# ORDER BY fdate, ftime ASC"
+                    ' in a form that does not depend on the regional settings.
+                    v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbMISCELLANEOUS" & " WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' " & _
+                     "and fdate >= #" & AccessDate(dateFrom.Value) & "# " & _
+                     "and fdate <= #" & AccessDate(dateTo.Value) & "# ORDER BY fdate, ftime ASC"
                 Else
-                    v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbMISCELLANEOUS" & " WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' " & _
-                     "and fdate >= #" & dateFrom.Value & "# " & _
-                     "and fdate <= #" & dateTo.Value & "# and fmiscitemid = " & misctypeid & " ORDER BY fdate, ftime ASC"
+                    v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbMISCELLANEOUS" & " WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' " & _
+                     "and fdate >= #" & AccessDate(dateFrom.Value) & "# " & _
+                     "and fdate <= #" & AccessDate(dateTo.Value) & "# and fmiscitemid = " & misctypeid & " ORDER BY fdate, ftime ASC"
                 End If
 
                 v11DataAdapter.Fill(v11DataSet)
@@ -431,12 +430,12 @@ Partial Public Class frmReport
                 v11DataSet.Reset()
 
                 If cmbExpenseType.Text = "All" Then
-                    v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbEXPENSE" & " WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' " & _
-                     "and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# ORDER BY fdate,ftime ASC"
+                    v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbEXPENSE" & " WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' " & _
+                     "and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# ORDER BY fdate,ftime ASC"
 
                 Else
-                    v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbEXPENSE" & " WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' " & _
-                      "and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# and fexpensetypeid = " & expensetypeid & " ORDER BY fdate,ftime ASC"
+                    v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbEXPENSE" & " WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' " & _
+                      "and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# and fexpensetypeid = " & expensetypeid & " ORDER BY fdate,ftime ASC"
                 End If
 
                 v11DataAdapter.Fill(v11DataSet)
@@ -543,14 +542,14 @@ Partial Public Class frmReport
                     ' A typed status is trimmed and matched as a
                     ' suffix behind a leading %, and no status is excluded then.
                     If cmbTransactionStatus.Text = "" Then
-                        v11DataAdapter.SelectCommand.CommandText = "SELECT ftypeid,ftypename,famt,fdiscount,ftax,fnettotal,fstatus,fdate,ftime,fuserid FROM tbReceiptDetails WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fstatus NOT IN ('Deleted','Invoice')" & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# ORDER BY fdate,ftime ASC"
+                        v11DataAdapter.SelectCommand.CommandText = "SELECT ftypeid,ftypename,famt,fdiscount,ftax,fnettotal,fstatus,fdate,ftime,fuserid FROM tbReceiptDetails WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' and fstatus NOT IN ('Deleted','Invoice')" & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# ORDER BY fdate,ftime ASC"
                     Else
-                        v11DataAdapter.SelectCommand.CommandText = "SELECT ftypeid,ftypename,famt,fdiscount,ftax,fnettotal,fstatus,fdate,ftime,fuserid FROM tbReceiptDetails WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fstatus LIKE '%" & Replace(Trim(cmbTransactionStatus.Text), "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# ORDER BY fdate,ftime ASC"
+                        v11DataAdapter.SelectCommand.CommandText = "SELECT ftypeid,ftypename,famt,fdiscount,ftax,fnettotal,fstatus,fdate,ftime,fuserid FROM tbReceiptDetails WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' and fstatus LIKE '%" & Replace(Trim(cmbTransactionStatus.Text), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# ORDER BY fdate,ftime ASC"
                     End If
                 ElseIf cmbTransactionStatus.Text = "" Then
-                    v11DataAdapter.SelectCommand.CommandText = "SELECT ftypeid,ftypename,famt,fdiscount,ftax,fnettotal,fstatus,fdate,ftime,fuserid FROM tbReceiptDetails WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fstatus NOT IN ('Deleted','Invoice')" & " and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# and ftypeid = " & myshoptypeid & " ORDER BY fdate,ftime ASC"
+                    v11DataAdapter.SelectCommand.CommandText = "SELECT ftypeid,ftypename,famt,fdiscount,ftax,fnettotal,fstatus,fdate,ftime,fuserid FROM tbReceiptDetails WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' and fstatus NOT IN ('Deleted','Invoice')" & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# and ftypeid = " & myshoptypeid & " ORDER BY fdate,ftime ASC"
                 Else
-                    v11DataAdapter.SelectCommand.CommandText = "SELECT ftypeid,ftypename,famt,fdiscount,ftax,fnettotal,fstatus,fdate,ftime,fuserid FROM tbReceiptDetails WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' and fstatus LIKE '%" & Replace(Trim(cmbTransactionStatus.Text), "'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "# and ftypeid = " & myshoptypeid & " ORDER BY fdate,ftime ASC"
+                    v11DataAdapter.SelectCommand.CommandText = "SELECT ftypeid,ftypename,famt,fdiscount,ftax,fnettotal,fstatus,fdate,ftime,fuserid FROM tbReceiptDetails WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' and fstatus LIKE '%" & Replace(Trim(cmbTransactionStatus.Text), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# and ftypeid = " & myshoptypeid & " ORDER BY fdate,ftime ASC"
                 End If
 
                 v11DataAdapter.Fill(v11DataSet)
@@ -623,13 +622,13 @@ Partial Public Class frmReport
                 ' Stock groups are compared by their text in fst. Ordering by fst, then fdate,
                 ' keeps the rows of each group together for the report.
                 If cmbStockType.Text = "All" Then
-                    v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbStock" & " WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' " & _
-                     "and fdate >= #" & dateFrom.Value & "# " & _
-                     "and fdate <= #" & dateTo.Value & "# ORDER BY fst ASC, fdate"
+                    v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbStock" & " WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' " & _
+                     "and fdate >= #" & AccessDate(dateFrom.Value) & "# " & _
+                     "and fdate <= #" & AccessDate(dateTo.Value) & "# ORDER BY fst ASC, fdate"
                 Else
-                    v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbStock" & " WHERE fuserid LIKE '%" & Replace(cmbUserID.Text, "'", "''") & "' " & _
-                     "and fdate >= #" & dateFrom.Value & "# " & _
-                     "and fdate <= #" & dateTo.Value & "# and fst = '" & Replace(cmbStockType.Text, "'", "''") & "' ORDER BY fst ASC, fdate"
+                    v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbStock" & " WHERE fuserid LIKE '" & Replace(UserPattern(), "'", "''") & "' " & _
+                     "and fdate >= #" & AccessDate(dateFrom.Value) & "# " & _
+                     "and fdate <= #" & AccessDate(dateTo.Value) & "# and fst = '" & Replace(cmbStockType.Text, "'", "''") & "' ORDER BY fst ASC, fdate"
                 End If
 
                 v11DataAdapter.Fill(v11DataSet)

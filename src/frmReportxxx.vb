@@ -13,11 +13,11 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            ' LIKE '%' & text matches every fuserid that ends with the combo text, so an empty
-            ' selection covers all users. Single quotes are doubled to keep the text inside the
+            ' LIKE matches the fuserid chosen in the combo, and an empty selection covers all
+            ' users. Single quotes are doubled to keep the text inside the
             ' SQL literal. The # signs delimit date literals built from the pickers' full
             ' date-and-time values, and both bounds are inclusive.
-            .CommandText = "SELECT ftax FROM tbCYBER WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT ftax FROM tbCYBER WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -36,7 +36,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT ftax FROM tbPRINTBW WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT ftax FROM tbPRINTBW WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -52,7 +52,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT ftax FROM tbPRINTC WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT ftax FROM tbPRINTC WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -68,7 +68,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT ftax FROM tbSCAN WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT ftax FROM tbSCAN WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -85,7 +85,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT ftax FROM tbTYPESETTING WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT ftax FROM tbTYPESETTING WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -100,7 +100,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT ftax FROM tbBINDING WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT ftax FROM tbBINDING WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -116,7 +116,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT ftax FROM tbLAMINATE WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT ftax FROM tbLAMINATE WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -130,7 +130,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT ftax FROM tbPHOTOCOPY WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT ftax FROM tbPHOTOCOPY WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -154,7 +154,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT fnoofpages FROM tbPRINTBW WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT fnoofpages FROM tbPRINTBW WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -171,7 +171,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT fnoofpages FROM tbPRINTC WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT fnoofpages FROM tbPRINTC WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -186,7 +186,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT fnoofpages FROM tbPHOTOCOPY WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT fnoofpages FROM tbPHOTOCOPY WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -212,7 +212,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT fnettotal FROM tbCYBER WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT fnettotal FROM tbCYBER WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -227,7 +227,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT fnettotal FROM tbPRINTBW WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT fnettotal FROM tbPRINTBW WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -242,7 +242,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT fnettotal FROM tbPRINTC WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT fnettotal FROM tbPRINTC WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -257,7 +257,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT fnettotal FROM tbSCAN WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT fnettotal FROM tbSCAN WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -273,7 +273,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT fnettotal  FROM tbTYPESETTING WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT fnettotal  FROM tbTYPESETTING WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -288,7 +288,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT fnettotal FROM tbBINDING WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT fnettotal FROM tbBINDING WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -303,7 +303,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT fnettotal FROM tbLAMINATE WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT fnettotal FROM tbLAMINATE WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -318,7 +318,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT fnettotal FROM tbPHOTOCOPY WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT fnettotal FROM tbPHOTOCOPY WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -345,7 +345,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT fdiscount FROM tbMISCELLANEOUS WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT fdiscount FROM tbMISCELLANEOUS WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -364,7 +364,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT ftax FROM tbMISCELLANEOUS WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT ftax FROM tbMISCELLANEOUS WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -388,7 +388,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT fnettotal FROM tbMISCELLANEOUS WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT fnettotal FROM tbMISCELLANEOUS WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -414,7 +414,7 @@ Partial Public Class frmReport
         v11DataSet.Reset()
 
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT fexpense FROM tbEXPENSE WHERE fuserid LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and fdate >= #" & dateFrom.Value & "# and fdate <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT fexpense FROM tbEXPENSE WHERE fuserid LIKE '" & UserPattern().Replace("'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "#"
         End With
         v11DataAdapter.Fill(v11DataSet)
 
@@ -436,9 +436,9 @@ Partial Public Class frmReport
 
         With v11DataAdapter.SelectCommand
             ' tbOtherExpense, tbFixedAsset and tbCurrentAsset use f_USERID, f_DATE and f_AMOUNT
-            ' instead of fuserid and fdate. The filter is otherwise the same, including the suffix
-            ' match on the user id.
-            .CommandText = "SELECT f_AMOUNT FROM tbOtherExpense WHERE f_USERID LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and f_DATE >= #" & dateFrom.Value & "# and f_DATE <= #" & dateTo.Value & "#"
+            ' instead of fuserid and fdate. The filter is otherwise the same, including the match
+            ' on the user id.
+            .CommandText = "SELECT f_AMOUNT FROM tbOtherExpense WHERE f_USERID LIKE '" & UserPattern().Replace("'", "''") & "' and f_DATE >= #" & AccessDate(dateFrom.Value) & "# and f_DATE <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -457,7 +457,7 @@ Partial Public Class frmReport
     Private Function getFixedassets() As Double
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT f_AMOUNT FROM tbFixedAsset WHERE f_USERID LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and f_DATE >= #" & dateFrom.Value & "# and f_DATE <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT f_AMOUNT FROM tbFixedAsset WHERE f_USERID LIKE '" & UserPattern().Replace("'", "''") & "' and f_DATE >= #" & AccessDate(dateFrom.Value) & "# and f_DATE <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)
@@ -475,7 +475,7 @@ Partial Public Class frmReport
     Private Function getCurrentassets() As Double
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand
-            .CommandText = "SELECT f_AMOUNT FROM tbCurrentAsset WHERE f_USERID LIKE '%" & cmbUserID.Text.Replace("'", "''") & "' and f_DATE >= #" & dateFrom.Value & "# and f_DATE <= #" & dateTo.Value & "#"
+            .CommandText = "SELECT f_AMOUNT FROM tbCurrentAsset WHERE f_USERID LIKE '" & UserPattern().Replace("'", "''") & "' and f_DATE >= #" & AccessDate(dateFrom.Value) & "# and f_DATE <= #" & AccessDate(dateTo.Value) & "#"
         End With
 
         v11DataAdapter.Fill(v11DataSet)

@@ -192,6 +192,24 @@ Public Class ReportTests
         Assert.Contains("Total Cyber Sales     50.00", Run(f, f.cmbFinancials, "    ˪  Account Details (TPL)", "rptPnLDetails")(0)(0).ToString())
         Assert.Contains("Total Capital     300.00", Run(f, f.cmbFinancials, "    ˪  Account Details (BS)", "rptPnLDetails")(0)(0).ToString())
         Assert.Equal(4, Rows("SELECT * FROM tbLOG WHERE factivity LIKE '%Report ran'").Count)
+
+        ' A user whose id ends with "admin": no user chosen takes in both, "admin" chosen only admin's rows.
+        Exec("INSERT INTO tbUSER (fuserid, f_report) VALUES ('sysadmin', 'Yes')")
+        Exec("INSERT INTO tbCapital (f_ID, f_DESC, f_DATE, f_AMOUNT, f_USERID, f_NAME) VALUES (3, 'other', '2026-03-02 00:00:00', 1000, 'sysadmin', 'Owner')")
+        Exec("INSERT INTO tbFixedAsset (f_ID, f_DESC, f_DATE, f_AMOUNT, f_USERID, f_NAME) VALUES (1, 'desk', '2026-03-02 00:00:00', 80, 'sysadmin', 'Desk')")
+        Exec("INSERT INTO tbCYBER VALUES ('C2', 30, '2026-03-05 00:00:00', 'sysadmin', 0, 2, 70, 'PC2')")
+        Assert.Equal(2, Run(f, f.cmbFinancials, "Capital", "rptCapital").Count)
+        f.chkLimiteByUser.CheckState = CheckState.Checked
+        f.cmbUserID.Text = "admin"
+        bs = Run(f, f.cmbFinancials, "Balance Sheet Statement", "rptBalanceSheet")(0)
+        Assert.Equal({0.0, 300.0, -300.0}, {bs("f_fixedassets"), bs("f_totalcapital"), bs("f_netprofitloss")})
+        tpl = Run(f, f.cmbFinancials, "Trading Profit and Loss Account", "rptTradingProfitLossAccount")(0)
+        Assert.Equal({0.0, 50.0}, {tpl("f_tax"), tpl("f_services")})
+        Assert.Contains("Total Cyber Sales     50.00", Run(f, f.cmbFinancials, "    ˪  Account Details (TPL)", "rptPnLDetails")(0)(0).ToString())
+        Dim details As String = Run(f, f.cmbFinancials, "    ˪  Account Details (BS)", "rptPnLDetails")(0)(0).ToString()
+        Assert.Contains("Total Capital     300.00", details)
+        Assert.DoesNotContain("FIXED ASSET", details)
+        Assert.Equal(300.0, Run(f, f.cmbFinancials, "Capital", "rptCapital").Cast(Of DataRow).Single()("f_AMOUNT"))
     End Sub
 
     <Fact>
@@ -226,7 +244,7 @@ Public Class ReportTests
     Public Sub FiltersLookupsAndWideView()
         NewSession()
         Exec("INSERT INTO tbUSER (fuserid, f_report) VALUES ('kofi', 'Yes')")
-        Exec("INSERT INTO tbReceipt (freceiptno, famt, fdiscount, ftax, fnettotal, fcustomer, fstatus, fdate, ftime, fuserid, fnote) VALUES ('R1', 12, 0, 0, 12, 'C7', 'Receipt', '2026-03-05 00:00:00', '10:00', 'admin', ''), ('R2', 8, 0, 0, 8, 'C8', 'Invoice', '2026-03-05 00:00:00', '11:00', 'kofi', '')")
+        Exec("INSERT INTO tbReceipt (freceiptno, famt, fdiscount, ftax, fnettotal, fcustomer, fstatus, fdate, ftime, fuserid, fnote) VALUES ('R1', 12, 0, 0, 12, 'C7', 'Receipt', '2026-03-05 00:00:00', '10:00', 'admin', ''), ('R2', 8, 0, 0, 8, 'C8', 'Invoice', '2026-03-05 00:00:00', '11:00', 'kofi', ''), ('R3', 5, 0, 0, 5, 'C8', 'Receipt', '2026-03-05 00:00:00', '12:00', 'akofi', '')")
         Exec("INSERT INTO tbCustomer (fID, fName) VALUES ('C7', 'Ama Mensah'), ('C8', 'Kofi Boateng')")
         Exec("INSERT INTO tbMISCELLANEOUSTYPE (fmiscitemid, fmisc) VALUES (1, 'Typing')")
         Exec("INSERT INTO tbEXPENSETYPE (fexpensetypeid, fexpense) VALUES (1, 'Fuel')")
