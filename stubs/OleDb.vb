@@ -6,6 +6,7 @@
 ' - Access dialect: #date# literals become quoted text and "DELETE * FROM" becomes "DELETE FROM".
 ' - Every date reaches SQLite as the text yyyy-MM-dd HH:mm:ss: DateTime values, #date# literals,
 '   and text values or quoted literals that read as a date in the current culture (or dd-MMM-yy).
+' - Quoted literals that are grouped or decimal-comma numbers in the current culture become numbers.
 Imports System.ComponentModel
 Imports System.Globalization
 Imports System.Text
@@ -180,9 +181,12 @@ Namespace Global.System.Data.OleDb
                     If j >= sql.Length Then j = sql.Length - 1
                     Dim whole As String = sql.Substring(i, j - i + 1)
                     Dim d As DateTime
+                    Dim n As Double
                     If (ch = "'"c OrElse ch = "#"c) AndAlso whole.Length >= 2 AndAlso whole(whole.Length - 1) = close _
                         AndAlso ReadDate(whole.Substring(1, whole.Length - 2).Replace("''", "'"), d, ch = "#"c) Then
                         sb.Append("'").Append(d.ToString(SortableDate, CultureInfo.InvariantCulture)).Append("'")
+                    ElseIf ch = "'"c AndAlso whole.Length >= 2 AndAlso ReadNumber(whole.Substring(1, whole.Length - 2), n) Then
+                        sb.Append(n.ToString("R", CultureInfo.InvariantCulture))
                     ElseIf ch = "#"c Then
                         sb.Append(ch)
                         j = i
@@ -247,6 +251,16 @@ Namespace Global.System.Data.OleDb
             If DateTime.TryParseExact(s, DatePatterns(ci), ci, styles, d) Then Return True
             If DateTime.TryParseExact(s, FixedPatterns, CultureInfo.InvariantCulture, styles, d) Then Return True
             Return accessLiteral AndAlso DateTime.TryParseExact(s, AccessPatterns, CultureInfo.InvariantCulture, styles, d)
+        End Function
+
+        ' True when a quoted literal is a number in the current culture's grouped or decimal-comma form
+        ' ("1,300.00" from FormatNumber), which Access reads as a number and SQLite would not.
+        Private Shared Function ReadNumber(text As String, ByRef n As Double) As Boolean
+            Dim nf As NumberFormatInfo = CultureInfo.CurrentCulture.NumberFormat
+            Dim g As String = Regex.Escape(nf.NumberGroupSeparator), dp As String = Regex.Escape(nf.NumberDecimalSeparator)
+            Dim form As String = "^-?\d{1,3}(" & g & "\d{3})+(" & dp & "\d+)?$"
+            If nf.NumberDecimalSeparator <> "." Then form = form & "|^-?\d+" & dp & "\d+$"
+            Return Regex.IsMatch(text, form) AndAlso Double.TryParse(text, NumberStyles.Number, CultureInfo.CurrentCulture, n)
         End Function
 
         Private Shared ReadOnly FixedPatterns As String() = {"dd-MMM-yy", "dd-MMM-yyyy", "yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd"}

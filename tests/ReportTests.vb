@@ -198,6 +198,7 @@ Public Class ReportTests
         Exec("INSERT INTO tbCapital (f_ID, f_DESC, f_DATE, f_AMOUNT, f_USERID, f_NAME) VALUES (3, 'other', '2026-03-02 00:00:00', 1000, 'sysadmin', 'Owner')")
         Exec("INSERT INTO tbFixedAsset (f_ID, f_DESC, f_DATE, f_AMOUNT, f_USERID, f_NAME) VALUES (1, 'desk', '2026-03-02 00:00:00', 80, 'sysadmin', 'Desk')")
         Exec("INSERT INTO tbCYBER VALUES ('C2', 30, '2026-03-05 00:00:00', 'sysadmin', 0, 2, 70, 'PC2')")
+        Assert.Equal(1300.0, Run(f, f.cmbFinancials, "Balance Sheet Statement", "rptBalanceSheet")(0)("f_totalcapital"))
         Assert.Equal(2, Run(f, f.cmbFinancials, "Capital", "rptCapital").Count)
         f.chkLimiteByUser.CheckState = CheckState.Checked
         f.cmbUserID.Text = "admin"
