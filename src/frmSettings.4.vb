@@ -66,11 +66,7 @@ Partial Public Class frmSettings
         Else
           type_locked = "No"
         End If
-        v11DataAdapter.UpdateCommand.CommandText = "UPDATE tbTAX SET ftaxnote='" & Trim(txttaxnote.Text) & "',flocked='" & type_locked & "' " & _
-        "WHERE ftaxname= '" & Trim(cmbTaxName.Text) & "'"
-        v11Connection.Open()
-        v11DataAdapter.UpdateCommand.ExecuteNonQuery()
-        v11Connection.Close()
+        Run_Command(v11DataAdapter.UpdateCommand, "UPDATE tbTAX SET ftaxnote = ?, flocked = ? WHERE ftaxname = ?", Trim(txttaxnote.Text), type_locked, Trim(cmbTaxName.Text))
         MsgBox("Lock status and Note of Tax has been updated successfully. It is not permitted to change the values or name of the Tax. Create new one instead.", MsgBoxStyle.Information, "Updated")
         If floggingstatus = "Yes" Then
           Dim mainActivity = "Tax lock status set to: " & type_locked
@@ -506,22 +502,14 @@ Partial Public Class frmSettings
         Else
           type_locked = "No"
         End If
-        v11DataAdapter.UpdateCommand.CommandText = "UPDATE tbMISCELLANEOUSTYPE SET fmisc='" & Trim(txtMiscellaneousType.Text).ToUpper & _
-                    "',fperitem='" & Val(txtMiscNoItem.Text) & "', flocked='" & type_locked & _
-        "', fdate='" & Now.Date & "', fuserid='" & fappuserid & "', fnote='" & txtMiscellaneousNote.Text & _
-        "' WHERE fmiscitemid= " & Val(txtMiscellaneousID.Text)
-        v11Connection.Open()
-        v11DataAdapter.UpdateCommand.ExecuteNonQuery()
-        v11Connection.Close()
+        Run_Command(v11DataAdapter.UpdateCommand, "UPDATE tbMISCELLANEOUSTYPE SET fmisc = ?, fperitem = ?, flocked = ?, fdate = ?, fuserid = ?, fnote = ? WHERE fmiscitemid = ?",
+                    Trim(txtMiscellaneousType.Text).ToUpper, Val(txtMiscNoItem.Text), type_locked, Now.Date, fappuserid & "", txtMiscellaneousNote.Text, Val(txtMiscellaneousID.Text))
         MsgBox("Miscellaneous type has been updated successfully.", MsgBoxStyle.Information, "Updated")
         If floggingstatus = "Yes" Then
           Dim mainActivity = "Miscellaneous type updated to: " & Trim(txtMiscellaneousType.Text).ToUpper & " Note: " & txtMiscellaneousNote.Text
           Dim value = Val(txtMiscNoItem.Text)
-          v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)" & _
-                    "VALUES('" & fappuserid & "' , '" & mainActivity & "' , '" & value & "' , '0' , '0' , '0' , '" & Now.ToShortTimeString & "' , '" & Now.Date & "')"
-          v11Connection.Open()
-          v11DataAdapter.InsertCommand.ExecuteNonQuery()
-          v11Connection.Close()
+          Run_Command(v11DataAdapter.InsertCommand, "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)VALUES(? , ? , ? , '0' , '0' , '0' , ? , ?)",
+                      fappuserid & "", mainActivity, value, Now.ToShortTimeString, CStr(Now.Date))
         End If
       ElseIf accountTypeSettings = 10 Then
         If chkE.Checked = False Then
@@ -568,22 +556,14 @@ Partial Public Class frmSettings
         Else
           type_locked = "No"
         End If
-        v11DataAdapter.UpdateCommand.CommandText = "UPDATE tbEXPENSETYPE SET fexpense='" & Trim(txtExpenseType.Text).ToUpper & _
-                    "',fperitem='" & Val(txtExpenseNoItem.Text) & "', flocked='" & type_locked & _
-        "', fdate='" & Now.Date & "', fuserid='" & fappuserid & "', fnote='" & txtExpenseNote.Text & _
-        "' WHERE fexpensetypeid= " & Val(txtExpenseID.Text)
-        v11Connection.Open()
-        v11DataAdapter.UpdateCommand.ExecuteNonQuery()
-        v11Connection.Close()
+        Run_Command(v11DataAdapter.UpdateCommand, "UPDATE tbEXPENSETYPE SET fexpense = ?, fperitem = ?, flocked = ?, fdate = ?, fuserid = ?, fnote = ? WHERE fexpensetypeid = ?",
+                    Trim(txtExpenseType.Text).ToUpper, Val(txtExpenseNoItem.Text), type_locked, Now.Date, fappuserid & "", txtExpenseNote.Text, Val(txtExpenseID.Text))
         MsgBox("Expense type has been updated successfully.", MsgBoxStyle.Information, "Updated")
         If floggingstatus = "Yes" Then
           Dim mainActivity = "Expense type updated to: " & Trim(txtExpenseType.Text).ToUpper & " Note: " & txtExpenseNote.Text
           Dim value = Val(txtExpenseNoItem.Text)
-          v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)" & _
-                    "VALUES('" & fappuserid & "' , '" & mainActivity & "' , '" & value & "' , '0' , '0' , '0' , '" & Now.ToShortTimeString & "' , '" & Now.Date & "')"
-          v11Connection.Open()
-          v11DataAdapter.InsertCommand.ExecuteNonQuery()
-          v11Connection.Close()
+          Run_Command(v11DataAdapter.InsertCommand, "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)VALUES(? , ? , ? , '0' , '0' , '0' , ? , ?)",
+                      fappuserid & "", mainActivity, value, Now.ToShortTimeString, CStr(Now.Date))
         End If
       ElseIf accountTypeSettings = 11 Then
         If f_curr = "Yes" Then
@@ -592,29 +572,19 @@ Partial Public Class frmSettings
           MsgBox("You are not privileged to do this task. Contact the administrator for any assistance.", MsgBoxStyle.Exclamation, "Update currency")
           Return
         End If
-        v11DataAdapter.UpdateCommand.CommandText = "UPDATE tbCURRENCY SET fcurmajor='" & txtCurrencyMajor.Text & _
-        "', fcurmajors='" & cmbMajorS.Text & "', fcurminor='" & txtCurrencyMinor.Text & _
-        "', fdate='" & Now.Date & "', fuserid='" & fappuserid & "', fcurminors='" & cmbMinorS.Text & _
-"' WHERE fcurid= 1"
-        v11Connection.Open()
-        v11DataAdapter.UpdateCommand.ExecuteNonQuery()
-        v11Connection.Close()
+        Run_Command(v11DataAdapter.UpdateCommand, "UPDATE tbCURRENCY SET fcurmajor = ?, fcurmajors = ?, fcurminor = ?, fdate = ?, fuserid = ?, fcurminors = ? WHERE fcurid= 1",
+                    txtCurrencyMajor.Text, cmbMajorS.Text, txtCurrencyMinor.Text, Now.Date, fappuserid & "", cmbMinorS.Text)
         MsgBox("Currency has been updated successfully.", MsgBoxStyle.Information, "Currency")
         If floggingstatus = "Yes" Then
           Dim mainActivity = "Transaction Currency updated." & _
           txtCurrencyMajor.Text & "(" & cmbMajorS.Text & ") and " & txtCurrencyMinor.Text & " (" & cmbMinorS.Text & ")"
           Dim value As Double = 0.0
 
-          v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)" & _
-          "VALUES('" & fappuserid & "' , '" & mainActivity & "' , '" & value & "' , '0' , '0' , '0' , '" & Now.ToShortTimeString & "' , '" & Now.Date & "')"
-          v11Connection.Open()
-          v11DataAdapter.InsertCommand.ExecuteNonQuery()
-          v11Connection.Close()
+          Run_Command(v11DataAdapter.InsertCommand, "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)VALUES(? , ? , ? , '0' , '0' , '0' , ? , ?)",
+                      fappuserid & "", mainActivity, value, Now.ToShortTimeString, CStr(Now.Date))
         End If
       ElseIf accountTypeSettings = 12 Then
-        If f_offx = "Yes" Then
-
-        ElseIf f_log = "Yes" Then
+        If f_offx = "Yes" AndAlso f_log = "Yes" Then
 
         Else
           MsgBox("You are not privileged to do this task. Contact the administrator for any assistance." & vbCrLf & _
@@ -643,13 +613,10 @@ Partial Public Class frmSettings
           command_login_status = "No"
         End If
 
-        v11DataAdapter.UpdateCommand.CommandText = "UPDATE tbOFFICE SET f_name='" & txtOfficeName.Text & "', f_address='" & txtAddress.Text & _
-        "', f_initial_setup='" & command_login_status & "', f_cyber_cafe='" & cybercafe & "', f_business='" & cmbBusinesType.Text & "', f_towncity='" & Trim(txtTownCity.Text) & "', f_telephone='" & txtTelephone.Text & _
-        "', f_owner='" & Trim(txtOwnerCEO.Text) & "', f_website='" & Trim(txtWebsite.Text) & "', f_email='" & Trim(txtEmail.Text) & "', f_login_no='" & Val(txtLoginTolerance.Text) & _
-        "', floggingstatus='" & emailstatus & "', f_emailpass='" & Encode_Password(txtEmailPassword.Text) & "', f_time_login='" & Val(txtCmdLogin.Text) * 1000 & "' WHERE f_id= 100"
-        v11Connection.Open()
-        v11DataAdapter.UpdateCommand.ExecuteNonQuery()
-        v11Connection.Close()
+        Run_Command(v11DataAdapter.UpdateCommand, "UPDATE tbOFFICE SET f_name = ?, f_address = ?, f_initial_setup = ?, f_cyber_cafe = ?, f_business = ?, f_towncity = ?, f_telephone = ?, " & _
+                    "f_owner = ?, f_website = ?, f_email = ?, f_login_no = ?, floggingstatus = ?, f_emailpass = ?, f_time_login = ? WHERE f_id= 100",
+                    txtOfficeName.Text, txtAddress.Text, command_login_status, cybercafe, cmbBusinesType.Text, Trim(txtTownCity.Text), txtTelephone.Text,
+                    Trim(txtOwnerCEO.Text), Trim(txtWebsite.Text), Trim(txtEmail.Text), Val(txtLoginTolerance.Text), emailstatus, Encode_Password(txtEmailPassword.Text), Val(txtCmdLogin.Text) * 1000)
         f_name = txtOfficeName.Text
         Pridatro_POS_Client = f_name
         f_towncity = txtTownCity.Text
@@ -709,10 +676,7 @@ Partial Public Class frmSettings
           End If
         End With
 
-        v11DataSet.Reset()
-        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbMyShopType WHERE fstockid= '" & cmbStock.Text & "'"
-        v11DataAdapter.Fill(v11DataSet)
-        With v11DataSet.Tables(0)
+        With Get_Record("SELECT * FROM tbMyShopType WHERE fstockid= ?", cmbStock.Text)
           If .Rows.Count = 1 Then
             _typeID = Convert.ToInt64(.Rows(0)(0))
             If CType(txtMSID.Text, Double) = _typeID Then
@@ -724,10 +688,7 @@ Partial Public Class frmSettings
           End If
         End With
 
-        v11DataSet.Reset()
-        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbMyShopType WHERE fbarcodeno= '" & Trim(txtBarcodeNo.Text) & "' AND ftypeid <> " & Val(txtMSID.Text)
-        v11DataAdapter.Fill(v11DataSet)
-        With v11DataSet.Tables(0)
+        With Get_Record("SELECT * FROM tbMyShopType WHERE fbarcodeno= ? AND ftypeid <> " & Val(txtMSID.Text), Trim(txtBarcodeNo.Text))
           If .Rows.Count > 0 Then
             MsgBox("This barcode is for a different product created already.", MsgBoxStyle.Exclamation, "Barcode number already exist")
             Return
@@ -739,15 +700,8 @@ Partial Public Class frmSettings
         Else
           type_locked = "No"
         End If
-        v11DataAdapter.UpdateCommand.CommandText = "UPDATE tbMyShopType SET ftypename='" & Trim(txtMStype.Text).ToUpper & _
-      "',ftypedesc='" & txtMSdesc.Text & _
-      "', fstockid='" & cmbStock.Text.ToUpper & "', fpreviousprice='" & previousprice & _
-      "', flocked='" & type_locked & _
-    "', fdate='" & Now.Date & "', fuserid='" & fappuserid & "', fcostperitem='" & Val(txtMScostperitem.Text) & _
-    "' WHERE ftypeid= " & Val(txtMSID.Text)
-        v11Connection.Open()
-        v11DataAdapter.UpdateCommand.ExecuteNonQuery()
-        v11Connection.Close()
+        Run_Command(v11DataAdapter.UpdateCommand, "UPDATE tbMyShopType SET ftypename = ?, ftypedesc = ?, fstockid = ?, fpreviousprice = ?, flocked = ?, fdate = ?, fuserid = ?, fcostperitem = ? WHERE ftypeid = ?",
+                    Trim(txtMStype.Text).ToUpper, txtMSdesc.Text, cmbStock.Text.ToUpper, previousprice, type_locked, Now.Date, fappuserid & "", Val(txtMScostperitem.Text), Val(txtMSID.Text))
         Save_Barcode()
         MsgBox("My Shop type has been updated successfully.", MsgBoxStyle.Information, "Updated")
         If floggingstatus = "Yes" Then
@@ -799,10 +753,7 @@ Partial Public Class frmSettings
         Dim fAmount As Double
         fAmount = Val(txtAddRemoveStockAmount.Text)
 
-        v11DataSet.Reset()
-        v11DataAdapter.SelectCommand.CommandText = "SELECT * FROM tbStock WHERE fstockid= '" & Trim(cmbstockid.Text).ToUpper & "'"
-        v11DataAdapter.Fill(v11DataSet)
-        With v11DataSet.Tables(0)
+        With Get_Record("SELECT * FROM tbStock WHERE fstockid= ?", Trim(cmbstockid.Text).ToUpper)
           If .Rows.Count > 0 Then
             _stockID = Convert.ToString(.Rows(0)(0))
             If Trim(cmbstockid.Text).ToUpper = _stockID.ToUpper Then
@@ -832,23 +783,11 @@ Partial Public Class frmSettings
           fAmount = fAmount * -1
         End If
 
-        v11DataAdapter.UpdateCommand.CommandText = "UPDATE tbStock SET ftotalstock='" & ftotalstock & _
-                    "',fstocksold='" & Val(txtstocksold.Text) & _
-          "', fst='" & cmbstockst.Text & _
-         "', fstockremaining='" & fStockRemaining & _
-      "', fstockamt='" & fstockamt & _
-      "', freorderlevel='" & Val(txtreorderlevel.Text) & _
-      "', fdate='" & Now.Date & "', fuserid='" & fappuserid & _
-      "' WHERE fstockid= '" & Trim(cmbstockid.Text) & "'"
-        v11Connection.Open()
-        v11DataAdapter.UpdateCommand.ExecuteNonQuery()
-        v11Connection.Close()
+        Run_Command(v11DataAdapter.UpdateCommand, "UPDATE tbStock SET ftotalstock = ?, fstocksold = ?, fst = ?, fstockremaining = ?, fstockamt = ?, freorderlevel = ?, fdate = ?, fuserid = ? WHERE fstockid = ?",
+                    ftotalstock, Val(txtstocksold.Text), cmbstockst.Text, fStockRemaining, fstockamt, Val(txtreorderlevel.Text), Now.Date, fappuserid & "", Trim(cmbstockid.Text))
 
-        v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbPurchases(fstockid,fpQty,fpAmount,fpCarriageInward,fpTotalAmount,fpDate,fuserid)" & _
-        "VALUES('" & (stockID) & "' , '" & (fQty) & "' , '" & (fAmount) & "' , '" & postTransactionAmount & "' , '" & (fAmount + postTransactionAmount) & "' , '" & (postTransactionDate) & "' , '" & (fappuserid) & "')"
-        v11Connection.Open()
-        v11DataAdapter.InsertCommand.ExecuteNonQuery()
-        v11Connection.Close()
+        Run_Command(v11DataAdapter.InsertCommand, "INSERT INTO tbPurchases(fstockid,fpQty,fpAmount,fpCarriageInward,fpTotalAmount,fpDate,fuserid)VALUES(? , ? , ? , ? , ? , ? , ?)",
+                    stockID, fQty, fAmount, postTransactionAmount, fAmount + postTransactionAmount, postTransactionDate, fappuserid & "")
         If cmbOperator.Text = "Add number of Stock" Then
           stock_type_new = Get_Stock_Type_Details() + Val(txtAddRemoveNumberOfStock.Text)
         ElseIf cmbOperator.Text = "Remove number of Stock" Then
@@ -860,16 +799,10 @@ Partial Public Class frmSettings
         If floggingstatus = "Yes" Then
           Dim mainActivity = fstockMinus
           Dim value = Val(txtAddRemoveStockAmount.Text)
-          v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)" & _
-      "VALUES('" & fappuserid & "' , '" & mainActivity & "' , '" & value & "' , '0' , '0' , '0' , '" & Now.ToShortTimeString & "' , '" & Now.Date & "')"
-          v11Connection.Open()
-          v11DataAdapter.InsertCommand.ExecuteNonQuery()
-          v11Connection.Close()
+          Run_Command(v11DataAdapter.InsertCommand, "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)VALUES(? , ? , ? , '0' , '0' , '0' , ? , ?)",
+                      fappuserid & "", mainActivity, value, Now.ToShortTimeString, CStr(Now.Date))
         End If
-        v11DataAdapter.UpdateCommand.CommandText = "UPDATE tbStockType SET fnoofst='" & stock_type_new & "'WHERE fst= '" & cmbstockst.Text & "'"
-        v11Connection.Open()
-        v11DataAdapter.UpdateCommand.ExecuteNonQuery()
-        v11Connection.Close()
+        Run_Command(v11DataAdapter.UpdateCommand, "UPDATE tbStockType SET fnoofst = ? WHERE fst = ?", stock_type_new, cmbstockst.Text)
 
         cmdQuery_Click(sender, e)
         txtAddRemoveNumberOfStock.Text = ""

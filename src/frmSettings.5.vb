@@ -12,8 +12,8 @@ Partial Public Class frmSettings
         v11DataAdapter.Fill(v11DataSet)
         v11DataAdapter.SelectCommand.Parameters.Clear()
         With v11DataSet.Tables(0)
-            ' If no row matches, or fnoofst is null, this line throws.
-            Get_Stock_Type_Details = Convert.ToInt64(.Rows(0).Item(0))
+            ' A stock type with no row, or with no count, counts 0.
+            If .Rows.Count > 0 AndAlso Not IsDBNull(.Rows(0).Item(0)) Then Get_Stock_Type_Details = Convert.ToInt64(.Rows(0).Item(0))
         End With
     End Function
 End Class

@@ -139,11 +139,11 @@ Partial Public Class frmSettings
             txtMSID.Focus()
 
         ElseIf accountTypeSettings = 14 Then 'stock level adjust
-            ' Stepping forward from no selection goes to the first stock entry. Stepping past the
+            ' Stepping forward from no selection goes to the first stock entry, if any. Stepping past the
             ' last entry clears the selection, so the next press starts again at the first. With 3
             ' entries the order is none, 0, 1, 2, none, 0.
             TotalItems = cmbstockid.Items.Count
-            If cmbstockid.SelectedIndex = -1 Then
+            If cmbstockid.SelectedIndex = -1 AndAlso TotalItems > 0 Then
                 ColumnIndex = 0
                 cmbstockid.SelectedIndex = 0
             Else
@@ -165,7 +165,7 @@ Partial Public Class frmSettings
 
         ElseIf accountTypeSettings = 17 Then
             TotalItems = cmbst.Items.Count
-            If cmbst.SelectedIndex = -1 Then
+            If cmbst.SelectedIndex = -1 AndAlso TotalItems > 0 Then
                 ColumnIndex = 0
                 cmbst.SelectedIndex = 0
             Else

@@ -368,6 +368,7 @@ Partial Class frmSettings
                 End If
             End If
         Catch ex As Exception
+            If v11Connection.State = ConnectionState.Open Then v11Connection.Close()
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Error")
 
             cmbBatchNo.Items.Remove(cmbBatchNo.Text)
@@ -433,7 +434,9 @@ Partial Class frmSettings
 
             MsgBox("Changes applied to selected product items successfully.", MsgBoxStyle.Information, "Price Change")
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
+            If v11Connection.State = ConnectionState.Open Then v11Connection.Close()
+            ' The caller shows the error and records no batch for a change that stopped partway.
+            Throw
         End Try
 
     End Sub

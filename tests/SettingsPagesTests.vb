@@ -96,6 +96,17 @@ Public Class SettingsPagesTests
         ' The note, stored as typed, is shown after the name that it follows.
         Assert.Equal("a4", f.txtExpenseNote.Text)
         Assert.True(f.chkE.Checked)
+
+        ' A note with an apostrophe is stored and logged as typed.
+        ShowPage(f, f.tabMiscellaneous)
+        f.txtMiscellaneousNote.Text = "Owner's note"
+        f.cmdUpdate.PerformClick()
+        ShowPage(f, f.tabExpense)
+        f.txtExpenseNote.Text = "Owner's note"
+        f.cmdUpdate.PerformClick()
+        Assert.Equal(1, Rows("SELECT * FROM tbMISCELLANEOUSTYPE WHERE fmiscitemid = 1 AND fnote = ?", "Owner's note").Count)
+        Assert.Equal(1, Rows("SELECT * FROM tbEXPENSETYPE WHERE fexpensetypeid = 1 AND fnote = ?", "Owner's note").Count)
+        Assert.Equal(2, Rows("SELECT * FROM tbLOG WHERE factivity LIKE ?", "%Note: Owner's note").Count)
     End Sub
 
     <Fact>
@@ -108,9 +119,10 @@ Public Class SettingsPagesTests
         f.txtMStype.Text = "Blue pen"
         f.cmbStock.Text = "BIC01"
         f.txtMScostperitem.Text = "2"
+        f.txtBarcodeNo.Text = "600555"
         f.cmdAddNew.PerformClick()
-        Dim stored = Row("SELECT ftypename, ftypedesc, fstockid, fcostperitem, fpreviousprice FROM tbMyShopType WHERE ftypeid = 1")
-        Assert.Equal({"BLUE PEN", "BLUE PEN", "BIC01", "2", "2"}, stored.ItemArray.Select(Function(o) CStr(o)))
+        Dim stored = Row("SELECT ftypename, ftypedesc, fstockid, fcostperitem, fpreviousprice, fbarcodeno FROM tbMyShopType WHERE ftypeid = 1")
+        Assert.Equal({"BLUE PEN", "BLUE PEN", "BIC01", "2", "2", "600555"}, stored.ItemArray.Select(Function(o) CStr(o)))
 
         f.txtMStype.Text = ""
         f.cmbStock.Text = ""
@@ -136,6 +148,12 @@ Public Class SettingsPagesTests
         f.txtBarcodeNo.Text = "600999"
         f.cmdUpdate.PerformClick()
         Assert.Equal("600999", Row("SELECT fbarcodeno FROM tbMyShopType WHERE ftypeid = 1")(0))
+
+        ' A barcode and a stock id with an apostrophe are checked and stored as typed.
+        f.txtBarcodeNo.Text = "BC'7"
+        f.cmbStock.Text = "O'NEIL01"
+        f.cmdUpdate.PerformClick()
+        Assert.Equal({"BC'7", "O'NEIL01"}, Row("SELECT fbarcodeno, fstockid FROM tbMyShopType WHERE ftypeid = 1").ItemArray.Select(Function(o) CStr(o)))
     End Sub
 
     <Fact>
@@ -182,17 +200,17 @@ Public Class SettingsPagesTests
         f.txttaxpercent.Text = "15"
         f.cmdAddNew.PerformClick()
         Assert.Equal(85, f.pbtax.Value)
-        f.txttaxnote.Text = "value added tax"
+        f.txttaxnote.Text = "Owner's value added tax"
         f.chkTax_lock.Checked = True
         f.cmdUpdate.PerformClick()
-        Assert.Equal({"VAT", "15", "value added tax", "Yes"}, Row("SELECT ftaxname, ftaxrate, ftaxnote, flocked FROM tbTax").ItemArray.Select(Function(o) CStr(o)))
+        Assert.Equal({"VAT", "15", "Owner's value added tax", "Yes"}, Row("SELECT ftaxname, ftaxrate, ftaxnote, flocked FROM tbTax").ItemArray.Select(Function(o) CStr(o)))
         Assert.Equal(1, Rows("SELECT * FROM tbLOG WHERE factivity = 'Tax lock status set to: Yes'").Count)
 
         f.cmbTaxName.Text = "VAT"
         f.chkTax_lock.Checked = False
         f.cmdQuery.PerformClick()
         Assert.Equal("15", f.txttaxpercent.Text)
-        Assert.Equal("value added tax", f.txttaxnote.Text)
+        Assert.Equal("Owner's value added tax", f.txttaxnote.Text)
         Assert.True(f.chkTax_lock.Checked)
         Assert.Equal("admin", f.txttaxuserid.Text)
         Assert.Equal("Tax :: 15 %", f.lblTax.Text)
@@ -209,6 +227,11 @@ Public Class SettingsPagesTests
         Assert.Equal({"On", "64", "6"}, Row("SELECT fCyberOption, f_osver, f_ccpver FROM tbCYBEROPTION").ItemArray.Select(Function(o) CStr(o)))
 
         ShowPage(f, f.tabCurrency)
+        ' A name with an apostrophe is stored and the update logged.
+        f.txtCurrencyMajor.Text = "Pa'anga"
+        f.cmdUpdate.PerformClick()
+        Assert.Equal("Pa'anga", Row("SELECT fcurmajor FROM tbCURRENCY WHERE fcurid = 1")(0))
+        Assert.Equal(1, Rows("SELECT * FROM tbLOG WHERE factivity LIKE ?", "%Pa'anga%").Count)
         f.txtCurrencyMajor.Text = "Dollar"
         f.cmbMajorS.Text = "Dollars"
         f.txtCurrencyMinor.Text = "Cent"
@@ -218,14 +241,16 @@ Public Class SettingsPagesTests
 
         ShowPage(f, f.tabOffice)
         f.txtOfficeName.Text = "Print Hub"
+        f.txtOwnerCEO.Text = "Ama O'Brien"
         f.chkisinternetcafe.Checked = True
         f.txtCmdLogin.Text = "30"
         f.txtEmailPassword.Text = "s3cret"
         f.cmdUpdate.PerformClick()
-        Dim office = Row("SELECT f_name, f_cyber_cafe, f_time_login, f_emailpass FROM tbOFFICE WHERE f_id = 100")
+        Dim office = Row("SELECT f_name, f_cyber_cafe, f_time_login, f_emailpass, f_owner FROM tbOFFICE WHERE f_id = 100")
         Assert.Equal({"Print Hub", "Yes", "30000"}, office.ItemArray.Take(3).Select(Function(o) CStr(o)))
         Assert.NotEqual("s3cret", office(3))
         Assert.NotEqual("", office(3))
+        Assert.Equal("Ama O'Brien", office(4))
         f.Close()
 
         f = Open(New frmSettings)
@@ -273,8 +298,12 @@ Public Class SettingsPagesTests
         Assert.Equal(Refused, LastMessage())
         Assert.Equal("Cedi", Row("SELECT fcurmajor FROM tbCURRENCY")(0))
 
-        ' Clearing the log needs the office privilege as well as the log one.
+        ' Updating the office or clearing the log needs the office privilege as well as the log one.
         ShowPage(f, f.tabOffice)
+        f.txtOfficeName.Text = "Clerk Shop"
+        f.cmdUpdate.PerformClick()
+        Assert.StartsWith(Refused, LastMessage())
+        Assert.Equal("My Office", Row("SELECT f_name FROM tbOFFICE")(0))
         Answer("Yes")
         f.cmdClearlog.PerformClick()
         Assert.Equal("You must have office and log privileges to perform this task. You do not have office privilege.", LastMessage())
@@ -288,6 +317,13 @@ Public Class SettingsPagesTests
     <Fact>
     Public Sub StockTypeAddQueryAndNoUpdate()
         Dim f = OpenSettings()
+        ' Next with no stock types or stock ids listed leaves the page empty.
+        ShowPage(f, f.tabStockType)
+        f.cmdNext.PerformClick()
+        Assert.Equal("", f.cmbst.Text)
+        ShowPage(f, f.tabStock)
+        f.cmdNext.PerformClick()
+        Assert.Equal("", f.cmbstockid.Text)
         ShowPage(f, f.tabStockType)
         f.cmbst.Text = "Stationery"
         f.txtstnote.Text = "pens and paper"
@@ -369,6 +405,31 @@ Public Class SettingsPagesTests
         f.cmdQuery.PerformClick()
         Assert.Equal("", f.txtstocksold.Text)
         Assert.Equal("Not found...", f.txtui.Text)
+
+        ' A stock type typed that has no row counts no stock and stops nothing.
+        f.cmbstockid.Text = "ink01"
+        f.cmbstockst.Text = "INKS"
+        f.cmbOperator.SelectedIndex = 0
+        f.txtAddRemoveNumberOfStock.Text = "5"
+        CarriageInward("0", Now.Date)
+        f.cmdAddNew.PerformClick()
+        Assert.Contains("INK01", f.cmbstockid.Items.Cast(Of String))
+
+        ' A stock id and a stock type with an apostrophe are updated, bought, logged and counted as typed.
+        Exec("INSERT INTO tbStockType (fst, fnoofst) VALUES (?, 0)", "KID'S BOOKS")
+        f.cmdTakeNewStock.PerformClick()
+        f.cmbstockid.Text = "O'NEIL01"
+        f.cmbstockst.Text = "KID'S BOOKS"
+        f.txtAddRemoveNumberOfStock.Text = "5"
+        CarriageInward("0", Now.Date)
+        f.cmdAddNew.PerformClick()
+        f.txtAddRemoveNumberOfStock.Text = "5"
+        CarriageInward("0", Now.Date)
+        f.cmdUpdate.PerformClick()
+        Assert.Equal(10L, Rows("SELECT ftotalstock FROM tbStock WHERE fstockid = ?", "O'NEIL01")(0)(0))
+        Assert.Equal(2, Rows("SELECT * FROM tbPurchases WHERE fstockid = ?", "O'NEIL01").Count)
+        Assert.Equal(1, Rows("SELECT * FROM tbLOG WHERE factivity = ?", "5 number of O'NEIL01 stock added").Count)
+        Assert.Equal(10L, Rows("SELECT fnoofst FROM tbStockType WHERE fst = ?", "KID'S BOOKS")(0)(0))
     End Sub
 
     <Fact>
@@ -418,6 +479,13 @@ Public Class SettingsPagesTests
         Answer("No")
         f.cmdApply.PerformClick()
         Assert.Equal(0, Rows("SELECT * FROM tbStockPriceChangeBatch").Count)
+        ' A price that cannot be stored records no batch, and the next Apply works.
+        Exec("CREATE TRIGGER stop_price BEFORE UPDATE ON tbMyShopType BEGIN SELECT RAISE(ABORT, 'disk full'); END")
+        Answer("Yes")
+        Answer("Yes")
+        f.cmdApply.PerformClick()
+        Assert.Equal(0, Rows("SELECT * FROM tbStockPriceChangeBatch").Count)
+        Exec("DROP TRIGGER stop_price")
         Answer("Yes")
         Answer("Yes")
         f.cmdApply.PerformClick()
