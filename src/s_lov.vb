@@ -93,7 +93,7 @@ Public Class s_lov
         End Try
     End Sub
 
-    Private Sub cityLOV_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub s_lov_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' This must be set before any search, since Fill opens the connection from this string.
         v11Connection.ConnectionString = appServer
         ' Tables not listed here keep the designer caption.
