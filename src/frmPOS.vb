@@ -122,7 +122,6 @@ Partial Public Class frmPOS
     Private item_tax As Boolean
     Private enable_item_remove As Boolean
     Private after_search As Boolean
-    Private customerStatus As Boolean
     '////////////////////////////////////////////////////
     Private selected_item_amount As Double
     Private selected_item_discount As Double
@@ -152,11 +151,10 @@ Partial Public Class frmPOS
                     ' 100 - 20 - 2 + 1 = 79.
                     Dim StoreSubTotal As Double = Val(txtSubTotal.Text) - selected_item_amount - selected_item_discount + selected_item_tax
                     amtSubTotal = amtSubTotal - selected_item_amount - selected_item_discount + selected_item_tax
-                    Dim sum_disk_tax As Double = selected_item_discount + selected_item_tax
                     ' A line with neither discount nor tax counts toward the discountable/taxable
                     ' subtotal, so only such lines are taken out of it. Other lines adjust
                     ' item_disc_tax_total instead.
-                    If sum_disk_tax = 0 Then
+                    If selected_item_discount + selected_item_tax = 0 Then
                         'that means, here are no item individually discounted
                         discount_tax_able_SubTotal = discount_tax_able_SubTotal - selected_item_amount
 
@@ -379,9 +377,7 @@ Partial Public Class frmPOS
                 v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", Trim(txtReceipt.Text))
                 v11DataAdapter.Fill(v11DataSet)
                 v11DataAdapter.SelectCommand.Parameters.Clear()
-                Dim v11DataTable As DataTable
-                v11DataTable = v11DataSet.Tables(0)
-                If v11DataTable.Rows.Count = 0 Then
+                If v11DataSet.Tables(0).Rows.Count = 0 Then
                     MsgBox("Transaction record does not exist.", MsgBoxStyle.Critical, "Update")
                 Else
                     If cmbReceiptStatus.Text = "Deleted" Then
@@ -540,9 +536,7 @@ Partial Public Class frmPOS
             v11DataAdapter.SelectCommand.Parameters.AddWithValue("?", Trim(txtReceipt.Text))
             v11DataAdapter.Fill(v11DataSet)
             v11DataAdapter.SelectCommand.Parameters.Clear()
-            Dim v11DataTable As DataTable
-            v11DataTable = v11DataSet.Tables(0)
-            If v11DataTable.Rows.Count = 0 Then
+            If v11DataSet.Tables(0).Rows.Count = 0 Then
                 MsgBox("This transaction number does not exist.", MsgBoxStyle.Exclamation, "Transaction")
             Else
                 ' cmdQuery_Click runs before the status check and the stock restore, both of which
@@ -574,8 +568,7 @@ Partial Public Class frmPOS
                         invoiceSpy = False ' a deleted invoice is no longer one that Create may turn into a receipt
                         MsgBox("Transaction has been deleted successfully.", MsgBoxStyle.Information, "Transaction deleted")
                         ColorRed()
-                        customerStatus = False
-                        UpdateCustomerAmount(customerStatus)
+                        UpdateCustomerAmount(False)
 
                         'LOG PROGRAMME FOR DELETION
                         If floggingstatus = "Yes" Then
