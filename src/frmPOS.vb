@@ -422,7 +422,7 @@ Partial Public Class frmPOS
                         MsgBox("Transaction updated successfully.", MsgBoxStyle.Information, "Update")
                         'LOG PROGRAMME
                         If floggingstatus = "Yes" Then
-                            Dim activity1 As String = "Txn updated, ID: " & txtReceipt.Text
+                            Dim activity As String = "Txn updated, ID: " & txtReceipt.Text
                             ' CDbl throws on empty or non-numeric text, unlike Val. The update
                             ' above has already been written by then.
                             Dim amtInvolved As Double = CDbl(txtNetTotal.Text)
@@ -432,7 +432,7 @@ Partial Public Class frmPOS
                             With v11DataAdapter.InsertCommand.Parameters
                                 .Clear()
                                 .AddWithValue("?", fappuserid & "")
-                                .AddWithValue("?", activity1)
+                                .AddWithValue("?", activity)
                                 .AddWithValue("?", CStr(amtInvolved))
                                 .AddWithValue("?", CStr(amtInvolved))
                                 .AddWithValue("?", CStr(Now))
@@ -572,7 +572,7 @@ Partial Public Class frmPOS
 
                         'LOG PROGRAMME FOR DELETION
                         If floggingstatus = "Yes" Then
-                            Dim activity1 As String = "Transaction deleted: " & txtReceipt.Text
+                            Dim activity As String = "Transaction deleted: " & txtReceipt.Text
                             ' This log takes the subtotal as the amount involved and records
                             ' discount, tax and net separately. Time and date are stored as
                             ' separate short values here, unlike the update log.
@@ -583,7 +583,7 @@ Partial Public Class frmPOS
                             With v11DataAdapter.InsertCommand.Parameters
                                 .Clear()
                                 .AddWithValue("?", fappuserid & "")
-                                .AddWithValue("?", activity1)
+                                .AddWithValue("?", activity)
                                 .AddWithValue("?", CStr(amtInvolved))
                                 .AddWithValue("?", CStr(Val(txtDiscount_.Text)))
                                 .AddWithValue("?", CStr(Val(txtTax_.Text)))
@@ -1207,13 +1207,13 @@ Partial Public Class frmPOS
             MsgBox("Transaction saved successfully.", MsgBoxStyle.Information, "Create " & status)
             'LOG PROGRAMME
             If floggingstatus = "Yes" Then
-                Dim activity1 As String = status & " created: " & txtReceipt.Text
+                Dim activity As String = status & " created: " & txtReceipt.Text
                 v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,fdate)" & _
                 "VALUES(? , ? , ? , ? , ? , ? , ? , ?)"
                 With v11DataAdapter.InsertCommand.Parameters
                     .Clear()
                     .AddWithValue("?", fappuserid & "")
-                    .AddWithValue("?", activity1)
+                    .AddWithValue("?", activity)
                     .AddWithValue("?", CStr(amtSubTotal))
                     .AddWithValue("?", CStr(Val(txtDiscount_.Text)))
                     .AddWithValue("?", CStr(Val(txtTax_.Text)))
