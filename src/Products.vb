@@ -40,7 +40,7 @@ Public Class CachedProducts
     
     Public Overridable Property CacheTimeOut() As TimeSpan Implements ICachedReport.CacheTimeOut
         Get
-            ' All five wrappers return this same constant, so changing
+            ' Every wrapper returns this same constant, so changing
             ' CachedReportConstants.DEFAULT_TIMEOUT changes the timeout for every report here.
             Return CachedReportConstants.DEFAULT_TIMEOUT
         End Get
