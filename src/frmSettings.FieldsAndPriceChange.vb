@@ -192,7 +192,7 @@ Partial Class frmSettings
         cmbstockid.Focus()
     End Sub
 
-    Private Sub cmbAction_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbBatchAction.SelectedIndexChanged
+    Private Sub cmbBatchAction_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbBatchAction.SelectedIndexChanged
         If Go_Selected = False Then
             Exit Sub
         End If
@@ -227,11 +227,10 @@ Partial Class frmSettings
 
         Dim Tbl_Obj2 As DataTable
         Dim M_record2 As Integer
-        Dim str As String = CType(chklpdt, System.Windows.Forms.ListBox).Text
         ' Reset clears the previous result, so Tables(0) is this query's table and not an earlier
         ' one.
         v11DataSet.Reset()
-        v11DataAdapter.SelectCommand.CommandText = "SELECT fstockid,fcostperitem,fpreviousprice FROM tbMyShopType WHERE ftypename = '" & Replace(str, "'", "''") & "'"
+        v11DataAdapter.SelectCommand.CommandText = "SELECT fstockid,fcostperitem,fpreviousprice FROM tbMyShopType WHERE ftypename = '" & Replace(chklpdt.Text, "'", "''") & "'"
         v11DataAdapter.Fill(v11DataSet)
         Tbl_Obj = v11DataSet.Tables(0)
         M_record = Tbl_Obj.Rows.Count
@@ -274,7 +273,7 @@ Partial Class frmSettings
         Dim batchno As String
         Dim reverse_val As String
         Dim no_selected As Integer
-        Dim s As String
+        Dim logtransaction As String
         Dim amt As Double
         If chkReverse.Checked = True Then
             reverse_val = "Yes"
@@ -353,11 +352,11 @@ Partial Class frmSettings
                         v11Connection.Close()
 
                         If floggingstatus = "Yes" Then
-                            s = "Price change application: " & cmbBatchNo.Text
+                            logtransaction = "Price change application: " & cmbBatchNo.Text
                             ' The logged amount is the percent or the cash amount as entered. Discount, tax
                             ' and net total are logged as 0.
                             amt = Val(txtBatchPercent.Text)
-                            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)VALUES('" & Replace(fappuserid, "'", "''") & "' , '" & Replace(s, "'", "''") & "' , '" & amt & "' , '" & "0" & "' , '" & "0" & "' , '" & "0" & "' , '" & Now.ToShortTimeString & "' , '" & Now.Date & "')"
+                            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)VALUES('" & Replace(fappuserid, "'", "''") & "' , '" & Replace(logtransaction, "'", "''") & "' , '" & amt & "' , '" & "0" & "' , '" & "0" & "' , '" & "0" & "' , '" & Now.ToShortTimeString & "' , '" & Now.Date & "')"
 
 
                             v11Connection.Open()
