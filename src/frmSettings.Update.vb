@@ -25,9 +25,9 @@ Partial Public Class frmSettings
         MsgBox("Cyber option chosen has been applied successfully.", MsgBoxStyle.Information, "Cyber option")
         If floggingstatus = "Yes" Then
           Dim mainActivity = "Cyber option (version " & ccp_ver & ") set to " & cyber.ToUpper
-          Dim nettotal As Double = 0.0
+          Dim value As Double = 0.0
           v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)" & _
-                          "VALUES('" & fappuserid & "' , '" & mainActivity & "' , '" & nettotal & "' , '0' , '0' , '0' , '" & Now.ToShortTimeString & "' , '" & Now.Date & "')"
+                          "VALUES('" & fappuserid & "' , '" & mainActivity & "' , '" & value & "' , '0' , '0' , '0' , '" & Now.ToShortTimeString & "' , '" & Now.Date & "')"
           v11Connection.Open()
           v11DataAdapter.InsertCommand.ExecuteNonQuery()
           v11Connection.Close()
@@ -70,7 +70,7 @@ Partial Public Class frmSettings
         MsgBox("Lock status and Note of Tax has been updated successfully. It is not permitted to change the values or name of the Tax. Create new one instead.", MsgBoxStyle.Information, "Updated")
         If floggingstatus = "Yes" Then
           Dim mainActivity = "Tax lock status set to: " & type_locked
-          Dim value As Double = "0.0"
+          Dim value As Double = 0.0
           v11DataAdapter.InsertCommand.CommandText = "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)" & _
                           "VALUES('" & fappuserid & "' , '" & mainActivity & "' , '" & value & "' , '0' , '0' , '0' , '" & Now.ToShortTimeString & "' , '" & Now.Date & "')"
           v11Connection.Open()
@@ -594,11 +594,11 @@ Partial Public Class frmSettings
 
         'update office
         'declare variable
-        Dim emailstatus, cybercafe, command_login_status As String
+        Dim logstatus, cybercafe, initialsetup As String
         If chkLogEnabled.Checked = True Then
-          emailstatus = "Yes"
+          logstatus = "Yes"
         Else
-          emailstatus = "No"
+          logstatus = "No"
         End If
 
         If chkisinternetcafe.Checked = True Then
@@ -608,15 +608,15 @@ Partial Public Class frmSettings
         End If
 
         If chkShowInitialConfiguration.Checked = True Then
-          command_login_status = "Yes"
+          initialsetup = "Yes"
         Else
-          command_login_status = "No"
+          initialsetup = "No"
         End If
 
         Run_Command(v11DataAdapter.UpdateCommand, "UPDATE tbOFFICE SET f_name = ?, f_address = ?, f_initial_setup = ?, f_cyber_cafe = ?, f_business = ?, f_towncity = ?, f_telephone = ?, " & _
                     "f_owner = ?, f_website = ?, f_email = ?, f_login_no = ?, floggingstatus = ?, f_emailpass = ?, f_time_login = ? WHERE f_id= 100",
-                    txtOfficeName.Text, txtAddress.Text, command_login_status, cybercafe, cmbBusinesType.Text, Trim(txtTownCity.Text), txtTelephone.Text,
-                    Trim(txtOwnerCEO.Text), Trim(txtWebsite.Text), Trim(txtEmail.Text), Val(txtLoginTolerance.Text), emailstatus, Encode_Password(txtEmailPassword.Text), Val(txtCmdLogin.Text) * 1000)
+                    txtOfficeName.Text, txtAddress.Text, initialsetup, cybercafe, cmbBusinesType.Text, Trim(txtTownCity.Text), txtTelephone.Text,
+                    Trim(txtOwnerCEO.Text), Trim(txtWebsite.Text), Trim(txtEmail.Text), Val(txtLoginTolerance.Text), logstatus, Encode_Password(txtEmailPassword.Text), Val(txtCmdLogin.Text) * 1000)
         f_name = txtOfficeName.Text
         Pridatro_POS_Client = f_name
         f_towncity = txtTownCity.Text
@@ -626,7 +626,7 @@ Partial Public Class frmSettings
         f_email = txtEmail.Text
         f_emailpass = txtEmailPassword.Text
         f_login_no = Val(txtLoginTolerance.Text)
-        floggingstatus = emailstatus
+        floggingstatus = logstatus
         f_time_login = Val(txtCmdLogin.Text) * 1000
         MsgBox("Office information has been updated successfully. You need to restart the software.", MsgBoxStyle.Information, "Office")
         If floggingstatus = "Yes" Then
@@ -768,17 +768,17 @@ Partial Public Class frmSettings
         Dim ftotalstock As Integer
         Dim fstockamt As Double
         Dim fStockRemaining As Double
-        Dim fstockMinus As String
+        Dim stockActivity As String
         If cmbOperator.Text = "Add number of Stock" Then
           ftotalstock = Val(txttotalstock.Text) + Val(txtAddRemoveNumberOfStock.Text)
           fstockamt = Val(txtstockamount.Text) + Val(txtAddRemoveStockAmount.Text)
           fStockRemaining = Val(txtremainingstock.Text) + Val(txtAddRemoveNumberOfStock.Text)
-          fstockMinus = Val(txtAddRemoveNumberOfStock.Text) & " number of " & cmbstockid.Text & " stock added"
+          stockActivity = Val(txtAddRemoveNumberOfStock.Text) & " number of " & cmbstockid.Text & " stock added"
         Else
           ftotalstock = Val(txttotalstock.Text) - Val(txtAddRemoveNumberOfStock.Text)
           fstockamt = Val(txtstockamount.Text) - Val(txtAddRemoveStockAmount.Text)
           fStockRemaining = Val(txtremainingstock.Text) - Val(txtAddRemoveNumberOfStock.Text)
-          fstockMinus = Val(txtAddRemoveNumberOfStock.Text) & " number of " & cmbstockid.Text & " stock removed"
+          stockActivity = Val(txtAddRemoveNumberOfStock.Text) & " number of " & cmbstockid.Text & " stock removed"
           fQty = fQty * -1
           fAmount = fAmount * -1
         End If
@@ -797,10 +797,9 @@ Partial Public Class frmSettings
         End If
         MsgBox("Stock has been updated successfully.", MsgBoxStyle.Information, "Updated")
         If floggingstatus = "Yes" Then
-          Dim mainActivity = fstockMinus
           Dim value = Val(txtAddRemoveStockAmount.Text)
           Run_Command(v11DataAdapter.InsertCommand, "INSERT INTO tbLOG(fuserid, factivity, famtinvolved,fdiscount,ftax,fnettotal,ftime,  fdate)VALUES(? , ? , ? , '0' , '0' , '0' , ? , ?)",
-                      fappuserid & "", mainActivity, value, Now.ToShortTimeString, CStr(Now.Date))
+                      fappuserid & "", stockActivity, value, Now.ToShortTimeString, CStr(Now.Date))
         End If
         Run_Command(v11DataAdapter.UpdateCommand, "UPDATE tbStockType SET fnoofst = ? WHERE fst = ?", stock_type_new, cmbstockst.Text)
 
