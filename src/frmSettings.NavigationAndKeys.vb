@@ -11,11 +11,9 @@ Partial Public Class frmSettings
     ''' </summary>
     Private Sub cmdBack_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdBack.Click
         Dim TotalItems As Integer
-        Dim cmbStockValue As String
         Dim cmbStockIndex As Int32
-        Dim tmbCount As Integer
-        Dim tmbIndex As Integer
-        Dim tmbValue As String
+        Dim stCount As Integer
+        Dim stIndex As Integer
 
         If accountTypeSettings = 1 Then 'stock
             Exit Sub
@@ -51,28 +49,26 @@ Partial Public Class frmSettings
                     cmbstockid.SelectedIndex = cmbStockIndex
                 End If
             End If
-            cmbStockValue = CStr(cmbstockid.SelectedItem)
-            cmbstockid.Text = cmbStockValue
+            cmbstockid.Text = CStr(cmbstockid.SelectedItem)
             cmdQuery_Click(eventSender, eventArgs)
 
 
         ElseIf accountTypeSettings = 17 Then 'stock level adjust
-            tmbCount = cmbst.Items.Count
+            stCount = cmbst.Items.Count
             If cmbst.SelectedIndex = -1 Then
                 cmbst.Text = ""
             ElseIf cmbst.SelectedIndex = 0 Then
                 cmbst.Text = ""
             Else
-                If tmbIndex >= tmbCount Then
+                If stIndex >= stCount Then
                     cmbst.Text = ""
                     cmbst.SelectedIndex = -1
                 Else
-                    tmbIndex = cmbst.SelectedIndex - 1
-                    cmbst.SelectedIndex = tmbIndex
+                    stIndex = cmbst.SelectedIndex - 1
+                    cmbst.SelectedIndex = stIndex
                 End If
             End If
-            tmbValue = CStr(cmbst.SelectedItem)
-            cmbst.Text = tmbValue
+            cmbst.Text = CStr(cmbst.SelectedItem)
             cmdQuery_Click(eventSender, eventArgs)
         ElseIf accountTypeSettings = 4 Then 'scan
             txtScanningID.Text = Val(txtScanningID.Text) - 1
@@ -117,9 +113,7 @@ Partial Public Class frmSettings
     ''' </summary>
     Private Sub cmdNext_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdNext.Click
         Dim TotalItems As Integer
-        Dim ColumnIndex As Integer
-        Dim cmbStockValue As String
-        Dim tmbValue As String
+        Dim ItemIndex As Integer
 
         If accountTypeSettings = 1 Then 'stock
             Exit Sub
@@ -144,41 +138,39 @@ Partial Public Class frmSettings
             ' entries the order is none, 0, 1, 2, none, 0.
             TotalItems = cmbstockid.Items.Count
             If cmbstockid.SelectedIndex = -1 AndAlso TotalItems > 0 Then
-                ColumnIndex = 0
+                ItemIndex = 0
                 cmbstockid.SelectedIndex = 0
             Else
-                ColumnIndex = cmbstockid.SelectedIndex + 1
-                If ColumnIndex >= TotalItems Then
+                ItemIndex = cmbstockid.SelectedIndex + 1
+                If ItemIndex >= TotalItems Then
                     cmbstockid.Text = ""
                     cmbstockid.SelectedIndex = -1
                 Else
                     ' Setting SelectedIndex raises cmbstockid_SelectedIndexChanged, which runs
                     ' cmdQuery_Click itself, so a change of selection queries again before the
                     ' call below.
-                    cmbstockid.SelectedIndex = ColumnIndex
+                    cmbstockid.SelectedIndex = ItemIndex
                 End If
             End If
-            cmbStockValue = CStr(cmbstockid.SelectedItem)
-            cmbstockid.Text = cmbStockValue
+            cmbstockid.Text = CStr(cmbstockid.SelectedItem)
             cmdQuery_Click(eventSender, eventArgs)
 
 
         ElseIf accountTypeSettings = 17 Then
             TotalItems = cmbst.Items.Count
             If cmbst.SelectedIndex = -1 AndAlso TotalItems > 0 Then
-                ColumnIndex = 0
+                ItemIndex = 0
                 cmbst.SelectedIndex = 0
             Else
-                ColumnIndex = cmbst.SelectedIndex + 1
-                If ColumnIndex >= TotalItems Then
+                ItemIndex = cmbst.SelectedIndex + 1
+                If ItemIndex >= TotalItems Then
                     cmbst.Text = ""
                     cmbst.SelectedIndex = -1
                 Else
-                    cmbst.SelectedIndex = ColumnIndex
+                    cmbst.SelectedIndex = ItemIndex
                 End If
             End If
-            tmbValue = CStr(cmbst.SelectedItem)
-            cmbst.Text = tmbValue
+            cmbst.Text = CStr(cmbst.SelectedItem)
             cmdQuery_Click(eventSender, eventArgs)
 
         ElseIf accountTypeSettings = 4 Then 'scan
@@ -376,84 +368,64 @@ Partial Public Class frmSettings
     ''' overwritten whenever a free ID is found.
     ''' </summary>
     Private Sub txtPrintBWID_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtPrintBWID.KeyDown
-        Dim keyCode As Integer = eventArgs.KeyCode
-
-        If keyCode = System.Windows.Forms.Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             NextAvailableID()
         End If
     End Sub
 
     Private Sub txtPrintCID_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtPrintCID.KeyDown
-        Dim keyCode As Integer = eventArgs.KeyCode
-
-        If keyCode = System.Windows.Forms.Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             NextAvailableID()
         End If
     End Sub
 
     Private Sub txtScanningID_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtScanningID.KeyDown
-        Dim keyCode As Integer = eventArgs.KeyCode
-
-        If keyCode = System.Windows.Forms.Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             NextAvailableID()
         End If
     End Sub
 
 
     Private Sub txtTypesettingID_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtTypesettingID.KeyDown
-        Dim keyCode As Integer = eventArgs.KeyCode
-
-        If keyCode = System.Windows.Forms.Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             NextAvailableID()
         End If
     End Sub
 
 
     Private Sub txtBindingID_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtBindingID.KeyDown
-        Dim keyCode As Integer = eventArgs.KeyCode
-
-        If keyCode = System.Windows.Forms.Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             NextAvailableID()
         End If
     End Sub
 
     Private Sub txtLaminatingID_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtLaminatingID.KeyDown
-        Dim keyCode As Integer = eventArgs.KeyCode
-
-        If keyCode = System.Windows.Forms.Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             NextAvailableID()
         End If
     End Sub
 
 
     Private Sub txtMSID_KeyDown(sender As Object, e As KeyEventArgs) Handles txtMSID.KeyDown
-        Dim keyCode As Integer = e.KeyCode
-
-        If keyCode = System.Windows.Forms.Keys.Enter Then
+        If e.KeyCode = Keys.Enter Then
             NextAvailableID()
         End If
     End Sub
 
     Private Sub txtPhotocopyID_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtPhotocopyID.KeyDown
-        Dim keyCode As Integer = eventArgs.KeyCode
-
-        If keyCode = System.Windows.Forms.Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             NextAvailableID()
         End If
     End Sub
 
     Private Sub txtMiscellaneousID_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtMiscellaneousID.KeyDown
-        Dim keyCode As Integer = eventArgs.KeyCode
-
-        If keyCode = System.Windows.Forms.Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             NextAvailableID()
         End If
     End Sub
 
     Private Sub txtExpenseID_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles txtExpenseID.KeyDown
-        Dim keyCode As Integer = eventArgs.KeyCode
-
-        If keyCode = System.Windows.Forms.Keys.Enter Then
+        If eventArgs.KeyCode = Keys.Enter Then
             NextAvailableID()
         End If
     End Sub
@@ -531,33 +503,25 @@ Partial Public Class frmSettings
     ''' level, date, then the Add New button.
     ''' </summary>
     Private Sub txtAddRemoveNumberOfStock_KeyDown(sender As Object, e As KeyEventArgs) Handles txtAddRemoveNumberOfStock.KeyDown
-        Dim keyCode As Integer = e.KeyCode
-
-        If keyCode = System.Windows.Forms.Keys.Enter Then
+        If e.KeyCode = Keys.Enter Then
             Me.txtAddRemoveStockAmount.Focus()
         End If
     End Sub
 
     Private Sub txtReorderlevel_KeyDown(sender As Object, e As KeyEventArgs) Handles txtreorderlevel.KeyDown
-        Dim keyCode As Integer = e.KeyCode
-
-        If keyCode = System.Windows.Forms.Keys.Enter Then
+        If e.KeyCode = Keys.Enter Then
             Me.dateStock.Focus()
         End If
     End Sub
 
     Private Sub dateStock_KeyDown(sender As Object, e As KeyEventArgs) Handles dateStock.KeyDown
-        Dim keyCode As Integer = e.KeyCode
-
-        If keyCode = System.Windows.Forms.Keys.Enter Then
+        If e.KeyCode = Keys.Enter Then
             Me.cmdAddNew.Focus()
         End If
     End Sub
 
     Private Sub cmbStockID_KeyDown(sender As Object, e As KeyEventArgs) Handles cmbstockid.KeyDown
-        Dim keyCode As Integer = e.KeyCode
-
-        If keyCode = System.Windows.Forms.Keys.Enter Then
+        If e.KeyCode = Keys.Enter Then
             Me.cmbOperator.Focus()
         End If
     End Sub
@@ -598,9 +562,7 @@ Partial Public Class frmSettings
     End Sub
 
     Private Sub txtAddRemoveStockAmount_KeyDown(sender As Object, e As KeyEventArgs) Handles txtAddRemoveStockAmount.KeyDown
-        Dim keyCode As Integer = e.KeyCode
-
-        If keyCode = System.Windows.Forms.Keys.Enter Then
+        If e.KeyCode = Keys.Enter Then
             Me.txtreorderlevel.Focus()
         End If
     End Sub
