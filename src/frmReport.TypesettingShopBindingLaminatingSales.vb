@@ -42,14 +42,14 @@ Partial Public Class frmReport
         Dim ftypesettingtypeid() As Int16 = New Int16(fcount - 1) {}
         Dim fnote() As String = New String(fcount - 1) {}
         Dim fdate() As Date = New Date(fcount - 1) {}
-        Dim ftime() As String = New String(fcount - 1) {}
-        Dim fnettotal() As Double = New Double(fcount - 1) {}
         Dim fuserid() As String = New String(fcount - 1) {}
+        Dim f_net() As Double = New Double(fcount - 1) {}
+        Dim ftypename() As String = New String(fcount - 1) {}
         Dim fdiscount() As Double = New Double(fcount - 1) {}
         Dim ftax() As Double = New Double(fcount - 1) {}
-        Dim f_net() As Double = New Double(fcount - 1) {}
+        Dim fnettotal() As Double = New Double(fcount - 1) {}
         Dim fcumnet As Double
-        Dim fdatetime() As Date = New Date(fcount - 1) {}
+        Dim ftime() As Date = New Date(fcount - 1) {}
 
         For i As Integer = 0 To fcount - 1
             ' Because the query uses SELECT *, these indexes follow the table's column order, and
@@ -61,19 +61,19 @@ Partial Public Class frmReport
             ftypesettingtypeid(i) = Convert.ToInt16(fdt.Rows(i).Item(3))
             fnote(i) = Convert.ToString(fdt.Rows(i).Item(4))
             fdate(i) = Convert.ToDateTime(fdt.Rows(i).Item(5))
-            ftime(i) = Convert.ToString(fdt.Rows(i).Item(6))
+            fuserid(i) = Convert.ToString(fdt.Rows(i).Item(6))
             fdiscount(i) = Convert.ToDouble(fdt.Rows(i).Item(7))
             ftax(i) = Convert.ToDouble(fdt.Rows(i).Item(8))
-            f_net(i) = Convert.ToDouble(fdt.Rows(i).Item(9))
-            fdatetime(i) = Convert.ToDateTime(fdt.Rows(i).Item(13))
+            fnettotal(i) = Convert.ToDouble(fdt.Rows(i).Item(9))
+            ftime(i) = Convert.ToDateTime(fdt.Rows(i).Item(13))
 
 
             ' The running total follows the ORDER BY fdate, ftime order. For example, nets of 100,
             ' 50 and 25 give 100, 150 and 175. Rows with the same date and time have no fixed
             ' order among them.
-            fcumnet = fcumnet + f_net(i)
-            fnettotal(i) = fcumnet
-            fuserid(i) = Convert.ToString(fdt.Rows(i).Item(10))
+            fcumnet = fcumnet + fnettotal(i)
+            f_net(i) = fcumnet
+            ftypename(i) = Convert.ToString(fdt.Rows(i).Item(10))
         Next
         'insert record(netterm) to new table
         For z As Integer = 0 To fcount - 1
@@ -86,13 +86,13 @@ Partial Public Class frmReport
                 .Parameters.AddWithValue("?", ftypesettingtypeid(z))
                 .Parameters.AddWithValue("?", fnote(z))
                 .Parameters.Add("?", OleDbType.Date).Value = fdate(z)
-                .Parameters.Add("?", OleDbType.Date).Value = fdatetime(z)
-                .Parameters.AddWithValue("?", ftime(z))
+                .Parameters.Add("?", OleDbType.Date).Value = ftime(z)
+                .Parameters.AddWithValue("?", fuserid(z))
                 .Parameters.AddWithValue("?", fdiscount(z))
                 .Parameters.AddWithValue("?", ftax(z))
-                .Parameters.AddWithValue("?", f_net(z))
-                .Parameters.AddWithValue("?", fuserid(z))
                 .Parameters.AddWithValue("?", fnettotal(z))
+                .Parameters.AddWithValue("?", ftypename(z))
+                .Parameters.AddWithValue("?", f_net(z))
 
                 ' The connection is opened and closed around each row, because the adapter's
                 ' commands share this one connection.
@@ -244,14 +244,14 @@ Partial Public Class frmReport
         Dim fbindingtypeid() As Int16 = New Int16(fcount - 1) {}
         Dim fnote() As String = New String(fcount - 1) {}
         Dim fdate() As Date = New Date(fcount - 1) {}
-        Dim ftime() As String = New String(fcount - 1) {}
-        Dim fnettotal() As Double = New Double(fcount - 1) {}
+        Dim fuserid() As String = New String(fcount - 1) {}
+        Dim f_net() As Double = New Double(fcount - 1) {}
         Dim fdiscount() As Double = New Double(fcount - 1) {}
         Dim ftax() As Double = New Double(fcount - 1) {}
-        Dim f_net() As Double = New Double(fcount - 1) {}
-        Dim fuserid() As String = New String(fcount - 1) {}
+        Dim fnettotal() As Double = New Double(fcount - 1) {}
+        Dim ftypename() As String = New String(fcount - 1) {}
         Dim fcumnet As Double
-        Dim fdatetime() As Date = New Date(fcount - 1) {}
+        Dim ftime() As Date = New Date(fcount - 1) {}
 
         For i As Integer = 0 To fcount - 1
             fid(i) = Convert.ToString(fdt.Rows(i).Item(0))
@@ -260,18 +260,18 @@ Partial Public Class frmReport
             fbindingtypeid(i) = Convert.ToInt16(fdt.Rows(i).Item(3))
             fnote(i) = Convert.ToString(fdt.Rows(i).Item(4))
             fdate(i) = Convert.ToDateTime(fdt.Rows(i).Item(5))
-            ftime(i) = Convert.ToString(fdt.Rows(i).Item(6))
+            fuserid(i) = Convert.ToString(fdt.Rows(i).Item(6))
             fdiscount(i) = Convert.ToDouble(fdt.Rows(i).Item(7))
             ftax(i) = Convert.ToDouble(fdt.Rows(i).Item(8))
-            f_net(i) = Convert.ToDouble(fdt.Rows(i).Item(9))
-            fdatetime(i) = Convert.ToDateTime(fdt.Rows(i).Item(13))
+            fnettotal(i) = Convert.ToDouble(fdt.Rows(i).Item(9))
+            ftime(i) = Convert.ToDateTime(fdt.Rows(i).Item(13))
 
 
             ' The running net resets to 0 on each call because fcumnet is a local that starts at
             ' 0.
-            fcumnet = fcumnet + f_net(i)
-            fnettotal(i) = fcumnet
-            fuserid(i) = Convert.ToString(fdt.Rows(i).Item(10))
+            fcumnet = fcumnet + fnettotal(i)
+            f_net(i) = fcumnet
+            ftypename(i) = Convert.ToString(fdt.Rows(i).Item(10))
         Next
         'insert record(netterm) to new table
         For z As Integer = 0 To fcount - 1
@@ -284,13 +284,13 @@ Partial Public Class frmReport
                 .Parameters.AddWithValue("?", fbindingtypeid(z))
                 .Parameters.AddWithValue("?", fnote(z))
                 .Parameters.Add("?", OleDbType.Date).Value = fdate(z)
-                .Parameters.Add("?", OleDbType.Date).Value = fdatetime(z)
-                .Parameters.AddWithValue("?", ftime(z))
+                .Parameters.Add("?", OleDbType.Date).Value = ftime(z)
+                .Parameters.AddWithValue("?", fuserid(z))
                 .Parameters.AddWithValue("?", fdiscount(z))
                 .Parameters.AddWithValue("?", ftax(z))
-                .Parameters.AddWithValue("?", f_net(z))
-                .Parameters.AddWithValue("?", fuserid(z))
                 .Parameters.AddWithValue("?", fnettotal(z))
+                .Parameters.AddWithValue("?", ftypename(z))
+                .Parameters.AddWithValue("?", f_net(z))
 
                 v11Connection.Open()
                 v11DataAdapter.InsertCommand.ExecuteNonQuery()
@@ -341,14 +341,14 @@ Partial Public Class frmReport
         Dim flaminatetypeid() As Int16 = New Int16(fcount - 1) {}
         Dim fnote() As String = New String(fcount - 1) {}
         Dim fdate() As Date = New Date(fcount - 1) {}
-        Dim ftime() As String = New String(fcount - 1) {}
-        Dim fnettotal() As Double = New Double(fcount - 1) {}
         Dim fuserid() As String = New String(fcount - 1) {}
+        Dim f_net() As Double = New Double(fcount - 1) {}
+        Dim ftypename() As String = New String(fcount - 1) {}
         Dim fdiscount() As Double = New Double(fcount - 1) {}
         Dim ftax() As Double = New Double(fcount - 1) {}
-        Dim f_net() As Double = New Double(fcount - 1) {}
+        Dim fnettotal() As Double = New Double(fcount - 1) {}
         Dim fcumnet As Double
-        Dim fdatetime() As Date = New Date(fcount - 1) {}
+        Dim ftime() As Date = New Date(fcount - 1) {}
 
         For i As Integer = 0 To fcount - 1
             fid(i) = Convert.ToString(fdt.Rows(i).Item(0))
@@ -357,18 +357,18 @@ Partial Public Class frmReport
             flaminatetypeid(i) = Convert.ToInt16(fdt.Rows(i).Item(3))
             fnote(i) = Convert.ToString(fdt.Rows(i).Item(4))
             fdate(i) = Convert.ToDateTime(fdt.Rows(i).Item(5))
-            ftime(i) = Convert.ToString(fdt.Rows(i).Item(6))
+            fuserid(i) = Convert.ToString(fdt.Rows(i).Item(6))
             fdiscount(i) = Convert.ToDouble(fdt.Rows(i).Item(7))
             ftax(i) = Convert.ToDouble(fdt.Rows(i).Item(8))
-            f_net(i) = Convert.ToDouble(fdt.Rows(i).Item(9))
-            fdatetime(i) = Convert.ToDateTime(fdt.Rows(i).Item(13))
+            fnettotal(i) = Convert.ToDouble(fdt.Rows(i).Item(9))
+            ftime(i) = Convert.ToDateTime(fdt.Rows(i).Item(13))
 
 
             ' The running net resets to 0 on each call because fcumnet is a local that starts at
             ' 0.
-            fcumnet = fcumnet + f_net(i)
-            fnettotal(i) = fcumnet
-            fuserid(i) = Convert.ToString(fdt.Rows(i).Item(10))
+            fcumnet = fcumnet + fnettotal(i)
+            f_net(i) = fcumnet
+            ftypename(i) = Convert.ToString(fdt.Rows(i).Item(10))
         Next
         'insert record(netterm) to new table
         For z As Integer = 0 To fcount - 1
@@ -381,13 +381,13 @@ Partial Public Class frmReport
                 .Parameters.AddWithValue("?", flaminatetypeid(z))
                 .Parameters.AddWithValue("?", fnote(z))
                 .Parameters.Add("?", OleDbType.Date).Value = fdate(z)
-                .Parameters.Add("?", OleDbType.Date).Value = fdatetime(z)
-                .Parameters.AddWithValue("?", ftime(z))
+                .Parameters.Add("?", OleDbType.Date).Value = ftime(z)
+                .Parameters.AddWithValue("?", fuserid(z))
                 .Parameters.AddWithValue("?", fdiscount(z))
                 .Parameters.AddWithValue("?", ftax(z))
-                .Parameters.AddWithValue("?", f_net(z))
-                .Parameters.AddWithValue("?", fuserid(z))
                 .Parameters.AddWithValue("?", fnettotal(z))
+                .Parameters.AddWithValue("?", ftypename(z))
+                .Parameters.AddWithValue("?", f_net(z))
 
 
                 v11Connection.Open()
