@@ -22,14 +22,14 @@ Partial Public Class frmReport
         Dim fphotocopytypeid(notfrows - 1) As Short
         Dim fnote(notfrows - 1) As String
         Dim fdate(notfrows - 1) As DateTime
-        Dim ftime(notfrows - 1) As String
+        Dim fuserid(notfrows - 1) As String
         Dim gtotal As Double
         Dim fnetpc(notfrows - 1) As Double
         Dim ftypename(notfrows - 1) As String
         Dim fdiscount_1(notfrows - 1) As Double
         Dim ftax_1(notfrows - 1) As Double
         Dim fnettotal_1(notfrows - 1) As Double
-        Dim modate(notfrows - 1) As DateTime
+        Dim ftime(notfrows - 1) As DateTime
         Dim i, j As Integer
         For i = 0 To notfrows - 1
             ' Columns are read by position from SELECT *, so the table's column order must stay
@@ -43,14 +43,14 @@ Partial Public Class frmReport
             fnote(i) = Convert.ToString(SalesTbl.Rows(i).Item(4))
             fdate(i) = Convert.ToDateTime _
                             (SalesTbl.Rows(i).Item(5))
-            ftime(i) = Convert.ToString(SalesTbl.Rows(i).Item(6))
+            fuserid(i) = Convert.ToString(SalesTbl.Rows(i).Item(6))
             fdiscount_1(i) = Convert.ToDouble _
                             (SalesTbl.Rows(i).Item(7))
             ftax_1(i) = Convert.ToDouble _
                       (SalesTbl.Rows(i).Item(8))
             fnettotal_1(i) = Convert.ToDouble _
                       (SalesTbl.Rows(i).Item(9))
-            modate(i) = Convert.ToDateTime _
+            ftime(i) = Convert.ToDateTime _
                       (SalesTbl.Rows(i).Item(13))
             ' Running total in fdate, ftime order. For example, nets of 10, 5.5 and 4 give 10,
             ' 15.5 and 19.5.
@@ -61,7 +61,7 @@ Partial Public Class frmReport
 
         '---- insert fetched rows -------
         For j = 0 To notfrows - 1
-            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptPhotoCopy(fid,fphotocopy,fnoofpages,fphotocopytypeid,fnote,fdate,ftime,fuserid,fdiscount,ftax,fnettotal,ftypename,f_net)VALUES('" & Replace(photocopyid(j), "'", "''") & "' , '" & photocopy(j) & "', '" & noofpages(j) & "', '" & fphotocopytypeid(j) & "', '" & Replace(fnote(j), "'", "''") & "', '" & fdate(j) & "', '" & modate(j) & "', '" & Replace(ftime(j), "'", "''") & "', '" & fdiscount_1(j) & "', '" & ftax_1(j) & "', '" & fnettotal_1(j) & "', '" & Replace(ftypename(j), "'", "''") & "', '" & fnetpc(j) & "')"
+            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptPhotoCopy(fid,fphotocopy,fnoofpages,fphotocopytypeid,fnote,fdate,ftime,fuserid,fdiscount,ftax,fnettotal,ftypename,f_net)VALUES('" & Replace(photocopyid(j), "'", "''") & "' , '" & photocopy(j) & "', '" & noofpages(j) & "', '" & fphotocopytypeid(j) & "', '" & Replace(fnote(j), "'", "''") & "', '" & fdate(j) & "', '" & ftime(j) & "', '" & Replace(fuserid(j), "'", "''") & "', '" & fdiscount_1(j) & "', '" & ftax_1(j) & "', '" & fnettotal_1(j) & "', '" & Replace(ftypename(j), "'", "''") & "', '" & fnetpc(j) & "')"
             ' The connection is opened and closed around each single insert. Fill opens and closes
             ' it by itself.
             v11Connection.Open()
@@ -89,14 +89,14 @@ Partial Public Class frmReport
         Dim fmiscitemid(notfrows - 1) As Short
         Dim fmiscitemno(notfrows - 1) As Short
         Dim fdate(notfrows - 1) As DateTime
-        Dim ftime(notfrows - 1) As String
+        Dim fuserid(notfrows - 1) As String
         Dim gtotal As Double
         Dim fnetmisc(notfrows - 1) As Double
         Dim fdiscount_1(notfrows - 1) As Double
         Dim ftax_1(notfrows - 1) As Double
         Dim fnettotal_1(notfrows - 1) As Double
         Dim ftypename(notfrows - 1) As String
-        Dim modate(notfrows - 1) As DateTime
+        Dim ftime(notfrows - 1) As DateTime
         Dim i, j As Integer
         For i = 0 To notfrows - 1
             favid(i) = Convert.ToString(SalesTbl.Rows(i).Item(0))
@@ -105,7 +105,7 @@ Partial Public Class frmReport
                             (SalesTbl.Rows(i).Item(2))
             fdate(i) = Convert.ToDateTime _
                             (SalesTbl.Rows(i).Item(3))
-            ftime(i) = Convert.ToString(SalesTbl.Rows(i).Item(4))
+            fuserid(i) = Convert.ToString(SalesTbl.Rows(i).Item(4))
             fmiscitemno(i) = Convert.ToInt16 _
                               (SalesTbl.Rows(i).Item(5))
             fdiscount_1(i) = Convert.ToDouble _
@@ -114,7 +114,7 @@ Partial Public Class frmReport
                       (SalesTbl.Rows(i).Item(7))
             fnettotal_1(i) = Convert.ToDouble _
                       (SalesTbl.Rows(i).Item(8))
-            modate(i) = Convert.ToDateTime _
+            ftime(i) = Convert.ToDateTime _
                              (SalesTbl.Rows(i).Item(13))
             ' Running total of the net column, in date and time order.
             gtotal = gtotal + fnettotal_1(i)
@@ -124,7 +124,7 @@ Partial Public Class frmReport
 
         '---- insert fetched rows -------
         For j = 0 To notfrows - 1
-            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptMisc(fmiscid,fmisc,fmiscitemid,fdate,ftime,fuserid,fdiscount,ftax,fnettotal,fmiscitemno,ftypename,f_net_misc)VALUES('" & Replace(favid(j), "'", "''") & "' , '" & fmisc(j) & "', '" & fmiscitemid(j) & "', '" & fdate(j) & "', '" & modate(j) & "', '" & Replace(ftime(j), "'", "''") & "', '" & fdiscount_1(j) & "', '" & ftax_1(j) & "', '" & fnettotal_1(j) & "', '" & fmiscitemno(j) & "', '" & Replace(ftypename(j), "'", "''") & "', '" & fnetmisc(j) & "')"
+            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptMisc(fmiscid,fmisc,fmiscitemid,fdate,ftime,fuserid,fdiscount,ftax,fnettotal,fmiscitemno,ftypename,f_net_misc)VALUES('" & Replace(favid(j), "'", "''") & "' , '" & fmisc(j) & "', '" & fmiscitemid(j) & "', '" & fdate(j) & "', '" & ftime(j) & "', '" & Replace(fuserid(j), "'", "''") & "', '" & fdiscount_1(j) & "', '" & ftax_1(j) & "', '" & fnettotal_1(j) & "', '" & fmiscitemno(j) & "', '" & Replace(ftypename(j), "'", "''") & "', '" & fnetmisc(j) & "')"
             v11Connection.Open()
             v11DataAdapter.InsertCommand.ExecuteNonQuery()
             v11Connection.Close()
@@ -146,27 +146,27 @@ Partial Public Class frmReport
         Dim notfrows As Integer = SalesTbl.Rows.Count
         Dim favid(notfrows - 1) As String
         Dim fexpense(notfrows - 1) As Double
-        Dim fexpenseitemid(notfrows - 1) As Short
+        Dim fexpensetypeid(notfrows - 1) As Short
         Dim fexpenseitemno(notfrows - 1) As Short
         Dim fdate(notfrows - 1) As DateTime
-        Dim ftime(notfrows - 1) As String
+        Dim fuserid(notfrows - 1) As String
         Dim ftypename(notfrows - 1) As String
         Dim gtotal As Double
         Dim fnetexp(notfrows - 1) As Double
-        Dim modate(notfrows - 1) As DateTime
+        Dim ftime(notfrows - 1) As DateTime
         Dim i, j As Integer
         For i = 0 To notfrows - 1
             favid(i) = Convert.ToString(SalesTbl.Rows(i).Item(0))
             fexpense(i) = Convert.ToDouble(SalesTbl.Rows(i).Item(1))
-            fexpenseitemid(i) = Convert.ToInt16 _
+            fexpensetypeid(i) = Convert.ToInt16 _
                             (SalesTbl.Rows(i).Item(2))
             fdate(i) = Convert.ToDateTime _
                             (SalesTbl.Rows(i).Item(3))
-            ftime(i) = Convert.ToString(SalesTbl.Rows(i).Item(4))
+            fuserid(i) = Convert.ToString(SalesTbl.Rows(i).Item(4))
             ftypename(i) = Convert.ToString(SalesTbl.Rows(i).Item(7))
             fexpenseitemno(i) = Convert.ToInt16 _
                               (SalesTbl.Rows(i).Item(5))
-            modate(i) = Convert.ToDateTime _
+            ftime(i) = Convert.ToDateTime _
                              (SalesTbl.Rows(i).Item(8))
             ' Expenses add up column 1 itself, since no net column is read here. For example, 20
             ' and 7 give 20 and 27.
@@ -176,7 +176,7 @@ Partial Public Class frmReport
 
         '---- insert fetched rows -------
         For j = 0 To notfrows - 1
-            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptExpense(fexpenseid,fexpense,fexpensetypeid,fdate,ftime,fuserid,fexpenseitemno,ftypename,f_net)VALUES('" & Replace(favid(j), "'", "''") & "' , '" & fexpense(j) & "', '" & fexpenseitemid(j) & "', '" & fdate(j) & "', '" & modate(j) & "', '" & Replace(ftime(j), "'", "''") & "', '" & fexpenseitemno(j) & "', '" & Replace(ftypename(j), "'", "''") & "', '" & fnetexp(j) & "')"
+            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptExpense(fexpenseid,fexpense,fexpensetypeid,fdate,ftime,fuserid,fexpenseitemno,ftypename,f_net)VALUES('" & Replace(favid(j), "'", "''") & "' , '" & fexpense(j) & "', '" & fexpensetypeid(j) & "', '" & fdate(j) & "', '" & ftime(j) & "', '" & Replace(fuserid(j), "'", "''") & "', '" & fexpenseitemno(j) & "', '" & Replace(ftypename(j), "'", "''") & "', '" & fnetexp(j) & "')"
             v11Connection.Open()
             v11DataAdapter.InsertCommand.ExecuteNonQuery()
             v11Connection.Close()
@@ -244,17 +244,17 @@ Partial Public Class frmReport
         v11DataAdapter.Fill(v11DataSet)
         Dim SalesTbl As DataTable = v11DataSet.Tables(0)
         Dim notfrows As Integer = SalesTbl.Rows.Count
-        Dim fusrid(notfrows - 1) As String
+        Dim freceiptno(notfrows - 1) As String
         Dim ftypename(notfrows - 1) As String
         Dim fstatus(notfrows - 1) As String
         Dim fnettotal_1(notfrows - 1) As Double
-        Dim modate(notfrows - 1) As DateTime
+        Dim fdate(notfrows - 1) As DateTime
         Dim i, j As Integer
         For i = 0 To notfrows - 1
-            fusrid(i) = Convert.ToString(SalesTbl.Rows(i).Item(0))
+            freceiptno(i) = Convert.ToString(SalesTbl.Rows(i).Item(0))
             ftypename(i) = Convert.ToString(SalesTbl.Rows(i).Item(1))
             fnettotal_1(i) = Convert.ToDouble(SalesTbl.Rows(i).Item(2))
-            modate(i) = Convert.ToDateTime _
+            fdate(i) = Convert.ToDateTime _
                             (SalesTbl.Rows(i).Item(3))
             fstatus(i) = Convert.ToString(SalesTbl.Rows(i).Item(4))
         Next
@@ -263,7 +263,7 @@ Partial Public Class frmReport
         For j = 0 To notfrows - 1
             ' The trimmed customer box text is stored on every row, matching the filter used in
             ' the query.
-            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptReceiptDetails(freceiptno,ftypename,fnettotal,fdate,fstatus,fID)VALUES('" & Replace(fusrid(j), "'", "''") & "' , '" & Replace(ftypename(j), "'", "''") & "' , '" & fnettotal_1(j) & "' , '" & modate(j) & "' , '" & Replace(fstatus(j), "'", "''") & "' , '" & Replace(Trim(cmbCustomerID.Text), "'", "''") & "')"
+            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptReceiptDetails(freceiptno,ftypename,fnettotal,fdate,fstatus,fID)VALUES('" & Replace(freceiptno(j), "'", "''") & "' , '" & Replace(ftypename(j), "'", "''") & "' , '" & fnettotal_1(j) & "' , '" & fdate(j) & "' , '" & Replace(fstatus(j), "'", "''") & "' , '" & Replace(Trim(cmbCustomerID.Text), "'", "''") & "')"
             v11Connection.Open()
             v11DataAdapter.InsertCommand.ExecuteNonQuery()
             v11Connection.Close()
