@@ -292,14 +292,14 @@ Partial Public Class frmReport
                 Dim iamt() As Double
                 Dim fitemid() As Long
                 Dim fdate() As Date
-                Dim ftime() As String
-                Dim fuserid() As Long
+                Dim fuserid() As String
+                Dim fmiscitemno() As Long
                 Dim fdiscount() As Double
                 Dim ftax() As Double
                 Dim fnettotal() As Double
                 Dim runtot, itotal() As Double
-                Dim fexpenseitemno() As String
-                Dim f_date() As Date
+                Dim ftypename() As String
+                Dim ftime() As Date
 
                 v11DataSet.Reset()
 
@@ -328,14 +328,14 @@ Partial Public Class frmReport
                 ReDim iamt(iRecs - 1)
                 ReDim fitemid(iRecs - 1)
                 ReDim fdate(iRecs - 1)
-                ReDim ftime(iRecs - 1)
                 ReDim fuserid(iRecs - 1)
+                ReDim fmiscitemno(iRecs - 1)
                 ReDim fdiscount(iRecs - 1)
                 ReDim ftax(iRecs - 1)
                 ReDim fnettotal(iRecs - 1)
                 ReDim itotal(iRecs - 1)
-                ReDim fexpenseitemno(iRecs - 1)
-                ReDim f_date(iRecs - 1)
+                ReDim ftypename(iRecs - 1)
+                ReDim ftime(iRecs - 1)
                 For i = 0 To iRecs - 1
                     ' Columns are read by position from SELECT *, so the column order of
                     ' tbMISCELLANEOUS must stay as these indexes expect, up to index 13 below.
@@ -343,19 +343,19 @@ Partial Public Class frmReport
                     iamt(i) = Convert.ToDouble(tblMiscellaneous.Rows(i).Item(1))
                     fitemid(i) = Convert.ToInt64(tblMiscellaneous.Rows(i).Item(2))
                     fdate(i) = Convert.ToDateTime(tblMiscellaneous.Rows(i).Item(3))
-                    ftime(i) = Convert.ToString(tblMiscellaneous.Rows(i).Item(4))
-                    fuserid(i) = Convert.ToInt64(tblMiscellaneous.Rows(i).Item(5))
+                    fuserid(i) = Convert.ToString(tblMiscellaneous.Rows(i).Item(4))
+                    fmiscitemno(i) = Convert.ToInt64(tblMiscellaneous.Rows(i).Item(5))
                     fdiscount(i) = Convert.ToDouble(tblMiscellaneous.Rows(i).Item(6))
                     ftax(i) = Convert.ToDouble(tblMiscellaneous.Rows(i).Item(7))
                     fnettotal(i) = Convert.ToDouble(tblMiscellaneous.Rows(i).Item(8))
-                    f_date(i) = Convert.ToDateTime(tblMiscellaneous.Rows(i).Item(13))
+                    ftime(i) = Convert.ToDateTime(tblMiscellaneous.Rows(i).Item(13))
 
                     ' runtot carries a running sum of fnettotal in date and time order. Net totals
                     ' of 10, 5 and 7.5 give 10, 15 and 22.5.
                     runtot = runtot + fnettotal(i)
                     itotal(i) = runtot
 
-                    fexpenseitemno(i) = Convert.ToString(tblMiscellaneous.Rows(i).Item(10))
+                    ftypename(i) = Convert.ToString(tblMiscellaneous.Rows(i).Item(10))
 
                 Next
                 ' The connection is opened and closed around each single row. A failure partway
@@ -363,7 +363,7 @@ Partial Public Class frmReport
                 ' click clears it.
                 For i = 0 To iRecs - 1
                     v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptMISCEXPE(fid,famt,fitemid,fdate,ftime,fuserid,fdiscount,ftax,fnettotal,fexpenseitemno,ftypename,f_net)" & _
-                    "VALUES('" & Replace(icode(i), "'", "''") & "' , '" & iamt(i) & "', '" & fitemid(i) & "', '" & fdate(i) & "', '" & f_date(i) & "', '" & Replace(ftime(i), "'", "''") & "', '" & fdiscount(i) & "', '" & ftax(i) & "', '" & fnettotal(i) & "', '" & fuserid(i) & "', '" & Replace(fexpenseitemno(i), "'", "''") & "', '" & itotal(i) & "')"
+                    "VALUES('" & Replace(icode(i), "'", "''") & "' , '" & iamt(i) & "', '" & fitemid(i) & "', '" & fdate(i) & "', '" & ftime(i) & "', '" & Replace(fuserid(i), "'", "''") & "', '" & fdiscount(i) & "', '" & ftax(i) & "', '" & fnettotal(i) & "', '" & fmiscitemno(i) & "', '" & Replace(ftypename(i), "'", "''") & "', '" & itotal(i) & "')"
                     v11Connection.Open()
                     v11DataAdapter.InsertCommand.ExecuteNonQuery()
                     v11Connection.Close()
@@ -420,12 +420,12 @@ Partial Public Class frmReport
                 Dim jamt() As Double
                 Dim fexpensetypeid() As Short
                 Dim fdate() As Date
-                Dim ftime() As String
-                Dim fuserid() As Short
+                Dim fuserid() As String
+                Dim fexpenseitemno() As Short
                 Dim runtot As Double
                 Dim itotal() As Double
-                Dim fexpenseitemno() As String
-                Dim f_date() As Date
+                Dim ftypename() As String
+                Dim ftime() As Date
 
                 v11DataSet.Reset()
 
@@ -447,11 +447,11 @@ Partial Public Class frmReport
                 ReDim jamt(jRecs - 1)
                 ReDim fexpensetypeid(jRecs - 1)
                 ReDim fdate(jRecs - 1)
-                ReDim ftime(jRecs - 1)
                 ReDim fuserid(jRecs - 1)
-                ReDim itotal(jRecs - 1)
                 ReDim fexpenseitemno(jRecs - 1)
-                ReDim f_date(jRecs - 1)
+                ReDim itotal(jRecs - 1)
+                ReDim ftypename(jRecs - 1)
+                ReDim ftime(jRecs - 1)
                 For j = 0 To jRecs - 1
                     jcode(j) = Convert.ToString(tblExpense.Rows(j).Item(0))
                     jamt(j) = Convert.ToDouble(tblExpense.Rows(j).Item(1))
@@ -459,18 +459,18 @@ Partial Public Class frmReport
                     ' -32768. The Catch at the end shows the message, and no report is displayed.
                     fexpensetypeid(j) = Convert.ToInt16(tblExpense.Rows(j).Item(2))
                     fdate(j) = Convert.ToDateTime(tblExpense.Rows(j).Item(3))
-                    ftime(j) = Convert.ToString(tblExpense.Rows(j).Item(4))
-                    fuserid(j) = Convert.ToInt16(tblExpense.Rows(j).Item(5))
-                    f_date(j) = Convert.ToDateTime(tblExpense.Rows(j).Item(8))
+                    fuserid(j) = Convert.ToString(tblExpense.Rows(j).Item(4))
+                    fexpenseitemno(j) = Convert.ToInt16(tblExpense.Rows(j).Item(5))
+                    ftime(j) = Convert.ToDateTime(tblExpense.Rows(j).Item(8))
                     ' This running total sums famt rather than a net total. Amounts of 20 and 30
                     ' give 20 and 50.
                     runtot += jamt(j)
                     itotal(j) = runtot
-                    fexpenseitemno(j) = Convert.ToString(tblExpense.Rows(j).Item(7))
+                    ftypename(j) = Convert.ToString(tblExpense.Rows(j).Item(7))
                 Next
                 For j = 0 To jRecs - 1
                     v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptMISCEXPE(fid,famt,fitemid,fdate,ftime,fuserid,fexpenseitemno,ftypename,f_net)" & _
-                    "VALUES('" & Replace(jcode(j), "'", "''") & "' , '" & jamt(j) & "', '" & fexpensetypeid(j) & "', '" & fdate(j) & "', '" & f_date(j) & "', '" & Replace(ftime(j), "'", "''") & "', '" & fuserid(j) & "', '" & Replace(fexpenseitemno(j), "'", "''") & "', '" & itotal(j) & "')"
+                    "VALUES('" & Replace(jcode(j), "'", "''") & "' , '" & jamt(j) & "', '" & fexpensetypeid(j) & "', '" & fdate(j) & "', '" & ftime(j) & "', '" & Replace(fuserid(j), "'", "''") & "', '" & fexpenseitemno(j) & "', '" & Replace(ftypename(j), "'", "''") & "', '" & itotal(j) & "')"
                     v11Connection.Open()
                     v11DataAdapter.InsertCommand.ExecuteNonQuery()
                     v11Connection.Close()
@@ -525,14 +525,14 @@ Partial Public Class frmReport
 
                 Dim i, iRecs As Integer
                 Dim icode() As Short
-                Dim iamt() As String
-                Dim idisc(), itax(), ittlamt() As Double
+                Dim iname() As String
+                Dim idisc(), itax(), iamt() As Double
                 Dim ntotal() As Double
                 Dim ftime As String
                 Dim istatus() As String
                 Dim fuserid() As String
 
-                Dim idate, idate2 As Date()
+                Dim idate, itime As Date()
 
                 v11DataSet.Reset()
                 ' "All" drops the ftypeid filter; myshoptypeid is only used in the two queries
@@ -558,33 +558,33 @@ Partial Public Class frmReport
                 iRecs = tblReceiptDetails.Rows.Count
 
                 ReDim icode(iRecs - 1)
+                ReDim iname(iRecs - 1)
                 ReDim iamt(iRecs - 1)
-                ReDim ittlamt(iRecs - 1)
                 ReDim idisc(iRecs - 1)
                 ReDim itax(iRecs - 1)
                 ReDim ntotal(iRecs - 1)
                 ReDim istatus(iRecs - 1)
                 ReDim idate(iRecs - 1)
-                ReDim idate2(iRecs - 1)
+                ReDim itime(iRecs - 1)
                 ReDim fuserid(iRecs - 1)
 
                 For i = 0 To iRecs - 1
                     ' Columns are read by position from the explicit SELECT list, so that list and
                     ' these indexes must change together.
                     icode(i) = Convert.ToInt16(tblReceiptDetails.Rows(i).Item(0))
-                    iamt(i) = Convert.ToString(tblReceiptDetails.Rows(i).Item(1))
-                    ittlamt(i) = Convert.ToDouble(tblReceiptDetails.Rows(i).Item(2))
+                    iname(i) = Convert.ToString(tblReceiptDetails.Rows(i).Item(1))
+                    iamt(i) = Convert.ToDouble(tblReceiptDetails.Rows(i).Item(2))
                     idisc(i) = Convert.ToDouble(tblReceiptDetails.Rows(i).Item(3))
                     itax(i) = Convert.ToDouble(tblReceiptDetails.Rows(i).Item(4))
                     ntotal(i) = Convert.ToDouble(tblReceiptDetails.Rows(i).Item(5))
                     istatus(i) = Convert.ToString(tblReceiptDetails.Rows(i).Item(6))
                     idate(i) = Convert.ToDateTime(tblReceiptDetails.Rows(i).Item(7))
-                    idate2(i) = Convert.ToDateTime(tblReceiptDetails.Rows(i).Item(8))
+                    itime(i) = Convert.ToDateTime(tblReceiptDetails.Rows(i).Item(8))
                     fuserid(i) = Convert.ToString(tblReceiptDetails.Rows(i).Item(9))
                 Next
 
                 For i = 0 To iRecs - 1
-                    v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptReceiptDetails(ftypeid,ftypename,famt,fdiscount,ftax,fnettotal,fstatus,fdate,ftime,fuserid)VALUES('" & icode(i) & "' , '" & Replace(iamt(i), "'", "''") & "', '" & ittlamt(i) & "', '" & idisc(i) & "', '" & itax(i) & "', '" & ntotal(i) & "', '" & Replace(istatus(i), "'", "''") & "', '" & idate(i) & "', '" & idate2(i) & "', '" & Replace(fuserid(i), "'", "''") & "')"
+                    v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptReceiptDetails(ftypeid,ftypename,famt,fdiscount,ftax,fnettotal,fstatus,fdate,ftime,fuserid)VALUES('" & icode(i) & "' , '" & Replace(iname(i), "'", "''") & "', '" & iamt(i) & "', '" & idisc(i) & "', '" & itax(i) & "', '" & ntotal(i) & "', '" & Replace(istatus(i), "'", "''") & "', '" & idate(i) & "', '" & itime(i) & "', '" & Replace(fuserid(i), "'", "''") & "')"
                     v11Connection.Open()
                     v11DataAdapter.InsertCommand.ExecuteNonQuery()
                     v11Connection.Close()
