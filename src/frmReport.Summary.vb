@@ -50,14 +50,13 @@ Partial Public Class frmReport
         Dim myshoptypesumget As Double
         Dim myshopitemsumget As Double
         Dim myshoptypesum() As Double
-        Dim sqlExpense As String
+        Dim StockSalesDetail As String
         Dim sqlMiscReport As String
         Dim ExpenseDetail As String
         Dim sqlRptSummary As String
         Dim TotalPrtBW As Double
         Dim TotalPrtC As Double
         Dim TotalScan As Double
-        Dim TotalScanBill As Double
         Dim TotalTP As Double
         Dim TotalMS As Double
         Dim TotalTypeSetting As Double
@@ -75,7 +74,7 @@ Partial Public Class frmReport
         TotalSheets = 0
         MiscDetail = ""
         ExpenseDetail = ""
-        sqlExpense = ""
+        StockSalesDetail = ""
 
         ' Reset drops every table before each Fill, so Tables(0) holds only the rows of the query
         ' just run. Without it, the new rows would be added to the previous result.
@@ -141,9 +140,9 @@ Partial Public Class frmReport
             For ctrexpenseitemget = 0 To expensetypegetctr - 1
                 myshoptypesumget = myshoptypesumget + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(0))
                 TotalDisc = TotalDisc + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(1))
-                ' TotalScanBill collects ftax from the receipt details and from every service
+                ' TotalTax collects ftax from the receipt details and from every service
                 ' table below, and is saved to the ftax column.
-                TotalScanBill = TotalScanBill + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(2))
+                TotalTax = TotalTax + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(2))
 
             Next
             myshoptypesum(ctrmyshop) = myshoptypesumget
@@ -156,7 +155,7 @@ Partial Public Class frmReport
                 ' Adds "name = amount " per type. For example, a sum of 1234.5 adds "Name =
                 ' 1,234.50 " under US regional settings, because FormatNumber follows the
                 ' machine's regional settings.
-                sqlExpense = sqlExpense & typename(ctrmyshop) & " = " & FormatNumber(myshoptypesum(ctrmyshop)) & " "
+                StockSalesDetail = StockSalesDetail & typename(ctrmyshop) & " = " & FormatNumber(myshoptypesum(ctrmyshop)) & " "
 
             End If
         Next
@@ -178,7 +177,7 @@ Partial Public Class frmReport
         For ctrmyshopitemget1 = 0 To ctrmyshopitemget - 1
             TotalCYBER = TotalCYBER + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget1).Item(0))
             TotalDisc = TotalDisc + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget1).Item(1))
-            TotalScanBill = TotalScanBill + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget1).Item(2))
+            TotalTax = TotalTax + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget1).Item(2))
         Next
 
         v11DataSet.Reset()
@@ -197,7 +196,7 @@ Partial Public Class frmReport
             ' running total is an Integer.
             TotalSheets = TotalSheets + (Convert.ToInt16(v11DataTable.Rows(ctrmyshopitemget2).Item(3)))
             TotalDisc = TotalDisc + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget2).Item(1))
-            TotalScanBill = TotalScanBill + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget2).Item(2))
+            TotalTax = TotalTax + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget2).Item(2))
         Next
 
         v11DataSet.Reset()
@@ -213,7 +212,7 @@ Partial Public Class frmReport
             TotalPrtC = TotalPrtC + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget8).Item(0))
             TotalSheets = TotalSheets + (Convert.ToInt16(v11DataTable.Rows(ctrmyshopitemget8).Item(3)))
             TotalDisc = TotalDisc + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget8).Item(1))
-            TotalScanBill = TotalScanBill + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget8).Item(2))
+            TotalTax = TotalTax + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget8).Item(2))
         Next
 
         v11DataSet.Reset()
@@ -228,7 +227,7 @@ Partial Public Class frmReport
         For ctrmyshopitemget3 = 0 To ctrmyshopitemget - 1
             TotalScan = TotalScan + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget3).Item(0))
             TotalDisc = TotalDisc + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget3).Item(1))
-            TotalScanBill = TotalScanBill + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget3).Item(2))
+            TotalTax = TotalTax + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget3).Item(2))
         Next
 
         v11DataSet.Reset()
@@ -244,7 +243,7 @@ Partial Public Class frmReport
         For ctrmyshopitemget4 = 0 To ctrmyshopitemget - 1
             TotalTypeSetting = TotalTypeSetting + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget4).Item(0))
             TotalDisc = TotalDisc + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget4).Item(1))
-            TotalScanBill = TotalScanBill + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget4).Item(2))
+            TotalTax = TotalTax + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget4).Item(2))
         Next
 
         v11DataSet.Reset()
@@ -260,7 +259,7 @@ Partial Public Class frmReport
         For ctrmyshopitemget5 = 0 To ctrmyshopitemget - 1
             TotalBND = TotalBND + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget5).Item(0))
             TotalDisc = TotalDisc + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget5).Item(1))
-            TotalScanBill = TotalScanBill + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget5).Item(2))
+            TotalTax = TotalTax + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget5).Item(2))
         Next
 
         v11DataSet.Reset()
@@ -276,7 +275,7 @@ Partial Public Class frmReport
         For ctrmyshopitemget6 = 0 To ctrmyshopitemget - 1
             TotalLAM = TotalLAM + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget6).Item(0))
             TotalDisc = TotalDisc + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget6).Item(1))
-            TotalScanBill = TotalScanBill + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget6).Item(2))
+            TotalTax = TotalTax + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget6).Item(2))
         Next
 
         v11DataSet.Reset()
@@ -293,7 +292,7 @@ Partial Public Class frmReport
             TotalPC = TotalPC + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget9).Item(0))
             TotalSheets = TotalSheets + (Convert.ToInt16(v11DataTable.Rows(ctrmyshopitemget9).Item(3)))
             TotalDisc = TotalDisc + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget9).Item(1))
-            TotalScanBill = TotalScanBill + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget9).Item(2))
+            TotalTax = TotalTax + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget9).Item(2))
         Next
 
         v11DataSet.Reset()
@@ -372,7 +371,7 @@ Partial Public Class frmReport
                 ' their total should match TotalNetMisc for the same user and range.
                 myshopitemsumget = myshopitemsumget + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(0))
                 TotalDisc = TotalDisc + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(1))
-                TotalScanBill = TotalScanBill + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(2))
+                TotalTax = TotalTax + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(2))
             Next
             myshopitemsum(ctrmyshopitemget) = myshopitemsumget
         Next
@@ -433,8 +432,8 @@ Partial Public Class frmReport
         Next
 
 
-        ' ExpenseDetail, sqlExpense and MiscDetail are combined next into the printable summary
-        ' text, in the order expenses, stock sales, miscellaneous.
+        ' ExpenseDetail, StockSalesDetail and MiscDetail are combined next into the printable
+        ' summary text, in the order expenses, stock sales, miscellaneous.
         For ctrexpenseget = 0 To ctrexpensetypeid - 1
             If exptypesum(ctrexpenseget) <> 0 Then
                 ExpenseDetail = ExpenseDetail & expensetype(ctrexpenseget) & " = " & FormatNumber(exptypesum(ctrexpenseget)) & " "
@@ -450,7 +449,7 @@ Partial Public Class frmReport
 ExpenseDetail & vbCrLf & vbCrLf & _
 "STOCK SALES" & vbCrLf & _
 "----------------------------------------------------------------------------------------------------------------------------" & vbCrLf & vbCrLf & _
-sqlExpense & vbCrLf & vbCrLf & _
+StockSalesDetail & vbCrLf & vbCrLf & _
 "MISCELLANEOUS DETAILS" & vbCrLf & _
 "----------------------------------------------------------------------------------------------------------------------------" & vbCrLf & vbCrLf & _
 MiscDetail
@@ -463,7 +462,7 @@ MiscDetail
         "VALUES('" & TotalCYBER & "' , '" & FormatNumber(TotalPrtBW) & "', '" & FormatNumber(TotalPrtC) & "', '" & _
         FormatNumber(TotalScan) & "', '" & FormatNumber(TotalTypeSetting) & "', '" & FormatNumber(TotalBND) & "', '" & _
         FormatNumber(TotalLAM) & "', '" & FormatNumber(TotalPC) & "', '" & FormatNumber(TotalNetMisc) & "', '" & FormatNumber(TotalExpense) & "', '" & _
-        FormatNumber(TotalDisc) & "', '" & FormatNumber(TotalScanBill) & "', '" & FormatNumber(TotalSheets, 0) & "', '" & Replace(MiscDetail, "'", "''") & "', '" & _
+        FormatNumber(TotalDisc) & "', '" & FormatNumber(TotalTax) & "', '" & FormatNumber(TotalSheets, 0) & "', '" & Replace(MiscDetail, "'", "''") & "', '" & _
         TotalTP & "', '" & Replace(sqlRptSummary, "'", "''") & "', '" & Replace(ExpenseDetail, "'", "''") & "')"
 
         ' The insert stores every value as quoted text. fcyber and fmyshop (TotalTP, the receipt
