@@ -66,7 +66,7 @@ Partial Public Class frmReport
         Dim GrandTotal_Discount As Double
         Dim GrandTotal_Tax As Double
         Dim stockamount As String
-        Dim miscamount As String
+        Dim scanningamount As String
         Dim blackwhiteamount As String
         Dim colorprintingamount As String
         Dim Stock_NetTotal As Double
@@ -78,7 +78,7 @@ Partial Public Class frmReport
         Dim strCYBERSaleAmount As String
         Dim strOtherExpense As String
         Dim d As Double
-        Dim OTHEREXP_Desc As String
+        Dim OTHEREXP_Name As String
         Dim strLamination As String
         Dim strbinding As String
         Dim strTypeSetting As String
@@ -86,7 +86,7 @@ Partial Public Class frmReport
         Dim strExpenses As String
         Dim strSummary As String
         Dim strPhotoCopy As String
-        Dim Misc_Desc As String
+        Dim OTHEREXP_Desc As String
         Dim strReportString As String
         Dim sUserID As String
         Dim XCyberS As Double
@@ -163,7 +163,7 @@ Partial Public Class frmReport
         strCYBERSaleAmount = ""
         blackwhiteamount = ""
         colorprintingamount = ""
-        miscamount = ""
+        scanningamount = ""
         strTypeSetting = ""
         strbinding = ""
         strLamination = ""
@@ -330,13 +330,13 @@ Partial Public Class frmReport
         If cntOtherExp > 0 Then
             strOtherExpense = "OTHER EXPENSES" + vbCrLf + "--------------------------------------------------------------------------------------------------------------------------------------------" + vbCrLf
             For i = 0 To cntOtherExp - 1
-                OTHEREXP_Desc = Convert.ToString(dtOTHEREXP.Rows(i).Item(0))
+                OTHEREXP_Name = Convert.ToString(dtOTHEREXP.Rows(i).Item(0))
                 d = Convert.ToDouble(dtOTHEREXP.Rows(i).Item(1))
                 OtherExpense_Amount = OtherExpense_Amount + Convert.ToDouble(dtOTHEREXP.Rows(i).Item(1))
-                Misc_Desc = Convert.ToString(dtOTHEREXP.Rows(i).Item(2))
+                OTHEREXP_Desc = Convert.ToString(dtOTHEREXP.Rows(i).Item(2))
                 ' Each entry puts the name on one line, then the amount and description on the
                 ' next.
-                strOtherExpense = strOtherExpense & OTHEREXP_Desc & vbCrLf + FormatNumber(d, 2) & "          (Description: " & Misc_Desc & ")" & vbCrLf
+                strOtherExpense = strOtherExpense & OTHEREXP_Name & vbCrLf + FormatNumber(d, 2) & "          (Description: " & OTHEREXP_Desc & ")" & vbCrLf
             Next
             strOtherExpense = strOtherExpense & vbCrLf & "Total Other Expenses     " & FormatNumber(OtherExpense_Amount, 2)
         End If
@@ -635,15 +635,15 @@ Partial Public Class frmReport
 
         Next
 
-        ' The scanning section is built in miscamount, and the report places it after colour
+        ' The scanning section is built in scanningamount, and the report places it after colour
         ' printing.
-        miscamount = "SCANNING SERVICE" + vbCrLf + "--------------------------------------------------------------------------------------------------------------------------------------------" & vbCrLf
+        scanningamount = "SCANNING SERVICE" + vbCrLf + "--------------------------------------------------------------------------------------------------------------------------------------------" & vbCrLf
         For i = 0 To cntScanTypes - 1
             If Str7_Total(i) <> 0 Then
-                miscamount = miscamount & Str5(i) & "     " & FormatNumber(Str7_Total(i), 2) & "          (Discount = " & FormatNumber(Str7_Disc(i), 2) & "          Tax = " & FormatNumber(Str7_Tax(i), 2) & ")" + vbCrLf
+                scanningamount = scanningamount & Str5(i) & "     " & FormatNumber(Str7_Total(i), 2) & "          (Discount = " & FormatNumber(Str7_Disc(i), 2) & "          Tax = " & FormatNumber(Str7_Tax(i), 2) & ")" + vbCrLf
             End If
         Next
-        miscamount = miscamount + vbCrLf & "Total Scanning Service Sales" + vbCrLf + FormatNumber(XScan, 2) & "          (Total Discount = " & FormatNumber(XScan_Disc, 2) & "          Total Tax = " & FormatNumber(XScan_Tax, 2) & ")"
+        scanningamount = scanningamount + vbCrLf & "Total Scanning Service Sales" + vbCrLf + FormatNumber(XScan, 2) & "          (Total Discount = " & FormatNumber(XScan_Disc, 2) & "          Total Tax = " & FormatNumber(XScan_Tax, 2) & ")"
 
         '//Typesetting
         v11DataSet.Reset()
@@ -1135,8 +1135,8 @@ Partial Public Class frmReport
         dtEXPENSE = v11DataSet.Tables(0)
         cntExpenseTypes = dtEXPENSE.Rows.Count
         ReDim Str3A(cntExpenseTypes - 1)
-        ' Str5 held the scanning type names, which are already copied into miscamount, so nothing
-        ' is lost by reusing it for expense names.
+        ' Str5 held the scanning type names, which are already copied into scanningamount, so
+        ' nothing is lost by reusing it for expense names.
         ReDim Str5(cntExpenseTypes - 1)
         ReDim Str12_Total(cntExpenseTypes - 1)
 
@@ -1190,7 +1190,7 @@ Partial Public Class frmReport
 
         ' The sections are joined in a fixed order, each followed by two line breaks. An empty
         ' section still adds its separators.
-        strReportString = stockamount & vbCrLf & vbCrLf & strCYBERSaleAmount & vbCrLf & vbCrLf & blackwhiteamount & vbCrLf & vbCrLf & colorprintingamount & vbCrLf & vbCrLf & miscamount & vbCrLf & vbCrLf & strTypeSetting & vbCrLf & vbCrLf & strbinding & vbCrLf & vbCrLf & strLamination & vbCrLf & vbCrLf & strPhotoCopy & vbCrLf & vbCrLf & strMiscellaneous & vbCrLf & vbCrLf & strExpenses & vbCrLf & vbCrLf & strOtherExpense & vbCrLf & vbCrLf & strSummary
+        strReportString = stockamount & vbCrLf & vbCrLf & strCYBERSaleAmount & vbCrLf & vbCrLf & blackwhiteamount & vbCrLf & vbCrLf & colorprintingamount & vbCrLf & vbCrLf & scanningamount & vbCrLf & vbCrLf & strTypeSetting & vbCrLf & vbCrLf & strbinding & vbCrLf & vbCrLf & strLamination & vbCrLf & vbCrLf & strPhotoCopy & vbCrLf & vbCrLf & strMiscellaneous & vbCrLf & vbCrLf & strExpenses & vbCrLf & vbCrLf & strOtherExpense & vbCrLf & vbCrLf & strSummary
         With v11DataAdapter
             ' The whole report is saved as one text value. Quotes are doubled so the text fits
             ' inside the SQL literal.
