@@ -259,7 +259,7 @@ Partial Public Class frmReport
     Private Function getPurchases() As Double
         Dim i, a, b, j As Integer
         Dim dt As DataTable
-        Dim CoIn As DataTable
+        Dim purch As DataTable
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
             .Parameters.Clear()
@@ -284,11 +284,11 @@ Partial Public Class frmReport
             "#"  'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
-            CoIn = v11DataSet.Tables(0) 'the first table
+            purch = v11DataSet.Tables(0) 'the first table
         End With
-        b = CoIn.Rows.Count
+        b = purch.Rows.Count
         For j = 0 To b - 1
-            fpurchases = fpurchases + Convert.ToDouble(CoIn.Rows(j).Item(0))
+            fpurchases = fpurchases + Convert.ToDouble(purch.Rows(j).Item(0))
         Next j
         Return fpurchases
     End Function
@@ -342,7 +342,7 @@ Partial Public Class frmReport
         Dim i, a, b, j, op, Natot, sales, k As Integer
         Dim arr As DataTable
         Dim dt As DataTable
-        Dim CoIn As DataTable
+        Dim purch As DataTable
         Dim NaT As DataTable
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
@@ -381,11 +381,11 @@ Partial Public Class frmReport
             "#"  'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
-            CoIn = v11DataSet.Tables(0) 'the first table
+            purch = v11DataSet.Tables(0) 'the first table
         End With
-        a = CoIn.Rows.Count
+        a = purch.Rows.Count
         For k = 0 To a - 1
-            fcloseStock = fcloseStock + Convert.ToDouble(CoIn.Rows(k).Item(0))
+            fcloseStock = fcloseStock + Convert.ToDouble(purch.Rows(k).Item(0))
         Next k
         ' Uses the same status filter as getSales, so the sales taken off here match the sales
         ' total reported.
@@ -419,7 +419,7 @@ Partial Public Class frmReport
         Dim bw As DataTable
         Dim cc As DataTable
         Dim sc As DataTable
-        Dim tsdiff As DataTable
+        Dim ts As DataTable
         Dim bd As DataTable
         Dim ld As DataTable
         Dim pd As DataTable
@@ -487,11 +487,11 @@ Partial Public Class frmReport
             " and fdate >= #" & AccessDate(Me.dateFrom.Value) & "# and fdate <= #" & AccessDate(Me.dateTo.Value) & "#"   'query the database
             v11DataAdapter.Fill(v11DataSet)           'fill the databaSet
             .Parameters.Clear()
-            tsdiff = v11DataSet.Tables(0) 'the first table
+            ts = v11DataSet.Tables(0) 'the first table
         End With
-        m = tsdiff.Rows.Count
+        m = ts.Rows.Count
         For u = 0 To m - 1
-            fservicediscount = fservicediscount + Convert.ToDouble(tsdiff.Rows(u).Item(0))
+            fservicediscount = fservicediscount + Convert.ToDouble(ts.Rows(u).Item(0))
         Next u
         v11DataSet.Reset()
         With v11DataAdapter.SelectCommand()
