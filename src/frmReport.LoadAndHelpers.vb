@@ -1,7 +1,7 @@
 Partial Public Class frmReport
     Inherits System.Windows.Forms.Form
 
-    ' The type ids that the by-type reports filter on (frmReport.9.vb).
+    ' The type ids that the by-type reports filter on (cmdPrint_Click).
     Private misctypeid, expensetypeid, myshoptypeid As Integer
 
     Private Sub frmReport_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

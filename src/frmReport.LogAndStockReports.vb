@@ -117,9 +117,9 @@ Partial Public Class frmReport
         Dim stockremaining((i_norecords - 1)) As Integer
         Dim stockamt((i_norecords - 1)) As Double
         Dim reorderlevel((i_norecords - 1)) As Integer
-        Dim fromdate((i_norecords - 1)) As Date
+        Dim stockdate((i_norecords - 1)) As Date
         Dim userid((i_norecords - 1)) As String
-        Dim fstate((i_norecords - 1)) As String
+        Dim stocktype((i_norecords - 1)) As String
 
         For i_counter = 0 To i_norecords - 1
 
@@ -146,9 +146,9 @@ Partial Public Class frmReport
                 stockremaining(i_counterback) = Convert.ToInt64(dt.Rows(i_counter)(3))
                 stockamt(i_counterback) = Convert.ToDouble(dt.Rows(i_counter)(4))
                 reorderlevel(i_counterback) = Convert.ToInt64(dt.Rows(i_counter)(5))
-                fromdate(i_counterback) = Convert.ToDateTime(dt.Rows(i_counter)(6))
+                stockdate(i_counterback) = Convert.ToDateTime(dt.Rows(i_counter)(6))
                 userid(i_counterback) = Convert.ToString(dt.Rows(i_counter)(7))
-                fstate(i_counterback) = Convert.ToString(dt.Rows(i_counter)(8))
+                stocktype(i_counterback) = Convert.ToString(dt.Rows(i_counter)(8))
                 i_counterback += 1
             End If
 
@@ -157,12 +157,12 @@ Partial Public Class frmReport
         Dim i_index As Integer
         For i_index = 0 To i_counterback - 1
             v11DataAdapter.InsertCommand.Parameters.Clear()
-            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptStockType(fstockid,ftotalstock,fstocksold,fstockremaining,fstockamt,freorderlevel,fdate,fuserid,fst)VALUES(? , '" & CStr(totalstock(i_index)) & "', '" & CStr(stocksold(i_index)) & "', '" & CStr(stockremaining(i_index)) & "', '" & CStr(stockamt(i_index)) & "', '" & CStr(reorderlevel(i_index)) & "', '" & CStr(fromdate(i_index)) & "', ?, ?)"
+            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptStockType(fstockid,ftotalstock,fstocksold,fstockremaining,fstockamt,freorderlevel,fdate,fuserid,fst)VALUES(? , '" & CStr(totalstock(i_index)) & "', '" & CStr(stocksold(i_index)) & "', '" & CStr(stockremaining(i_index)) & "', '" & CStr(stockamt(i_index)) & "', '" & CStr(reorderlevel(i_index)) & "', '" & CStr(stockdate(i_index)) & "', ?, ?)"
             ' Positional binding: the values must go in the order fstockid, fuserid, fst, matching
             ' the three ? marks.
             v11DataAdapter.InsertCommand.Parameters.AddWithValue("@fstockid", stockid(i_index))
             v11DataAdapter.InsertCommand.Parameters.AddWithValue("@fuserid", userid(i_index))
-            v11DataAdapter.InsertCommand.Parameters.AddWithValue("@fst", fstate(i_index))
+            v11DataAdapter.InsertCommand.Parameters.AddWithValue("@fst", stocktype(i_index))
 
             v11Connection.Open()
             v11DataAdapter.InsertCommand.ExecuteNonQuery()

@@ -148,7 +148,7 @@ Partial Public Class frmReport
         Dim fdisc() As Double = New Double(fcount - 1) {}
         Dim ftax() As Double = New Double(fcount - 1) {}
         Dim fnettotal() As Double = New Double(fcount - 1) {}
-        Dim fnotes() As String = New String(fcount - 1) {}
+        Dim fcustomer() As String = New String(fcount - 1) {}
         Dim fstatus() As String = New String(fcount - 1) {}
         Dim fdate() As Date = New Date(fcount - 1) {}
         Dim ftime() As Date = New Date(fcount - 1) {}
@@ -165,8 +165,7 @@ Partial Public Class frmReport
             ' A null fnettotal becomes an empty string, which CDbl rejects with an exception. The
             ' conversion also reads the number using the current culture's format.
             fnettotal(i) = CDbl(Convert.ToString(fdt.Rows(i).Item(4)))
-            ' fnotes holds the fcustomer column and is written back to fcustomer in rptReceipt.
-            fnotes(i) = Convert.ToString(fdt.Rows(i).Item(5))
+            fcustomer(i) = Convert.ToString(fdt.Rows(i).Item(5))
             fstatus(i) = Convert.ToString(fdt.Rows(i).Item(6))
             fdate(i) = Convert.ToDateTime(fdt.Rows(i).Item(7))
             ' Unlike the other tables, ftime here is read as a Date and is bound below as
@@ -190,7 +189,7 @@ Partial Public Class frmReport
                 .Parameters.AddWithValue("?", fdisc(z))
                 .Parameters.AddWithValue("?", ftax(z))
                 .Parameters.AddWithValue("?", fnettotal(z))
-                .Parameters.AddWithValue("?", fnotes(z))
+                .Parameters.AddWithValue("?", fcustomer(z))
                 .Parameters.AddWithValue("?", fstatus(z))
                 .Parameters.Add("?", OleDbType.Date).Value = fdate(z)
                 .Parameters.Add("?", OleDbType.Date).Value = ftime(z)
