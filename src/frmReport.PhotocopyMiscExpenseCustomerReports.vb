@@ -84,7 +84,7 @@ Partial Public Class frmReport
         v11DataAdapter.Fill(v11DataSet)
         Dim SalesTbl As DataTable = v11DataSet.Tables(0)
         Dim notfrows As Integer = SalesTbl.Rows.Count
-        Dim favid(notfrows - 1) As String
+        Dim fmiscid(notfrows - 1) As String
         Dim fmisc(notfrows - 1) As Double
         Dim fmiscitemid(notfrows - 1) As Short
         Dim fmiscitemno(notfrows - 1) As Short
@@ -99,7 +99,7 @@ Partial Public Class frmReport
         Dim ftime(notfrows - 1) As DateTime
         Dim i, j As Integer
         For i = 0 To notfrows - 1
-            favid(i) = Convert.ToString(SalesTbl.Rows(i).Item(0))
+            fmiscid(i) = Convert.ToString(SalesTbl.Rows(i).Item(0))
             fmisc(i) = Convert.ToDouble(SalesTbl.Rows(i).Item(1))
             fmiscitemid(i) = Convert.ToInt16 _
                             (SalesTbl.Rows(i).Item(2))
@@ -124,7 +124,7 @@ Partial Public Class frmReport
 
         '---- insert fetched rows -------
         For j = 0 To notfrows - 1
-            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptMisc(fmiscid,fmisc,fmiscitemid,fdate,ftime,fuserid,fdiscount,ftax,fnettotal,fmiscitemno,ftypename,f_net_misc)VALUES('" & Replace(favid(j), "'", "''") & "' , '" & fmisc(j) & "', '" & fmiscitemid(j) & "', '" & fdate(j) & "', '" & ftime(j) & "', '" & Replace(fuserid(j), "'", "''") & "', '" & fdiscount_1(j) & "', '" & ftax_1(j) & "', '" & fnettotal_1(j) & "', '" & fmiscitemno(j) & "', '" & Replace(ftypename(j), "'", "''") & "', '" & fnetmisc(j) & "')"
+            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptMisc(fmiscid,fmisc,fmiscitemid,fdate,ftime,fuserid,fdiscount,ftax,fnettotal,fmiscitemno,ftypename,f_net_misc)VALUES('" & Replace(fmiscid(j), "'", "''") & "' , '" & fmisc(j) & "', '" & fmiscitemid(j) & "', '" & fdate(j) & "', '" & ftime(j) & "', '" & Replace(fuserid(j), "'", "''") & "', '" & fdiscount_1(j) & "', '" & ftax_1(j) & "', '" & fnettotal_1(j) & "', '" & fmiscitemno(j) & "', '" & Replace(ftypename(j), "'", "''") & "', '" & fnetmisc(j) & "')"
             v11Connection.Open()
             v11DataAdapter.InsertCommand.ExecuteNonQuery()
             v11Connection.Close()
@@ -144,7 +144,7 @@ Partial Public Class frmReport
         v11DataAdapter.Fill(v11DataSet)
         Dim SalesTbl As DataTable = v11DataSet.Tables(0)
         Dim notfrows As Integer = SalesTbl.Rows.Count
-        Dim favid(notfrows - 1) As String
+        Dim fexpenseid(notfrows - 1) As String
         Dim fexpense(notfrows - 1) As Double
         Dim fexpensetypeid(notfrows - 1) As Short
         Dim fexpenseitemno(notfrows - 1) As Short
@@ -156,7 +156,7 @@ Partial Public Class frmReport
         Dim ftime(notfrows - 1) As DateTime
         Dim i, j As Integer
         For i = 0 To notfrows - 1
-            favid(i) = Convert.ToString(SalesTbl.Rows(i).Item(0))
+            fexpenseid(i) = Convert.ToString(SalesTbl.Rows(i).Item(0))
             fexpense(i) = Convert.ToDouble(SalesTbl.Rows(i).Item(1))
             fexpensetypeid(i) = Convert.ToInt16 _
                             (SalesTbl.Rows(i).Item(2))
@@ -176,7 +176,7 @@ Partial Public Class frmReport
 
         '---- insert fetched rows -------
         For j = 0 To notfrows - 1
-            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptExpense(fexpenseid,fexpense,fexpensetypeid,fdate,ftime,fuserid,fexpenseitemno,ftypename,f_net)VALUES('" & Replace(favid(j), "'", "''") & "' , '" & fexpense(j) & "', '" & fexpensetypeid(j) & "', '" & fdate(j) & "', '" & ftime(j) & "', '" & Replace(fuserid(j), "'", "''") & "', '" & fexpenseitemno(j) & "', '" & Replace(ftypename(j), "'", "''") & "', '" & fnetexp(j) & "')"
+            v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptExpense(fexpenseid,fexpense,fexpensetypeid,fdate,ftime,fuserid,fexpenseitemno,ftypename,f_net)VALUES('" & Replace(fexpenseid(j), "'", "''") & "' , '" & fexpense(j) & "', '" & fexpensetypeid(j) & "', '" & fdate(j) & "', '" & ftime(j) & "', '" & Replace(fuserid(j), "'", "''") & "', '" & fexpenseitemno(j) & "', '" & Replace(ftypename(j), "'", "''") & "', '" & fnetexp(j) & "')"
             v11Connection.Open()
             v11DataAdapter.InsertCommand.ExecuteNonQuery()
             v11Connection.Close()
@@ -196,19 +196,19 @@ Partial Public Class frmReport
         '----- obtain customers -------
         v11DataAdapter.SelectCommand.CommandText = "SELECT fID FROM tbCustomer"
         v11DataAdapter.Fill(v11DataSet)
-        Dim SalesTbl As DataTable = v11DataSet.Tables(0)
+        Dim CustTbl As DataTable = v11DataSet.Tables(0)
         Dim i As Integer
-        Dim notfrows As Integer = SalesTbl.Rows.Count
+        Dim notfrows As Integer = CustTbl.Rows.Count
         Dim fcustid(notfrows - 1) As String
         ' Each element starts at 0, and the inner loop adds that customer's receipts to it.
         Dim fnettotal_1(notfrows - 1) As Double
 
         For i = 0 To notfrows - 1
-            fcustid(i) = Convert.ToString(SalesTbl.Rows(i).Item(0))
+            fcustid(i) = Convert.ToString(CustTbl.Rows(i).Item(0))
         Next
         '--- obtain net totals
         Dim j, no_of_rows As Integer
-        Dim SalesTbl2 As DataTable
+        Dim SalesTbl As DataTable
         For j = 0 To notfrows - 1
             ' Reset on each pass. Otherwise Fill would add this customer's rows to the previous
             ' customer's rows and inflate the sum.
@@ -218,13 +218,13 @@ Partial Public Class frmReport
             '----- obtain sales -------
             cmd.CommandText = "SELECT fnettotal FROM tbReceiptDetails WHERE fID = '" & Replace(fcustid(j), "'", "''") & "' and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & AccessDate(dateTo.Value) & "# and fstatus NOT IN ('Deleted','Invoice')"
             v11DataAdapter.Fill(v11DataSet)
-            SalesTbl2 = v11DataSet.Tables(0)
-            no_of_rows = SalesTbl2.Rows.Count
+            SalesTbl = v11DataSet.Tables(0)
+            no_of_rows = SalesTbl.Rows.Count
             Dim k As Integer
             For k = 0 To no_of_rows - 1
                 ' The value goes through a string and is converted back to Double for the
                 ' addition, so it depends on the current culture's number format.
-                fnettotal_1(j) += Convert.ToString(SalesTbl2.Rows(k).Item(0))
+                fnettotal_1(j) += Convert.ToString(SalesTbl.Rows(k).Item(0))
             Next
             v11DataAdapter.InsertCommand.CommandText = "INSERT INTO rptCustAmount(fID,fnettotal)VALUES('" & Replace(fcustid(j), "'", "''") & "' , '" & fnettotal_1(j) & "')"
             v11Connection.Open()
