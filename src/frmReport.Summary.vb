@@ -25,13 +25,13 @@ Partial Public Class frmReport
         Dim myshoptype() As Short
         Dim myshopsum As Double
         Dim j, k, ctrtype, ctrmyshop As Integer
-        Dim myshopItemTable As DataTable
+        Dim MiscItemTable As DataTable
         Dim myshopsumtest As Double
-        Dim myshopitemid() As Short
-        Dim myshopitem() As String
+        Dim miscitemid() As Short
+        Dim miscitem() As String
         Dim myshopsumground As Double
-        Dim ctrgroundmyshopitem As Integer
-        Dim myshopitemsum() As Double
+        Dim ctrmiscitem As Integer
+        Dim miscitemsum() As Double
         Dim exptype() As String
         Dim exp() As Double
         Dim expsum As Double
@@ -40,7 +40,7 @@ Partial Public Class frmReport
         Dim expensetype() As String
         Dim expenseitemsum() As Double
         Dim expenseitem() As String
-        Dim ctrexpensetypeid, ctrmyshopitemid, ctrexptypeget, ctrmyshopitemget, expensetypegetctr As Integer
+        Dim ctrexpensetypeid, ctrmiscitemid, ctrexptypeget, ctrmyshopitemget, expensetypegetctr As Integer
         Dim expenseitemsumret As Double
         Dim ctrexpenseitemget As Integer
         Dim expensetypesumget As Double
@@ -48,7 +48,7 @@ Partial Public Class frmReport
         Dim exptypesum() As Double
         Dim ExprType As DataTable
         Dim myshoptypesumget As Double
-        Dim myshopitemsumget As Double
+        Dim miscitemsumget As Double
         Dim myshoptypesum() As Double
         Dim StockSalesDetail As String
         Dim sqlMiscReport As String
@@ -331,55 +331,55 @@ Partial Public Class frmReport
         v11DataAdapter.SelectCommand.CommandText = "SELECT DISTINCT fmiscitemid FROM tbMISCELLANEOUS"
         Call v11DataAdapter.Fill(v11DataSet)
 
-        myshopItemTable = v11DataSet.Tables(0)
+        MiscItemTable = v11DataSet.Tables(0)
 
 
-        ctrgroundmyshopitem = myshopItemTable.Rows.Count
-        ReDim myshopitemid(ctrgroundmyshopitem - 1)
-        ReDim myshopitem(ctrgroundmyshopitem - 1)
-        ReDim myshopitemsum(ctrgroundmyshopitem - 1)
+        ctrmiscitem = MiscItemTable.Rows.Count
+        ReDim miscitemid(ctrmiscitem - 1)
+        ReDim miscitem(ctrmiscitem - 1)
+        ReDim miscitemsum(ctrmiscitem - 1)
 
 
-        For ctrmyshopitemid = 0 To ctrgroundmyshopitem - 1
-            myshopitemid(ctrmyshopitemid) = Convert.ToInt16(myshopItemTable.Rows(ctrmyshopitemid).Item(0))
+        For ctrmiscitemid = 0 To ctrmiscitem - 1
+            miscitemid(ctrmiscitemid) = Convert.ToInt16(MiscItemTable.Rows(ctrmiscitemid).Item(0))
 
         Next
 
-        For ctrmyshopitemget = 0 To ctrgroundmyshopitem - 1
+        For ctrmyshopitemget = 0 To ctrmiscitem - 1
             v11DataSet.Reset()
-            v11DataAdapter.SelectCommand.CommandText = "SELECT fmisc FROM tbMISCELLANEOUSTYPE WHERE fmiscitemid = " & myshopitemid(ctrmyshopitemget)
+            v11DataAdapter.SelectCommand.CommandText = "SELECT fmisc FROM tbMISCELLANEOUSTYPE WHERE fmiscitemid = " & miscitemid(ctrmyshopitemget)
             Call v11DataAdapter.Fill(v11DataSet)
             MyShopTypeTable = v11DataSet.Tables(0)
-            myshopitem(ctrmyshopitemget) = Convert.ToString(MyShopTypeTable.Rows(0).Item(0))
+            miscitem(ctrmyshopitemget) = Convert.ToString(MyShopTypeTable.Rows(0).Item(0))
 
         Next
 
 
-        For ctrmyshopitemget = 0 To ctrgroundmyshopitem - 1
+        For ctrmyshopitemget = 0 To ctrmiscitem - 1
             v11DataSet.Reset()
             v11DataAdapter.SelectCommand.CommandText = _
 "SELECT fnettotal,fdiscount,ftax FROM tbMISCELLANEOUS WHERE fuserid LIKE '" & _
-            Replace(UserPattern(), "'", "''") & "' and fmiscitemid= " & myshopitemid(ctrmyshopitemget) & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & _
+            Replace(UserPattern(), "'", "''") & "' and fmiscitemid= " & miscitemid(ctrmyshopitemget) & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & _
              AccessDate(dateTo.Value) & "#"
 
             Call v11DataAdapter.Fill(v11DataSet)
             ItemTable = v11DataSet.Tables(0)
             expensetypegetctr = ItemTable.Rows.Count
-            myshopitemsumget = 0
+            miscitemsumget = 0
             For ctrexpenseitemget = 0 To expensetypegetctr - 1
                 ' Per-item sums only cover items that appear somewhere in tbMISCELLANEOUS, and
                 ' their total should match TotalNetMisc for the same user and range.
-                myshopitemsumget = myshopitemsumget + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(0))
+                miscitemsumget = miscitemsumget + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(0))
                 TotalDisc = TotalDisc + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(1))
                 TotalTax = TotalTax + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(2))
             Next
-            myshopitemsum(ctrmyshopitemget) = myshopitemsumget
+            miscitemsum(ctrmyshopitemget) = miscitemsumget
         Next
 
 
-        For ctrmyshopitemget = 0 To ctrgroundmyshopitem - 1
-            If myshopitemsum(ctrmyshopitemget) <> 0 Then
-                MiscDetail = MiscDetail & myshopitem(ctrmyshopitemget) & " = " & FormatNumber(myshopitemsum(ctrmyshopitemget)) & " "
+        For ctrmyshopitemget = 0 To ctrmiscitem - 1
+            If miscitemsum(ctrmyshopitemget) <> 0 Then
+                MiscDetail = MiscDetail & miscitem(ctrmyshopitemget) & " = " & FormatNumber(miscitemsum(ctrmyshopitemget)) & " "
 
             End If
         Next
