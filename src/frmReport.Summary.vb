@@ -25,13 +25,13 @@ Partial Public Class frmReport
         Dim myshoptype() As Short
         Dim myshopsum As Double
         Dim j, k, ctrtype, ctrmyshop As Integer
-        Dim myshopItemTable As DataTable
+        Dim MiscItemTable As DataTable
         Dim myshopsumtest As Double
-        Dim myshopitemid() As Short
-        Dim myshopitem() As String
+        Dim miscitemid() As Short
+        Dim miscitem() As String
         Dim myshopsumground As Double
-        Dim ctrgroundmyshopitem As Integer
-        Dim myshopitemsum() As Double
+        Dim ctrmiscitem As Integer
+        Dim miscitemsum() As Double
         Dim exptype() As String
         Dim exp() As Double
         Dim expsum As Double
@@ -40,7 +40,7 @@ Partial Public Class frmReport
         Dim expensetype() As String
         Dim expenseitemsum() As Double
         Dim expenseitem() As String
-        Dim ctrexpensetypeid, ctrmyshopitemid, ctrexptypeget, ctrmyshopitemget, expensetypegetctr As Integer
+        Dim ctrexpensetypeid, ctrmiscitemid, ctrexptypeget, ctrmyshopitemget, expensetypegetctr As Integer
         Dim expenseitemsumret As Double
         Dim ctrexpenseitemget As Integer
         Dim expensetypesumget As Double
@@ -48,16 +48,15 @@ Partial Public Class frmReport
         Dim exptypesum() As Double
         Dim ExprType As DataTable
         Dim myshoptypesumget As Double
-        Dim myshopitemsumget As Double
+        Dim miscitemsumget As Double
         Dim myshoptypesum() As Double
-        Dim sqlExpense As String
+        Dim StockSalesDetail As String
         Dim sqlMiscReport As String
         Dim ExpenseDetail As String
         Dim sqlRptSummary As String
         Dim TotalPrtBW As Double
         Dim TotalPrtC As Double
         Dim TotalScan As Double
-        Dim TotalScanBill As Double
         Dim TotalTP As Double
         Dim TotalMS As Double
         Dim TotalTypeSetting As Double
@@ -75,7 +74,7 @@ Partial Public Class frmReport
         TotalSheets = 0
         MiscDetail = ""
         ExpenseDetail = ""
-        sqlExpense = ""
+        StockSalesDetail = ""
 
         ' Reset drops every table before each Fill, so Tables(0) holds only the rows of the query
         ' just run. Without it, the new rows would be added to the previous result.
@@ -141,9 +140,9 @@ Partial Public Class frmReport
             For ctrexpenseitemget = 0 To expensetypegetctr - 1
                 myshoptypesumget = myshoptypesumget + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(0))
                 TotalDisc = TotalDisc + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(1))
-                ' TotalScanBill collects ftax from the receipt details and from every service
+                ' TotalTax collects ftax from the receipt details and from every service
                 ' table below, and is saved to the ftax column.
-                TotalScanBill = TotalScanBill + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(2))
+                TotalTax = TotalTax + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(2))
 
             Next
             myshoptypesum(ctrmyshop) = myshoptypesumget
@@ -156,7 +155,7 @@ Partial Public Class frmReport
                 ' Adds "name = amount " per type. For example, a sum of 1234.5 adds "Name =
                 ' 1,234.50 " under US regional settings, because FormatNumber follows the
                 ' machine's regional settings.
-                sqlExpense = sqlExpense & typename(ctrmyshop) & " = " & FormatNumber(myshoptypesum(ctrmyshop)) & " "
+                StockSalesDetail = StockSalesDetail & typename(ctrmyshop) & " = " & FormatNumber(myshoptypesum(ctrmyshop)) & " "
 
             End If
         Next
@@ -178,7 +177,7 @@ Partial Public Class frmReport
         For ctrmyshopitemget1 = 0 To ctrmyshopitemget - 1
             TotalCYBER = TotalCYBER + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget1).Item(0))
             TotalDisc = TotalDisc + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget1).Item(1))
-            TotalScanBill = TotalScanBill + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget1).Item(2))
+            TotalTax = TotalTax + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget1).Item(2))
         Next
 
         v11DataSet.Reset()
@@ -197,7 +196,7 @@ Partial Public Class frmReport
             ' running total is an Integer.
             TotalSheets = TotalSheets + (Convert.ToInt16(v11DataTable.Rows(ctrmyshopitemget2).Item(3)))
             TotalDisc = TotalDisc + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget2).Item(1))
-            TotalScanBill = TotalScanBill + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget2).Item(2))
+            TotalTax = TotalTax + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget2).Item(2))
         Next
 
         v11DataSet.Reset()
@@ -213,7 +212,7 @@ Partial Public Class frmReport
             TotalPrtC = TotalPrtC + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget8).Item(0))
             TotalSheets = TotalSheets + (Convert.ToInt16(v11DataTable.Rows(ctrmyshopitemget8).Item(3)))
             TotalDisc = TotalDisc + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget8).Item(1))
-            TotalScanBill = TotalScanBill + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget8).Item(2))
+            TotalTax = TotalTax + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget8).Item(2))
         Next
 
         v11DataSet.Reset()
@@ -228,7 +227,7 @@ Partial Public Class frmReport
         For ctrmyshopitemget3 = 0 To ctrmyshopitemget - 1
             TotalScan = TotalScan + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget3).Item(0))
             TotalDisc = TotalDisc + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget3).Item(1))
-            TotalScanBill = TotalScanBill + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget3).Item(2))
+            TotalTax = TotalTax + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget3).Item(2))
         Next
 
         v11DataSet.Reset()
@@ -244,7 +243,7 @@ Partial Public Class frmReport
         For ctrmyshopitemget4 = 0 To ctrmyshopitemget - 1
             TotalTypeSetting = TotalTypeSetting + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget4).Item(0))
             TotalDisc = TotalDisc + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget4).Item(1))
-            TotalScanBill = TotalScanBill + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget4).Item(2))
+            TotalTax = TotalTax + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget4).Item(2))
         Next
 
         v11DataSet.Reset()
@@ -260,7 +259,7 @@ Partial Public Class frmReport
         For ctrmyshopitemget5 = 0 To ctrmyshopitemget - 1
             TotalBND = TotalBND + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget5).Item(0))
             TotalDisc = TotalDisc + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget5).Item(1))
-            TotalScanBill = TotalScanBill + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget5).Item(2))
+            TotalTax = TotalTax + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget5).Item(2))
         Next
 
         v11DataSet.Reset()
@@ -276,7 +275,7 @@ Partial Public Class frmReport
         For ctrmyshopitemget6 = 0 To ctrmyshopitemget - 1
             TotalLAM = TotalLAM + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget6).Item(0))
             TotalDisc = TotalDisc + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget6).Item(1))
-            TotalScanBill = TotalScanBill + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget6).Item(2))
+            TotalTax = TotalTax + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget6).Item(2))
         Next
 
         v11DataSet.Reset()
@@ -293,7 +292,7 @@ Partial Public Class frmReport
             TotalPC = TotalPC + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget9).Item(0))
             TotalSheets = TotalSheets + (Convert.ToInt16(v11DataTable.Rows(ctrmyshopitemget9).Item(3)))
             TotalDisc = TotalDisc + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget9).Item(1))
-            TotalScanBill = TotalScanBill + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget9).Item(2))
+            TotalTax = TotalTax + Convert.ToDouble(v11DataTable.Rows(ctrmyshopitemget9).Item(2))
         Next
 
         v11DataSet.Reset()
@@ -332,55 +331,55 @@ Partial Public Class frmReport
         v11DataAdapter.SelectCommand.CommandText = "SELECT DISTINCT fmiscitemid FROM tbMISCELLANEOUS"
         Call v11DataAdapter.Fill(v11DataSet)
 
-        myshopItemTable = v11DataSet.Tables(0)
+        MiscItemTable = v11DataSet.Tables(0)
 
 
-        ctrgroundmyshopitem = myshopItemTable.Rows.Count
-        ReDim myshopitemid(ctrgroundmyshopitem - 1)
-        ReDim myshopitem(ctrgroundmyshopitem - 1)
-        ReDim myshopitemsum(ctrgroundmyshopitem - 1)
+        ctrmiscitem = MiscItemTable.Rows.Count
+        ReDim miscitemid(ctrmiscitem - 1)
+        ReDim miscitem(ctrmiscitem - 1)
+        ReDim miscitemsum(ctrmiscitem - 1)
 
 
-        For ctrmyshopitemid = 0 To ctrgroundmyshopitem - 1
-            myshopitemid(ctrmyshopitemid) = Convert.ToInt16(myshopItemTable.Rows(ctrmyshopitemid).Item(0))
+        For ctrmiscitemid = 0 To ctrmiscitem - 1
+            miscitemid(ctrmiscitemid) = Convert.ToInt16(MiscItemTable.Rows(ctrmiscitemid).Item(0))
 
         Next
 
-        For ctrmyshopitemget = 0 To ctrgroundmyshopitem - 1
+        For ctrmyshopitemget = 0 To ctrmiscitem - 1
             v11DataSet.Reset()
-            v11DataAdapter.SelectCommand.CommandText = "SELECT fmisc FROM tbMISCELLANEOUSTYPE WHERE fmiscitemid = " & myshopitemid(ctrmyshopitemget)
+            v11DataAdapter.SelectCommand.CommandText = "SELECT fmisc FROM tbMISCELLANEOUSTYPE WHERE fmiscitemid = " & miscitemid(ctrmyshopitemget)
             Call v11DataAdapter.Fill(v11DataSet)
             MyShopTypeTable = v11DataSet.Tables(0)
-            myshopitem(ctrmyshopitemget) = Convert.ToString(MyShopTypeTable.Rows(0).Item(0))
+            miscitem(ctrmyshopitemget) = Convert.ToString(MyShopTypeTable.Rows(0).Item(0))
 
         Next
 
 
-        For ctrmyshopitemget = 0 To ctrgroundmyshopitem - 1
+        For ctrmyshopitemget = 0 To ctrmiscitem - 1
             v11DataSet.Reset()
             v11DataAdapter.SelectCommand.CommandText = _
 "SELECT fnettotal,fdiscount,ftax FROM tbMISCELLANEOUS WHERE fuserid LIKE '" & _
-            Replace(UserPattern(), "'", "''") & "' and fmiscitemid= " & myshopitemid(ctrmyshopitemget) & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & _
+            Replace(UserPattern(), "'", "''") & "' and fmiscitemid= " & miscitemid(ctrmyshopitemget) & " and fdate >= #" & AccessDate(dateFrom.Value) & "# and fdate <= #" & _
              AccessDate(dateTo.Value) & "#"
 
             Call v11DataAdapter.Fill(v11DataSet)
             ItemTable = v11DataSet.Tables(0)
             expensetypegetctr = ItemTable.Rows.Count
-            myshopitemsumget = 0
+            miscitemsumget = 0
             For ctrexpenseitemget = 0 To expensetypegetctr - 1
                 ' Per-item sums only cover items that appear somewhere in tbMISCELLANEOUS, and
                 ' their total should match TotalNetMisc for the same user and range.
-                myshopitemsumget = myshopitemsumget + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(0))
+                miscitemsumget = miscitemsumget + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(0))
                 TotalDisc = TotalDisc + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(1))
-                TotalScanBill = TotalScanBill + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(2))
+                TotalTax = TotalTax + Convert.ToDouble(ItemTable.Rows(ctrexpenseitemget).Item(2))
             Next
-            myshopitemsum(ctrmyshopitemget) = myshopitemsumget
+            miscitemsum(ctrmyshopitemget) = miscitemsumget
         Next
 
 
-        For ctrmyshopitemget = 0 To ctrgroundmyshopitem - 1
-            If myshopitemsum(ctrmyshopitemget) <> 0 Then
-                MiscDetail = MiscDetail & myshopitem(ctrmyshopitemget) & " = " & FormatNumber(myshopitemsum(ctrmyshopitemget)) & " "
+        For ctrmyshopitemget = 0 To ctrmiscitem - 1
+            If miscitemsum(ctrmyshopitemget) <> 0 Then
+                MiscDetail = MiscDetail & miscitem(ctrmyshopitemget) & " = " & FormatNumber(miscitemsum(ctrmyshopitemget)) & " "
 
             End If
         Next
@@ -433,8 +432,8 @@ Partial Public Class frmReport
         Next
 
 
-        ' ExpenseDetail, sqlExpense and MiscDetail are combined next into the printable summary
-        ' text, in the order expenses, stock sales, miscellaneous.
+        ' ExpenseDetail, StockSalesDetail and MiscDetail are combined next into the printable
+        ' summary text, in the order expenses, stock sales, miscellaneous.
         For ctrexpenseget = 0 To ctrexpensetypeid - 1
             If exptypesum(ctrexpenseget) <> 0 Then
                 ExpenseDetail = ExpenseDetail & expensetype(ctrexpenseget) & " = " & FormatNumber(exptypesum(ctrexpenseget)) & " "
@@ -450,7 +449,7 @@ Partial Public Class frmReport
 ExpenseDetail & vbCrLf & vbCrLf & _
 "STOCK SALES" & vbCrLf & _
 "----------------------------------------------------------------------------------------------------------------------------" & vbCrLf & vbCrLf & _
-sqlExpense & vbCrLf & vbCrLf & _
+StockSalesDetail & vbCrLf & vbCrLf & _
 "MISCELLANEOUS DETAILS" & vbCrLf & _
 "----------------------------------------------------------------------------------------------------------------------------" & vbCrLf & vbCrLf & _
 MiscDetail
@@ -463,7 +462,7 @@ MiscDetail
         "VALUES('" & TotalCYBER & "' , '" & FormatNumber(TotalPrtBW) & "', '" & FormatNumber(TotalPrtC) & "', '" & _
         FormatNumber(TotalScan) & "', '" & FormatNumber(TotalTypeSetting) & "', '" & FormatNumber(TotalBND) & "', '" & _
         FormatNumber(TotalLAM) & "', '" & FormatNumber(TotalPC) & "', '" & FormatNumber(TotalNetMisc) & "', '" & FormatNumber(TotalExpense) & "', '" & _
-        FormatNumber(TotalDisc) & "', '" & FormatNumber(TotalScanBill) & "', '" & FormatNumber(TotalSheets, 0) & "', '" & Replace(MiscDetail, "'", "''") & "', '" & _
+        FormatNumber(TotalDisc) & "', '" & FormatNumber(TotalTax) & "', '" & FormatNumber(TotalSheets, 0) & "', '" & Replace(MiscDetail, "'", "''") & "', '" & _
         TotalTP & "', '" & Replace(sqlRptSummary, "'", "''") & "', '" & Replace(ExpenseDetail, "'", "''") & "')"
 
         ' The insert stores every value as quoted text. fcyber and fmyshop (TotalTP, the receipt
